@@ -1,0 +1,75 @@
+Partial Class FrmView
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents Bar1 As DevExpress.XtraBars.Bar
+    Friend WithEvents Bar2 As DevExpress.XtraBars.Bar
+    Friend WithEvents Bar3 As DevExpress.XtraBars.Bar
+    Friend WithEvents istatus1 As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents DockManager1 As DevExpress.XtraBars.Docking.DockManager
+    Friend WithEvents RuntimeCustomization As DevExpress.XtraBars.Docking.DockPanel
+    Friend WithEvents DockPanel3_Container As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents DockPanel2 As DevExpress.XtraBars.Docking.DockPanel
+    Friend WithEvents DockPanel2_Container As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents DockPanel1 As DevExpress.XtraBars.Docking.DockPanel
+    Friend WithEvents DockPanel1_Container As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents hideContainerBottom As DevExpress.XtraBars.Docking.AutoHideContainer
+    Friend WithEvents listView1 As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents NavBarControl1 As DevExpress.XtraNavBar.NavBarControl
+    Friend WithEvents nbg_SelectLevel As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents nbgrcont_SelectLevel As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents grp_SelectLevel As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents btnShowLevel As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents tboLevelNames As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents lbl_LvlNames As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents nbgcont_AutoFilter As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents grp_AutoFilter As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents btnRowFilter As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents chkRowFilter As DevExpress.XtraEditors.CheckEdit
+
+    Friend WithEvents AutoFilter As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents nbg_StyleConditions As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents nbgcont_StyleConditions As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents grp_StyleConditions As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents btnStyleConditions As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents LabelControl2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents nbgcont_IntervalGrouping As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents grp_IntervalGrouping As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents cboAllFields As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents lblInterval As System.Windows.Forms.Label
+    Friend WithEvents txtInterval As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents cboNumberField As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cboStringField As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents cboLevelStyleFormat As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cboLevelIntervalGrouping As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cboDateField As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents lblIntervalGrouping As System.Windows.Forms.Label
+    Friend WithEvents btnIntervalGrouping As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents cboGroupinterval As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents nbgcont_FormulaColumn As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents grpc_FormulaColumn As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents lblSelectLevel As System.Windows.Forms.Label
+    Friend WithEvents cboLevelFormulaColumn As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents btnFormula As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents cboType As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents txtName As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtbtnFormulas As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents IntervalGrouping As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents FormulaColumn As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents nbgc_EditRemoFormula As DevExpress.XtraNavBar.NavBarGroupControlContainer
+
+End Class
