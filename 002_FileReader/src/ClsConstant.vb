@@ -7,7 +7,19 @@ Public Class ClsConstant
     ''' <summary>
     ''' The code here only initialises AppMode to 0; its other values are set and read elsewhere.
     ''' </summary>
-    Public Shared AppMode As Integer = 0
+    Public Shared AppMode As eMODE = 0
+    ''' <summary>
+    ''' The values of AppMode: the import wizards name them AddNew, Modify and Execute, the viewer
+    ''' Editmode, Xmlmode and Viewmode.
+    ''' </summary>
+    Public Enum eMODE
+        AddNew = 0
+        Modify = 1
+        Xmlmode = 2
+        Execute = 3
+        Editmode = AddNew
+        Viewmode = Execute
+    End Enum
     Public Shared FileName As String = "" 'for Excel,Text,XML
     Public Shared FilePath As String = "" 'for Excel,Text,XML (Datatable FileDetails)
     Public Shared ColName As String = "" 'for Excel,Text,XML (column XML name)

@@ -302,7 +302,7 @@ Public Class ER
 
             ' The rows below go into ds_details.Tables("FileDetails"), so that table must exist in
             ' the set after this call.
-            ClsConstant.ExcelFileData(ds_details)
+            ds_details = ClsConstant.ExcelFileData(ds_details)
 
             Dim Count As Integer
             ' Writes one FileDetails row per available sheet. The fields are: its position in
@@ -331,7 +331,7 @@ Public Class ER
             ' The rows below need ds_details.Tables("ColumnDefination"). Field 3 is the column's
             ' ValueType; on reload, Grid_Details matches it against "System.Double",
             ' "System.String" and "System.DateTime".
-            ClsConstant.ExcelColDefination(ds_details)
+            ds_details = ClsConstant.ExcelColDefination(ds_details)
 
             Dim k As Integer = 0
             Dim Col As DataGridViewColumn
@@ -344,7 +344,7 @@ Public Class ER
                 k = k + 1
             Next
 
-            ClsConstant.InterValGrouping(ds_details)
+            ds_details = ClsConstant.InterValGrouping(ds_details)
 
             ' DataSet.Tables.Add throws for a second table named "Viewer", so any earlier one is
             ' removed first.
@@ -457,7 +457,7 @@ Public Class ER
             If CurrentColumn = e.Column.Index Then
                 Exit Sub
             End If
-            If e.StateChanged = DataGridViewElementStates.Selected Then
+            If e.Column.Selected AndAlso (e.StateChanged And DataGridViewElementStates.Selected) <> 0 Then
                 ' CurrentColumn is set before the skip box and type box change. Their handlers
                 ' write back to DGC_Data.Columns(CurrentColumn), so this order makes those writes
                 ' land on the newly selected column.

@@ -46,7 +46,7 @@ Partial Public Class TextReader
             Next
 
             'Building the Viewer Details XML table
-            TextFileDetails(ds_details)
+            ds_details = TextFileDetails(ds_details)
             For Count As Integer = 0 To lst_Files.Items.Count - 1
                 Dim filename As String = ""
                 filename = Path.GetFileName(lst_Files.Items(Count).ToString())
@@ -54,7 +54,7 @@ Partial Public Class TextReader
                 ds_details.Tables("FileDetails").Rows.Add(Count, filename.ToString(), lst_Files.Items(Count).ToString())
             Next
             'Building the Column Defnition XML table
-            TextColDefination(ds_details)
+            ds_details = TextColDefination(ds_details)
             If rb_Delimited.Checked Then
                 DataType = "Delimited"
             ElseIf rb_Fixed.Checked Then
@@ -90,7 +90,7 @@ Partial Public Class TextReader
 
             'building the Column XML Table here
 
-            TextColData(ds_details)
+            ds_details = TextColData(ds_details)
             Dim i As Integer = 0
             For Each col As DataGridViewColumn In dgv_DataPreview.Columns
                 If col.Tag = True Then

@@ -199,7 +199,7 @@ Partial Public Class TextReader
             If Me.CurrentColumn = e.Column.Index Then
                 Return
             End If
-            If e.StateChanged = DataGridViewElementStates.Selected Then
+            If e.Column.Selected AndAlso (e.StateChanged And DataGridViewElementStates.Selected) <> 0 Then
                 ' CurrentColumn must change before the check box and combo are set, because their
                 ' change handlers write back to CurrentColumn.
                 CurrentColumn = e.Column.Index

@@ -423,14 +423,14 @@ Public Class XMLViewer
             For Each strColumn As Object In datRemoveColumns
                 mReturnTable.Columns.Remove(strColumn)
             Next
-            ClsConstant.get_XMLFileDetails(ds_details)
+            ds_details = ClsConstant.XMLFileDetails(ds_details)
 
             Dim filename As String = IO.Path.GetFileName(bte_ExcelBrowse.Text.ToString())
             ' The values go in by position as id, file name and full path, which Load reads back
             ' by index 1 and 2.
             ds_details.Tables("FileDetails").Rows.Add(1, filename.ToString(), bte_ExcelBrowse.Text.ToString())
 
-            ClsConstant.get_XMLTableData(ds_details)
+            ds_details = ClsConstant.XMLTableData(ds_details)
             Dim str_ColumnNames As String
 
             ' One TableData row goes in for each table in the file: its index, its name, whether
@@ -452,7 +452,7 @@ Public Class XMLViewer
                 End If
             Next
 
-            ClsConstant.get_XMLColData(ds_details)
+            ds_details = ClsConstant.XMLColData(ds_details)
 
             Dim j1 As Integer = 0
             ' Every grid column gets a ColumnData row, skipped ones included, with its position,
@@ -548,7 +548,7 @@ Public Class XMLViewer
                 Exit Sub
             End If
 
-            If e.StateChanged = DataGridViewElementStates.Selected Then
+            If e.Column.Selected AndAlso (e.StateChanged And DataGridViewElementStates.Selected) <> 0 Then
                 CurrentColumn = e.Column.Index
                 ' Setting these editors fires their change handlers, which write the same flag and
                 ' type back to this column. A Tag of Nothing shows as unchecked.

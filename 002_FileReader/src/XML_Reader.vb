@@ -133,13 +133,13 @@ Public Class XML_Reader
 
             ' The FileDetails table must exist in ds after this call, because it is indexed by
             ' name next.
-            ClsConstant.XMLFileDetails(ds)
+            ds = ClsConstant.XMLFileDetails(ds)
 
             Dim fpath As String = Path.GetFileName(btnSelectFile.Text.ToString)
             ' The row holds id 1, the bare file name, and the full path.
             ds.Tables("FileDetails").Rows.Add(1, fpath.ToString, btnSelectFile.Text.ToString)
-            ClsConstant.XMLTableData(ds)
-            ClsConstant.XMLColData(ds)
+            ds = ClsConstant.XMLTableData(ds)
+            ds = ClsConstant.XMLColData(ds)
 
             Dim index As Integer = 0
             For Each Col As DataGridViewColumn In DGC_Data.Columns

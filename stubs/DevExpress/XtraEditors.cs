@@ -141,8 +141,10 @@ namespace DevExpress.XtraEditors.Controls
 namespace DevExpress.XtraEditors.Repository
 {
     /// <summary>The settings of an editor (its Properties): kept values; those a control shows are handed to it.</summary>
-    public class RepositoryItem : Component
+    public class RepositoryItem : Component, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         protected internal Control OwnerEdit;
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public AppearanceObject AppearanceReadOnly { get; } = new AppearanceObject();
@@ -207,8 +209,10 @@ namespace DevExpress.XtraEditors
         public XtraForm() { Appearance = new AppearanceObject(this); }
     }
 
-    public partial class PanelControl : Panel
+    public partial class PanelControl : Panel, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         BorderStyles borderStyle = BorderStyles.Default;
         public PanelControl() { Appearance = new AppearanceObject(this); base.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle; }
         public AppearanceObject Appearance { get; }
@@ -358,9 +362,19 @@ namespace DevExpress.XtraEditors
         public new RepositoryItemMemoEdit Properties => (RepositoryItemMemoEdit)base.Properties;
     }
 
-    public partial class BaseListBoxControl : ListBox
+    public partial class BaseListBoxControl : ListBox, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         public int ItemCount => Items.Count;
+        /// <summary>As in the original list, a list that holds items always has one selected: the first until another is picked.</summary>
+        public new int SelectedIndex
+        {
+            get { if (base.SelectedIndex < 0 && Items.Count > 0) base.SelectedIndex = 0; return base.SelectedIndex; }
+            set { base.SelectedIndex = value; }
+        }
+        public new object SelectedItem { get { return SelectedIndex < 0 ? null : Items[SelectedIndex]; } set { base.SelectedItem = value; } }
+        public bool ShowToolTips { get; set; } = true;
         public string ToolTip { get; set; }
         public AppearanceObject Appearance { get; }
         public BaseListBoxControl() { Appearance = new AppearanceObject(this); }
