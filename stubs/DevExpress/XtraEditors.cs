@@ -373,7 +373,8 @@ namespace DevExpress.XtraEditors
             get { if (base.SelectedIndex < 0 && Items.Count > 0) base.SelectedIndex = 0; return base.SelectedIndex; }
             set { base.SelectedIndex = value; }
         }
-        public new object SelectedItem { get { return SelectedIndex < 0 ? null : Items[SelectedIndex]; } set { base.SelectedItem = value; } }
+        /// <summary>Setting an item that the list does not hold leaves the selection as it is.</summary>
+        public new object SelectedItem { get { return SelectedIndex < 0 ? null : Items[SelectedIndex]; } set { int i = Items.IndexOf(value); if (i >= 0) base.SelectedIndex = i; } }
         public bool ShowToolTips { get; set; } = true;
         public string ToolTip { get; set; }
         public AppearanceObject Appearance { get; }

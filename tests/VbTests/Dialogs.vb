@@ -1,5 +1,7 @@
 Imports System.Reflection
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Answers the modal dialogs that the code under test opens, as a person would: each message box
 ''' is read and closed (its text kept in Messages), and a file dialog gets the next path of
@@ -43,6 +45,12 @@ Public NotInheritable Class Dialogs
         For i = 1 To 5
             Application.DoEvents()
         Next
+    End Sub
+
+    ''' <summary>Selects one whole column, as a click on its header does.</summary>
+    Public Shared Sub SelectColumn(grid As DataGridView, name As String)
+        grid.ClearSelection()
+        grid.Columns(name).Selected = True
     End Sub
 
     Public Shared Function Find(Of T As Control)(form As Control, name As String) As T

@@ -49,9 +49,9 @@ Public Class TextReaderTests
             Dim grid = Dialogs.Find(Of DataGridView)(wizard, "dgv_DataPreview")
             Assert.Equal({"Name", "Amount", "Note"}, grid.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name).ToArray())
             Assert.Equal(3, grid.RowCount)
-            grid.Columns(1).Selected = True
+            Dialogs.SelectColumn(grid, "Amount")
             Dialogs.Find(Of ComboBox)(wizard, "cmb_DataType").SelectedIndex = 0
-            grid.Columns(2).Selected = True
+            Dialogs.SelectColumn(grid, "Note")
             Dialogs.Find(Of CheckBox)(wizard, "chk_SkipColumn").Checked = True
             Click(wizard, "btn_Finish")
 

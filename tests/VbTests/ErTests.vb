@@ -1,0 +1,98 @@
+Imports DevExpress.XtraEditors
+Imports FileReader
+Imports NPOI.SS.UserModel
+Imports NPOI.XSSF.UserModel
+
+''' <summary>The Excel import wizard (F4) and its silent replay (F5).</summary>
+Public Class ErTests
+    Implements IDisposable
+    Private ReadOnly book As String = Path.Combine(Path.GetTempPath(), "er-" & Guid.NewGuid().ToString("N") & ".xlsx")
+
+    Public Sub New()
+        Dim wb As New XSSFWorkbook()
+        AddSheet(wb, "Sales", {"Name", "Amount"}, {"apple", 1.5}, {"pear", 2})
+        AddSheet(wb, "Costs", {"Name", "Amount"}, {"rent", 10}, {"tax", 4})
+        Using fs As New FileStream(book, FileMode.Create)
+            wb.Write(fs)
+        End Using
+        ClsConstant.AppMode = ClsConstant.eMODE.AddNew
+    End Sub
+
+    Private Shared Sub AddSheet(wb As IWorkbook, name As String, ParamArray rows As Object()())
+        Dim sheet = wb.CreateSheet(name)
+        For r = 0 To rows.Length - 1
+            Dim row = sheet.CreateRow(r)
+            For c = 0 To rows(r).Length - 1
+                If TypeOf rows(r)(c) Is String Then row.CreateCell(c).SetCellValue(CStr(rows(r)(c))) Else row.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Picks the workbook and adds both sheets, the second one with the given range.</summary>
+    Private Sub PickSheets(wizard As ER, costsRange As String)
+        wizard.Show()
+        Dialogs.Settle()
+        Dim browse = Dialogs.Find(Of ButtonEdit)(wizard, "bte_ExcelBrowse")
+        browse.PerformClick(browse.Properties.Buttons(0))
+        Dialogs.Settle()
+        Dim available = Dialogs.Find(Of ListBoxControl)(wizard, "lst_AvailableSheets")
+        Assert.Equal({"Sales[A1:B3]", "Costs[A1:B3]"}, available.Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray())
+        For i = 0 To 1
+            available.SelectedIndex = i
+            Dialogs.Find(Of Button)(wizard, "btn_Add").PerformClick()
+        Next
+        Dialogs.Find(Of ListBoxControl)(wizard, "lst_SelectedSheets").SelectedIndex = 1
+        Dialogs.Find(Of TextEdit)(wizard, "txt_Range").Text = costsRange
+        Dialogs.Find(Of CheckEdit)(wizard, "Chk_ColumnHeader").Checked = True
+        Dialogs.Find(Of Button)(wizard, "btn_Next").PerformClick()
+        Dialogs.Settle()
+    End Sub
+
+    Private Shared Function Rows(table As DataTable) As String()
+        Return table.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub TwoSheetsWithARangeGiveOneTypedTableThatReplaysSilently()
+        Dim saved = Path.ChangeExtension(book, ".xml")
+        Using dlg As New Dialogs(book), wizard As New ER()
+            PickSheets(wizard, "A2:B3")
+            Dim grid = Dialogs.Find(Of DataGridView)(wizard, "DGC_Data")
+            Dialogs.SelectColumn(grid, "Amount")
+            Dialogs.Find(Of ComboBoxEdit)(wizard, "cmb_DataType").SelectedIndex = 0
+            Dialogs.Find(Of Button)(wizard, "btn_Finish").PerformClick()
+
+            Assert.Equal("", String.Join(" | ", dlg.Messages))
+            Assert.Equal({"apple|1.5", "pear|2", "rent|10", "tax|4"}, Rows(wizard.GeneratedTable))
+            Assert.Equal(GetType(Double), wizard.GeneratedTable.Columns("Amount").DataType)
+            Assert.NotEqual(Process.GetCurrentProcess().Id, wizard.ProgessID)
+            wizard.Ddetails.WriteXml(saved)
+        End Using
+
+        ClsConstant.AppMode = ClsConstant.eMODE.Execute
+        Using dlg As New Dialogs(), replay As New ER()
+            replay.EditMode(saved)
+            replay.NextBtnClick()
+            replay.FinishBtnClick()
+            Assert.Equal("", String.Join(" | ", dlg.Messages))
+            Assert.Equal({"apple|1.5", "pear|2", "rent|10", "tax|4"}, Rows(replay.Ddetails.Tables("Viewer")))
+            Assert.Equal(GetType(Double), replay.Ddetails.Tables("Viewer").Columns("Amount").DataType)
+        End Using
+        File.Delete(saved)
+    End Sub
+
+    <Fact>
+    Public Sub RangeOutsideTheSheetKeepsTheWizardOnItsFirstStep()
+        Using dlg As New Dialogs(book), wizard As New ER()
+            PickSheets(wizard, "A2:C9")
+            Assert.Equal("", String.Join(" | ", dlg.Messages))
+            Assert.True(Dialogs.Find(Of Control)(wizard, "pnlOne").Visible)
+            Assert.False(Dialogs.Find(Of Control)(wizard, "pnlTwo").Visible)
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ClsConstant.AppMode = ClsConstant.eMODE.AddNew
+        File.Delete(book)
+    End Sub
+End Class
