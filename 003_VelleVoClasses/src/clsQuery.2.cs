@@ -9,9 +9,8 @@ using VelleVo.ProxyExecutionService;
 
 namespace VelleVo.Classes
 {
-    public static class clsQuery
+    public static partial class clsQuery
     {
-        static DataSet ds = null;
         public static string strcomPara = "SELECT  PQM.QueryID,PM.ParaId,PM.ParaName,PM.ParaDisplay,PM.ParamModule,PM.ParaType,PM.ParaDimension,PQM.ParaOrder,PM.ParaBaseType FROM ParameterMaster PM INNER JOIN " +
                       "ParaQueryMaster PQM ON PM.ParaId = PQM.ParaID INNER JOIN " +
                       "QueryMaster QM ON QM.QueryID = PQM.QueryID ORDER BY PQM.QueryID,PQM.ParaOrder";

@@ -3,7 +3,7 @@
 using System;
 using System.Data;
 using System.Windows.Forms;
-using MyLibrary;
+using MyLibrary = VelleVo.Classes;
 
 #endregion
 

@@ -12,7 +12,7 @@ namespace DataServer.Forms
     public partial class FrmServerConnectivity : DevExpress.XtraEditors.XtraForm
     {
 
-        MSDASC.DataLinks dlink = (MSDASC.DataLinks)Activator.CreateInstance(Type.GetTypeFromCLSID(new Guid("2206CDB2-19C1-11D1-89E0-00C04FD7A829")));
+        MSDASC.DataLinks dlink = new MSDASC.DataLinks();
         public static string ServerConnStr = "";
         public static System.Data.DataSet ds;
         public static string RptId = "";

@@ -14,13 +14,9 @@ using System.Text.RegularExpressions;
 using DevExpress.XtraEditors;
 using DevExpress.XtraGrid.Views.Base;
 using DevExpress.XtraGrid.Columns;
-using DevExpress.Data;
 
-using VelleVo.Business;
-using VelleVo.DataEngine;
 using VelleVo.Classes;
 using DevExpress.XtraGrid;
-using VelleVo.AppCode;
 using System.Xml.XPath;
 
 namespace DataServer.Forms

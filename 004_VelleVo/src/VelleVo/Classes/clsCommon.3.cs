@@ -20,6 +20,7 @@ using DevExpress.XtraEditors;
 using DevExpress.XtraGrid;
 using DevExpress.XtraGrid.Views.Grid;
 using DevExpress.XtraGrid.Columns;
+using VelleVo.ProxyExecutionServiceRef;
 
 namespace VelleVo.Classes
 {

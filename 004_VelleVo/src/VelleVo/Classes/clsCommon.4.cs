@@ -12,18 +12,15 @@ using System.CodeDom.Compiler;
 using Microsoft.VisualBasic;
 using System.Net.Mail;
 using System.Web.Services.Protocols;
-using DevExpress.XtraPivotGrid.Data;
-using DevExpress.XtraPivotGrid.Localization;
-using VelleVo.QueryDesigner;
 using System.Linq;
 using DevExpress.XtraEditors.Repository;
 using DevExpress.XtraEditors;
 using System.Data.OracleClient;
 using MySql.Data.MySqlClient;
-using DevExpress.XtraEditors.Filtering;
 
 using DevExpress.Utils;
 using DevExpress.XtraSplashScreen;
+using VelleVo.ProxyExecutionServiceRef;
 
 namespace VelleVo.Classes
 {

@@ -9,6 +9,7 @@ using ADODB;
 using DevExpress.XtraEditors;
 using MSDASC;
 using System.Data.OracleClient;
+using VelleVo.ProxyExecutionServiceRef;
 
 namespace VelleVo.Classes
 {

@@ -14,7 +14,7 @@ using VelleVo.ProxyExecutionServiceRef;
 
 namespace VelleVo.Classes
 {
-    public static class clsQuery
+    public static partial class clsQuery
     {
         public static object FetchQueryData(DataSet ds, int QueryId, string ConStr,int TopRow,string UserId,bool UseWebSerivce,
             string SAPWSPath,string ProxyWSPath,int WSTO,string TableName,int paraBaseType,int selUserID)

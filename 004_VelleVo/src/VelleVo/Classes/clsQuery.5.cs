@@ -3,9 +3,7 @@ using System.Data;
 using System.Windows.Forms;
 using System.Web.Services;
 using System.Data.OleDb;
-using DRATANIX.Utilities;
 using System.Security.Cryptography;
-using DRATANIX.Security;
 
 
 namespace VelleVo.Classes

@@ -19,11 +19,7 @@ namespace VelleVo.Classes
         public static string strUserGroupSchema = "Select * From UserGroupMaster Where 1=2";
         private static string strParamQuery = "";
 
-        public static string strcomPara = "Select * From ParameterMaster";
-        public static string strcomParaSchema = "Select * From ParameterMaster Where 1=2";
-
         public static string strStaticQuery = "";
-        private static bool RetVal = false;
 
         #region "public static DataSet LoadXML(string conStr)"
         public static DataSet LoadXML(string conStr)

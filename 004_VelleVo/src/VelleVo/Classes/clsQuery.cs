@@ -906,11 +906,6 @@ namespace VelleVo.Classes
             return ds;
         }
 
-        private static string SqlText(string value)
-        {
-            return value == null ? null : value.Replace("'", "''");
-        }
-
         private static string SqlName(string name)
         {
             return "[" + name.Replace("]", "]]") + "]";
