@@ -90,12 +90,12 @@ Partial Public Class TextReader
                                     chk_Others.Checked = True
                                     txt_DelOthers.Text = ds_details.Tables("ColumnDefination").Rows(0).Item("Delimiters")
                                 End If
-                                ' "{None}" selects index 0 here. Any other stored qualifier
-                                ' selects index 1.
+                                ' "{None}" is the second item, index 1. Any other stored qualifier
+                                ' selects index 0, "Double Quote".
                                 If ds_details.Tables("ColumnDefination").Rows(0).Item("Textqualifier") = "{None}" Then
-                                    cmb_TextQualifier.SelectedIndex = 0
-                                Else
                                     cmb_TextQualifier.SelectedIndex = 1
+                                Else
+                                    cmb_TextQualifier.SelectedIndex = 0
                                 End If
                                 If ds_details.Tables("ColumnDefination").Rows(0).Item("Fixed") = "{-1}" Then
                                 End If
@@ -219,9 +219,9 @@ Partial Public Class TextReader
                                         txt_DelOthers.Text = ds_details.Tables("ColumnDefination").Rows(0).Item("Delimiters")
                                     End If
                                     If ds_details.Tables("ColumnDefination").Rows(0).Item("Textqualifier") = "{None}" Then
-                                        cmb_TextQualifier.SelectedIndex = 0
-                                    Else
                                         cmb_TextQualifier.SelectedIndex = 1
+                                    Else
+                                        cmb_TextQualifier.SelectedIndex = 0
                                     End If
                                     If ds_details.Tables("ColumnDefination").Rows(0).Item("Fixed") = "{-1}" Then
                                     End If

@@ -144,7 +144,8 @@ namespace DevExpress.XtraEditors.Repository
     public class RepositoryItem : Component, ISupportInitialize
     {
         void ISupportInitialize.BeginInit() { }
-        void ISupportInitialize.EndInit() { }
+        void ISupportInitialize.EndInit() { OnEndInit(); }
+        protected virtual void OnEndInit() { }
         protected internal Control OwnerEdit;
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public AppearanceObject AppearanceReadOnly { get; } = new AppearanceObject();
@@ -164,7 +165,18 @@ namespace DevExpress.XtraEditors.Repository
         public char PasswordChar { get { return (OwnerEdit as TextBox)?.PasswordChar ?? '\0'; } set { if (OwnerEdit is TextBox t) t.PasswordChar = value; } }
         public CharacterCasing CharacterCasing { get { return (OwnerEdit as TextBox)?.CharacterCasing ?? CharacterCasing.Normal; } set { if (OwnerEdit is TextBox t) t.CharacterCasing = value; } }
         public string NullText { get; set; } = "";
-        public TextEditStyles TextEditStyle { get; set; }
+        TextEditStyles textEditStyle;
+        /// <summary>Whether a person may type into the editor: a combo with no text editor is a fixed list.</summary>
+        public TextEditStyles TextEditStyle
+        {
+            get { return textEditStyle; }
+            set
+            {
+                textEditStyle = value;
+                if (OwnerEdit is ComboBox cb) cb.DropDownStyle = value == TextEditStyles.Standard ? ComboBoxStyle.DropDown : ComboBoxStyle.DropDownList;
+                else if (OwnerEdit is TextBox tb) tb.ReadOnly = value != TextEditStyles.Standard;
+            }
+        }
     }
 
     public class RepositoryItemButtonEdit : RepositoryItemTextEdit
@@ -177,6 +189,8 @@ namespace DevExpress.XtraEditors.Repository
         public ComboBox.ObjectCollection Items => ((ComboBox)OwnerEdit).Items;
         public bool Sorted { get { return ((ComboBox)OwnerEdit).Sorted; } set { ((ComboBox)OwnerEdit).Sorted = value; } }
         public int DropDownRows { get; set; } = 7;
+        /// <summary>A value given before the items were added is shown once they are there.</summary>
+        protected override void OnEndInit() { var edit = (ComboBoxEdit)OwnerEdit; if (edit.SelectedIndex < 0 && edit.PendingValue != null) edit.EditValue = edit.PendingValue; }
     }
 
     public class RepositoryItemSpinEdit : RepositoryItemButtonEdit
@@ -207,6 +221,9 @@ namespace DevExpress.XtraEditors
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
         public AppearanceObject Appearance { get; }
         public XtraForm() { Appearance = new AppearanceObject(this); }
+        /// <summary>Kept only: the forms are laid out in the pixels they were designed in, as the original
+        /// skinned form shows them, and not scaled by the wider font of this machine.</summary>
+        public new AutoScaleMode AutoScaleMode { get; set; }
     }
 
     public partial class PanelControl : Panel, ISupportInitialize
@@ -323,10 +340,12 @@ namespace DevExpress.XtraEditors
             {
                 int i = value == null ? -1 : Items.IndexOf(value);
                 if (i < 0 && value != null) for (int k = 0; k < Items.Count; k++) if (Equals(Items[k]?.ToString(), value.ToString())) i = k;
+                PendingValue = i < 0 ? value : null;
                 if (i >= 0) SelectedIndex = i; else { SelectedIndex = -1; Text = value == null ? "" : value.ToString(); }
                 EditValueChanged?.Invoke(this, EventArgs.Empty);
             }
         }
+        internal object PendingValue;
         public string ToolTip { get; set; }
         public event EventHandler EditValueChanged;
         protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); EditValueChanged?.Invoke(this, EventArgs.Empty); }
@@ -339,6 +358,12 @@ namespace DevExpress.XtraEditors
         public SpinEdit() { Properties = new RepositoryItemSpinEdit(); Properties.OwnerEdit = this; Maximum = decimal.MaxValue; Minimum = decimal.MinValue; }
         public RepositoryItemSpinEdit Properties { get; }
         public object EditValue { get { return Value; } set { Value = value == null || value is DBNull ? 0m : Convert.ToDecimal(value); } }
+        /// <summary>The number shown, typed text included.</summary>
+        public new decimal Value { get { CommitTyped(); return base.Value; } set { base.Value = value; } }
+        bool typed;
+        void CommitTyped() { if (typed) { typed = false; ValidateEditText(); } }
+        protected override void OnTextBoxTextChanged(object source, EventArgs e) { if (ContainsFocus) typed = true; base.OnTextBoxTextChanged(source, e); }
+        protected override void OnLeave(EventArgs e) { CommitTyped(); base.OnLeave(e); }
         public string ToolTip { get; set; }
         public event EventHandler EditValueChanged;
         protected override void OnValueChanged(EventArgs e) { base.OnValueChanged(e); EditValueChanged?.Invoke(this, EventArgs.Empty); }
