@@ -94,6 +94,30 @@ Public Class TextReaderTests
     End Sub
 
     <Fact>
+    Public Sub ReopenedFixedWidthDefinitionKeepsItsTextQualifier()
+        Dim f = WriteFile("fixed.txt", "AAAA12345", "BBBB67890")
+        Dim saved = Path.Combine(folder, "fixed.xml")
+        For Each mode In {ClsConstant.eMODE.AddNew, ClsConstant.eMODE.Modify}
+            ClsConstant.AppMode = mode
+            Using dlg As New Dialogs(saved), wizard As New TextReader()
+                wizard.Show()
+                Dialogs.Settle()
+                If mode = ClsConstant.eMODE.AddNew Then Dialogs.Find(Of ListBox)(wizard, "lst_Files").Items.Add(f)
+                Click(wizard, "btn_Next")
+                Dialogs.Find(Of RadioButton)(wizard, "rb_Fixed").Checked = True
+                Click(wizard, "btn_Next")
+                Dialogs.Find(Of TextBox)(wizard, "txt_SetWidth").Text = "4"
+                Click(wizard, "btn_btnPreviewFixedData")
+                Click(wizard, "btn_Next")
+                Click(wizard, "btn_Finish")
+                Assert.Equal("", String.Join(" | ", dlg.Messages))
+                Assert.Equal("{None}", wizard.Ddetails.Tables("ColumnDefination").Rows(0)("TextQualifier"))
+                wizard.Ddetails.WriteXml(saved)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SavedDefinitionIsReopenedWithItsFilesAndSettings()
         Dim a = WriteFile("a.txt", "Name;Qty", "nut;3", "bolt;5")
         Dim saved = Path.Combine(folder, "saved.xml")
