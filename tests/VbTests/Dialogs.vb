@@ -47,6 +47,15 @@ Public NotInheritable Class Dialogs
         Next
     End Sub
 
+    ''' <summary>Shows the wizard and presses the button of its file box, so that the next file of FilesToOpen is picked.</summary>
+    Public Shared Sub ShowAndBrowse(form As Form, fileBox As String)
+        form.Show()
+        Settle()
+        Dim box = Find(Of DevExpress.XtraEditors.ButtonEdit)(form, fileBox)
+        box.PerformClick(box.Properties.Buttons(0))
+        Settle()
+    End Sub
+
     ''' <summary>Selects one whole column, as a click on its header does.</summary>
     Public Shared Sub SelectColumn(grid As DataGridView, name As String)
         grid.ClearSelection()

@@ -30,11 +30,7 @@ Public Class ErTests
 
     ''' <summary>Picks the workbook and adds both sheets, the second one with the given range.</summary>
     Private Sub PickSheets(wizard As ER, costsRange As String)
-        wizard.Show()
-        Dialogs.Settle()
-        Dim browse = Dialogs.Find(Of ButtonEdit)(wizard, "bte_ExcelBrowse")
-        browse.PerformClick(browse.Properties.Buttons(0))
-        Dialogs.Settle()
+        Dialogs.ShowAndBrowse(wizard, "bte_ExcelBrowse")
         Dim available = Dialogs.Find(Of ListBoxControl)(wizard, "lst_AvailableSheets")
         Assert.Equal({"Sales[A1:B3]", "Costs[A1:B3]"}, available.Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray())
         For i = 0 To 1

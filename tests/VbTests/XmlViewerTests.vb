@@ -11,11 +11,7 @@ Public Class XmlViewerTests
         ClsConstant.AppMode = ClsConstant.eMODE.AddNew
         Try
             Using dlg As New Dialogs(file), wizard As New XMLViewer()
-                wizard.Show()
-                Dialogs.Settle()
-                Dim browse = Dialogs.Find(Of ButtonEdit)(wizard, "bte_ExcelBrowse")
-                browse.PerformClick(browse.Properties.Buttons(0))
-                Dialogs.Settle()
+                Dialogs.ShowAndBrowse(wizard, "bte_ExcelBrowse")
                 Dim available = Dialogs.Find(Of ListBoxControl)(wizard, "lst_AvailableSheets")
                 Assert.Equal({"Item", "Owner"}, available.Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray())
                 available.SelectedIndex = 0
