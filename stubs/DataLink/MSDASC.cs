@@ -52,7 +52,7 @@ namespace MSDASC
             FormBorderStyle = FormBorderStyle.FixedDialog;
             MaximizeBox = MinimizeBox = false;
             StartPosition = FormStartPosition.CenterScreen;
-            ClientSize = new Size(380, 300);
+            ClientSize = new Size(380, 260);
             cboProvider.Items.AddRange(new object[] { "SQLOLEDB.1", "MSOLEDBSQL", "Microsoft.ACE.OLEDB.12.0", "Microsoft.Jet.OLEDB.4.0", "OraOLEDB.Oracle.1", "MSDAORA.1", "MSDASQL.1" });
             int y = 12;
             AddRow("Provider:", cboProvider, ref y);
@@ -60,7 +60,7 @@ namespace MSDASC
             AddRow("Initial catalog:", txtCatalog, ref y);
             AddRow("User name:", txtUser, ref y);
             AddRow("Password:", txtPassword, ref y);
-            chkSavePassword.Location = new Point(120, y); Controls.Add(chkSavePassword); y += 30;
+            chkSavePassword.Location = new Point(135, y); Controls.Add(chkSavePassword); y += 30;
             AddRow("Extended properties:", txtExtended, ref y);
             btnOK.Location = new Point(200, y + 10); btnCancel.Location = new Point(290, y + 10);
             Controls.Add(btnOK); Controls.Add(btnCancel);
@@ -71,8 +71,8 @@ namespace MSDASC
         void AddRow(string caption, Control editor, ref int y)
         {
             Controls.Add(new Label { Text = caption, Location = new Point(12, y + 3), AutoSize = true });
-            editor.Location = new Point(120, y);
-            editor.Width = 245;
+            editor.Location = new Point(135, y);
+            editor.Width = 230;
             Controls.Add(editor);
             y += 30;
         }

@@ -72,7 +72,7 @@ namespace DevExpress.XtraEditors.Controls
         public void AddRange(LookUpColumnInfo[] columns) { foreach (var c in columns) List.Add(c); }
     }
 
-    public class ImageComboBoxItem
+    public partial class ImageComboBoxItem
     {
         public ImageComboBoxItem(string description, object value, int imageIndex) { Description = description; Value = value; ImageIndex = imageIndex; }
         public string Description { get; set; }
@@ -105,7 +105,7 @@ namespace DevExpress.XtraEditors.Repository
         public LookUpColumnInfoCollection Columns { get; } = new LookUpColumnInfoCollection();
     }
 
-    public class RepositoryItemImageComboBox : RepositoryItemButtonEdit
+    public partial class RepositoryItemImageComboBox : RepositoryItemButtonEdit
     {
         ImageComboBoxItemCollection items;
         public ImageComboBoxItemCollection Items => items ?? (items = new ImageComboBoxItemCollection((ComboBox)OwnerEdit));
@@ -204,7 +204,7 @@ namespace DevExpress.XtraEditors
     /// </summary>
     public partial class PopupContainerEdit : BaseEdit
     {
-        readonly Button dropButton = new Button { Text = "▼", Dock = DockStyle.Right, Width = 20, Cursor = Cursors.Default, TabStop = false };
+        readonly Button dropButton = new Button { Text = "v", Dock = DockStyle.Right, Width = 20, Cursor = Cursors.Default, TabStop = false };
         ToolStripDropDown dropDown;
 
         public PopupContainerEdit()

@@ -116,7 +116,7 @@ namespace DevExpress.XtraGrid
         public bool Contains(BaseView view) { return List.Contains(view); }
     }
 
-    public class RepositoryItemCollection : CollectionBase
+    public partial class RepositoryItemCollection : CollectionBase
     {
         public RepositoryItem this[int index] => (RepositoryItem)List[index];
         public int Add(RepositoryItem item) { return List.Add(item); }

@@ -16,7 +16,7 @@ using NPOI.XSSF.UserModel;
 namespace DevExpress.XtraPrinting
 {
     /// <summary>The columns and rows a control shows, as an export writes them.</summary>
-    internal class ShownTable
+    internal partial class ShownTable
     {
         public List<string> Captions { get; } = new List<string>();
         public List<object[]> Rows { get; } = new List<object[]>();

@@ -57,7 +57,7 @@ namespace DataServer.Forms
             // 
             // colArea
             // 
-            this.colArea.DataPropertyName = "PivotArea";
+            this.colArea.DataPropertyName = "Area";
             this.colArea.HeaderText = "Area";
             this.colArea.Name = "colArea";
             this.colArea.Width = 140;

@@ -24,21 +24,12 @@ namespace DataServer.Forms
         {
             try
             {
-                DataTable areas = new DataTable("Areas");
-                areas.Columns.Add("Code", typeof(int));
-                areas.Columns.Add("Name");
-                for (int i = 0; i < AreaNames.Length; i++)
-                {
-                    areas.Rows.Add(i, AreaNames[i]);
-                }
-                colArea.DataSource = areas;
-                colArea.ValueMember = "Code";
-                colArea.DisplayMember = "Name";
+                colArea.Items.AddRange(AreaNames);
 
                 dtSettings = new DataTable("CubeSettings");
                 dtSettings.Columns.Add("FieldName");
                 dtSettings.Columns.Add("ColCaption");
-                dtSettings.Columns.Add("PivotArea", typeof(int));
+                dtSettings.Columns.Add("Area");
                 if (FrmServerConnectivity.ds != null && FrmServerConnectivity.ds.Tables.Contains("RptColumn"))
                 {
                     foreach (DataRow row in FrmServerConnectivity.ds.Tables["RptColumn"].Rows)
@@ -49,7 +40,7 @@ namespace DataServer.Forms
                         }
                         int area;
                         int.TryParse(Convert.ToString(row["PivotArea"]), out area);
-                        dtSettings.Rows.Add(row["FieldName"], row["ColCaption"], area >= 0 && area < AreaNames.Length ? area : 0);
+                        dtSettings.Rows.Add(row["FieldName"], row["ColCaption"], AreaNames[area >= 0 && area < AreaNames.Length ? area : 0]);
                     }
                 }
                 grdSettings.DataSource = dtSettings;
@@ -67,10 +58,11 @@ namespace DataServer.Forms
                 grdSettings.EndEdit();
                 foreach (DataRow setting in dtSettings.Rows)
                 {
+                    int area = Math.Max(0, Array.IndexOf(AreaNames, Convert.ToString(setting["Area"])));
                     foreach (DataRow row in FrmServerConnectivity.ds.Tables["RptColumn"].Select("FieldName = '" + Convert.ToString(setting["FieldName"]).Replace("'", "''") + "'"))
                     {
-                        row["PivotArea"] = setting["PivotArea"];
-                        row["IsPivot"] = Convert.ToInt32(setting["PivotArea"]) != 0;
+                        row["PivotArea"] = area;
+                        row["IsPivot"] = area != 0;
                     }
                 }
                 this.DialogResult = DialogResult.OK;
