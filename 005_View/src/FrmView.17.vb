@@ -225,7 +225,7 @@ Partial Public Class FrmView
 #End Region
 #Region "Fit on Data Change"
             ' GridView sizes whole rows. Any other view type gets FieldAutoHeight instead.
-            Case "Row Height"
+            Case "Auto Height (Row/Field)"
                 If TypeOf Gridview Is DevExpress.XtraGrid.Views.Grid.GridView Then
                     CType(Gridview, Object).OptionsView.RowAutoHeight = value
                 Else

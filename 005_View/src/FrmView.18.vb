@@ -40,7 +40,7 @@ Partial Public Class FrmView
             ' MainView and the viewer table.
             If System.Convert.ToString(cln_Data.AppRptType) <> "" Then
                 Dim View As GridView = CType(MyGrid.MainView, GridView)
-                Dim frm As New Form1(View, txtbtnFormulas.Text, Trim(cboType.EditValue), dsRpt.Tables("viewer"), "")
+                Dim frm As New Form1(View, txtbtnFormula.Text, Trim(cboType.EditValue), dsRpt.Tables("viewer"), "")
                 Dim flagForm As String = frm.ShowDialog()
                 If frm.DialogResult = Windows.Forms.DialogResult.OK Then
                     txtbtnFormula.Text = frm.formulaString

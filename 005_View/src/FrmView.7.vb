@@ -95,9 +95,8 @@ Partial Public Class FrmView
                 exporter = New ExportTxtProvider(filepath)
                 exporter.Separator = separatorText
                 exporter.AlignColumnWidth = True
-                ' This writes whatever document the printing system last built, because this
-                ' handler never calls CreateDocument itself.
-                PrintableComponentLink1.PrintingSystem.ExportToCsv(filepath)
+                ' The grid's rows go through the comma-separated text provider set up above.
+                ExportTo(exporter, False)
 
                 Dim xfrm As New XtraForm2
                 xfrm.str_FileName = filepath.ToString
@@ -341,7 +340,7 @@ Partial Public Class FrmView
             exporter = New ExportTxtProvider(filepath)
             exporter.Separator = separatorText
             exporter.AlignColumnWidth = True
-            PrintableComponentLink1.PrintingSystem.ExportToCsv(filepath)
+            ExportTo(exporter, False)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "View", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -205,13 +205,13 @@ Public Class frmCubeOptions
                                 If Not IsDBNull(Trim(ds.Tables("Rptlevel").Rows(i)("ParentKeys"))) And Not IsDBNull(Trim(ds.Tables("Rptlevel").Rows(i)("ChildKeys"))) Then
                                     RelationNames(Rel - 1, 0) = Trim(ds.Tables("Rptlevel").Rows(i)("LevelHead"))
                                     Key = frmMain.KeyMaker(Trim(ds.Tables("Rptlevel").Rows(i)("ParentKeys")))
-                                    ReDim parkey(Keycnt - 1)
-                                    For k = 0 To Keycnt - 1
+                                    ReDim parkey(frmMain.Keycnt - 1)
+                                    For k = 0 To frmMain.Keycnt - 1
                                         parkey(k) = dsdata.Tables(strid(j)).Columns(Key(k))
                                     Next
                                     Key = frmMain.KeyMaker(Trim(ds.Tables("Rptlevel").Rows(i)("ChildKeys")))
-                                    ReDim chidkey(Keycnt - 1)
-                                    For k = 0 To Keycnt - 1
+                                    ReDim chidkey(frmMain.Keycnt - 1)
+                                    For k = 0 To frmMain.Keycnt - 1
                                         chidkey(k) = dsdata.Tables(strid(i)).Columns(Key(k))
                                     Next
                                     RelationNames(Rel - 1, 1) = strid(i)

@@ -12,7 +12,7 @@ Partial Public Class FrmView
     Public Shared dsRpt As New DataSet
     Public Shared ProgID As New Integer
     Private tboColCust As Boolean = False
-    Dim TmpCon As New OleDb.OleDbConnection
+    Dim TmpCon As OleDb.OleDbConnection
     Private str_FileNames As String = ""
     Private ds_data As New DataSet
     Public GridCnt As Int16 = 0

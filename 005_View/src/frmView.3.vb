@@ -143,7 +143,7 @@ Partial Public Class FrmView
                                 cboStringField.EditValue = col
                                 txtInterval.Text = strInterval.ToString()
                             ElseIf strIntervalgrouping.ToString.ToLower = "custom interval" Then
-                                cboGroupinterval.EditValue = "alphabetical"
+                                cboGroupinterval.EditValue = "custom interval"
                                 cboNumberField.EditValue = col
                                 txtInterval.Text = strInterval.ToString()
                             ElseIf strIntervalgrouping.ToString.ToLower = "default" Then
@@ -235,10 +235,10 @@ Partial Public Class FrmView
 
         Dim col As GridColumn
         Dim vw As Object
-        ' Excel reports rebuild conditions for the main view only, matching Col_Id to the column
-        ' position. Other reports go through every level view, matching levelid to the view name
-        ' and Col_Id to the column name.
-        If AppRptType = "Excel" Then
+        ' File reports (Excel, Text, XML: a report type is set) rebuild conditions for the main
+        ' view only, matching Col_Id to the column position. Database reports go through every
+        ' level view, matching levelid to the view name and Col_Id to the column name.
+        If Convert.ToString(AppRptType) <> "" Then
             vw = MyGrid.MainView
             ' Existing conditions are cleared first, so loading again does not stack duplicates.
             vw.FormatConditions.Clear()
@@ -246,9 +246,9 @@ Partial Public Class FrmView
                 col = CType(vw.columns(i), GridColumn)
                 If dsRpt.Tables.Contains("StyleConditions") Then
                     Try
-                        If AppRptType = "Excel" Then
+                        If Convert.ToString(AppRptType) <> "" Then
                             Dim colId As Integer = i
-                            ' Col_Id holds the column index for Excel reports.
+                            ' Col_Id holds the column index for file reports.
                             Dim dr() As DataRow = dsRpt.Tables("StyleConditions").Select("Col_Id = " & colId)
                             For rw As Integer = 0 To (dr.Length - 1)
                                 addStyleCondition(col, vw, dr(rw))

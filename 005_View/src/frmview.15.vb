@@ -28,7 +28,7 @@ Partial Public Class FrmView
                     Try
                         FileReader.ClsConstant.AppMode = cln_Data.Appmode
                         If frm.ShowDialog() = DialogResult.OK Then
-                            dsRpt = frm.Ddetails
+                            dsRpt = ClsConstant.InterValGrouping(frm.Ddetails)
                             str_FileNames = frm.SelectedFiles
                             Me.Text = "View - Text Data Analyser"
                         Else
@@ -165,7 +165,7 @@ Partial Public Class FrmView
                     Try
                         FileReader.ClsConstant.AppMode = cln_Data.Appmode
                         If xmlviewer.ShowDialog() = DialogResult.OK Then
-                            dsRpt = xmlviewer.Ddetails
+                            dsRpt = ClsConstant.InterValGrouping(xmlviewer.Ddetails)
                             str_FileNames = xmlviewer.SelectedFiles
                             Me.Text = "View - XML Data Analyser"
                         Else

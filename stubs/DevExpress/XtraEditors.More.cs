@@ -312,12 +312,15 @@ namespace DevExpress.XtraEditors
         public RepositoryItemImageComboBox Properties { get; }
         public object MenuManager { get; set; }
         public event EventHandler EditValueChanged;
+        /// <summary>A value that no item holds is kept as it is, as the editor keeps it.</summary>
+        object otherValue;
         public object EditValue
         {
-            get { return (SelectedItem as ImageComboBoxItem)?.Value; }
+            get { return SelectedItem is ImageComboBoxItem item ? item.Value : otherValue; }
             set
             {
-                for (int i = 0; i < Items.Count; i++) if (Equals(((ImageComboBoxItem)Items[i]).Value, value)) { SelectedIndex = i; return; }
+                for (int i = 0; i < Items.Count; i++) if (Equals(((ImageComboBoxItem)Items[i]).Value, value)) { otherValue = null; SelectedIndex = i; return; }
+                otherValue = value;
                 SelectedIndex = -1;
             }
         }

@@ -202,7 +202,7 @@ namespace DevExpress.XtraEditors.Repository
         public decimal Increment { get { return Spin.Increment; } set { Spin.Increment = value; } }
     }
 
-    public class RepositoryItemCheckEdit : RepositoryItem
+    public partial class RepositoryItemCheckEdit : RepositoryItem
     {
         public string Caption { get { return OwnerEdit.Text; } set { OwnerEdit.Text = value; } }
     }

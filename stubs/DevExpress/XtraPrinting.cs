@@ -202,7 +202,7 @@ namespace DevExpress.XtraPrinting
         public void ExportToMht(string filePath) { ExportWriter.Write(Document, filePath, ExportFormat.Mht); }
         public void ExportToPdf(string filePath) { ExportWriter.Write(Document, filePath, ExportFormat.Pdf); }
         public void ExportToRtf(string filePath) { ExportWriter.Write(Document, filePath, ExportFormat.Rtf); }
-        public void ExportToText(string filePath) { ExportWriter.Write(Document, filePath, ExportFormat.Text); }
+        public void ExportToText(string filePath) { ExportWriter.Write(Document, filePath, ExportFormat.Text, ExportOptions.Text.Separator); }
         public void ExportToXls(string filePath) { ExportWriter.Write(Document, filePath, ExportFormat.Xls); }
         public void ExportToXlsx(string filePath) { ExportWriter.Write(Document, filePath, ExportFormat.Xlsx); }
     }
