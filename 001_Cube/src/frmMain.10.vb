@@ -138,7 +138,7 @@ Partial Public Class frmMain
             For Each pgRowField1 In cboAvailableFields.Properties.Items
                 ' Both captions are trimmed here, so names that differ only by surrounding spaces
                 ' count as the same.
-                If (DirectCast(pgRowField1, PivotGridField).Caption.Trim = txtName.Text.Trim) Then
+                If (DirectCast(pgRowField1.Value, PivotGridField).Caption.Trim = txtName.Text.Trim) Then
                     DevExpress.XtraEditors.XtraMessageBox.Show("Column Of this Name already exist(Present in Add To Cube). Enter different name", "Cube", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If

@@ -97,14 +97,14 @@ Partial Public Class frmMain
             cboAvailableFields.EditValue = Imgitem
             If fld_temp Is Nothing Then Exit Sub
             ' The picker's area is kept only when PivotArea is not 1 to 4. Those codes map to
-            ' column, row, filter and data.
+            ' row, column, filter and data.
             fld_temp.Area = cboArea.EditValue
             PivotCubeArea = dr_dt_RptColumn_temp("PivotArea")
 
             If PivotCubeArea = 1 Then
-                fld_temp.Area = PivotArea.ColumnArea
-            ElseIf PivotCubeArea = 2 Then
                 fld_temp.Area = PivotArea.RowArea
+            ElseIf PivotCubeArea = 2 Then
+                fld_temp.Area = PivotArea.ColumnArea
             ElseIf PivotCubeArea = 3 Then
                 fld_temp.Area = PivotArea.FilterArea
             ElseIf PivotCubeArea = 4 Then
@@ -145,7 +145,7 @@ Partial Public Class frmMain
                     If pos < 0 Then
                         str_colcaption = (fld_temp.Caption)
                     Else
-                        str_colcaption = Left(fld_temp.Caption, pos)
+                        str_colcaption = Strings.Left(fld_temp.Caption, pos)
                     End If
 
                     Fld_Per.Caption = str_colcaption + "(%)"
@@ -230,14 +230,14 @@ Partial Public Class frmMain
                     cboBasedOn.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))
                     cboFieldForSummaryVariation.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))
                     cboBasedOn.SelectedIndex = 0
-                ElseIf fld_temp.Area = PivotArea.ColumnArea Then
+                ElseIf fld_temp.Area = PivotArea.RowArea Then
                     cboFieldSortFor.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))
                     cboFieldSortFor.SelectedIndex = 0
                     cboFieldMultipalTotal.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))
                     cboFieldMultipalTotal.SelectedIndex = 0
                     cboValueforthefield.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))
                     cboValueforthefield.SelectedIndex = 0
-                ElseIf fld_temp.Area = PivotArea.RowArea Then
+                ElseIf fld_temp.Area = PivotArea.ColumnArea Then
                     cboFieldMultipalTotal.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))
                     cboFieldMultipalTotal.SelectedIndex = 0
                     cboValueforthefield.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))

@@ -220,7 +220,7 @@ Partial Public Class frmMain
             Next
 
             ' Column-area date fields with stored interval grouping are replayed; stored names
-            ' must match exactly, including "DateQuater".
+            ' must match exactly.
             For j = 0 To dsRpt.Tables("RptColumn").Select("PivotArea = 2 and IntervalGrouping <> '0' ").Length - 1
                 For cboitem = 0 To cboDateField.Properties.Items.Count - 1
                     If cboDateField.Properties.Items(cboitem).ToString = dsRpt.Tables("RptColumn").Select("PivotArea = 2 and IntervalGrouping <> '0' ")(j).Item("Colcaption").ToString Then
@@ -238,9 +238,9 @@ Partial Public Class frmMain
                             cboGroupinterval.SelectedIndex = 5
                         ElseIf dsRpt.Tables("RptColumn").Select("PivotArea = 2 and IntervalGrouping <> '0' ")(j).Item("IntervalGrouping").ToString = "DateMonth" Then
                             cboGroupinterval.SelectedIndex = 6
-                        ElseIf dsRpt.Tables("RptColumn").Select("PivotArea = 2 and IntervalGrouping <> '0' ")(j).Item("IntervalGrouping").ToString = "DateQuater" Then
+                        ElseIf dsRpt.Tables("RptColumn").Select("PivotArea = 2 and IntervalGrouping <> '0' ")(j).Item("IntervalGrouping").ToString = "DateQuarter" Then
                             cboGroupinterval.SelectedIndex = 7
-                        ElseIf dsRpt.Tables("RptColumn").Select("PivotArea = 2 and IntervalGrouping <> '0' ")(j).Item("IntervalGrouping").ToString = "Year" Then
+                        ElseIf dsRpt.Tables("RptColumn").Select("PivotArea = 2 and IntervalGrouping <> '0' ")(j).Item("IntervalGrouping").ToString = "DateYear" Then
                             cboGroupinterval.SelectedIndex = 8
                         End If
                         ' There is no Exit For, so every item whose caption matches fires the

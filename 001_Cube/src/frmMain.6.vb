@@ -273,7 +273,7 @@ Partial Public Class frmMain
             ' The base caption is the text before the first "(". A percentage field is one with
             ' the same FieldName whose caption is that base plus "(%)". For example, "Sales(%)"
             ' gives base "Sales" and matches, while "Sales (Net)(%)" gives "Sales " and does not.
-            For Each f As PivotGridField In cboPercetage.Properties.Items
+            For Each f As PivotGridField In cboPercetage.Properties.Items.Cast(Of ImageComboBoxItem).Select(Function(c) c.Value)
 
                 indx = f.Caption.IndexOf("(")
                 If indx < 0 Then

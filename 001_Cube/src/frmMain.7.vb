@@ -87,7 +87,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            For Each pvtItems In cboPercetage.Properties.Items
+            For Each pvtItems In cboPercetage.Properties.Items.Cast(Of ImageComboBoxItem).Select(Function(c) c.Value)
                 ' A percentage column is recognised by the same FieldName and a Caption equal to
                 ' this field's caption followed by "(%)". Finding one means the column already
                 ' exists, so only removal is offered.
@@ -251,7 +251,7 @@ Partial Public Class frmMain
             If pvtField Is Nothing Then Exit Sub
 
             Dim pvtfieldper As PivotGridField
-            For Each pvtfieldper In Me.cboPercetage.Properties.Items
+            For Each pvtfieldper In Me.cboPercetage.Properties.Items.Cast(Of ImageComboBoxItem).Select(Function(c) c.Value)
 
                 ' Cut at the first "(" as when the column was added, so the "(%)" caption built
                 ' here matches the one created then.

@@ -61,7 +61,7 @@ Partial Public Class frmMain
             ' Var is refused.
             If _PivotSummaryType = PivotSummaryType.StdDevp Or _PivotSummaryType = PivotSummaryType.Var Then
 
-                For Each f As PivotGridField In cboField.Properties.Items
+                For Each f As PivotGridField In cboField.Properties.Items.Cast(Of ImageComboBoxItem).Select(Function(c) c.Value)
 
                     If f.Area = field.Area Then
 
@@ -203,7 +203,7 @@ Partial Public Class frmMain
 
             ' Uses the same grouping test as btnSubmit: the field must have at least one field
             ' nested after it in its area.
-            For Each f As PivotGridField In cboFieldMultipalTotal.Properties.Items
+            For Each f As PivotGridField In cboFieldMultipalTotal.Properties.Items.Cast(Of ImageComboBoxItem).Select(Function(c) c.Value)
                 If f.Area = fld.Area Then
                     If f.AreaIndex > fld.AreaIndex Then
                         nCounter += 1
@@ -306,7 +306,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Enables the button only while the combo has items.
     ''' </summary>
-    Private Sub cboFieldMultipalTotal_SystemColorsChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboFieldMultipalTotal.SystemColorsChanged
+    Private Sub cboFieldMultipalTotal_SystemColorsChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboFieldMultipalTotal.SelectedIndexChanged
         Try
             If cboFieldMultipalTotal.Properties.Items.Count = 0 Then
                 btnMultipalTotal.Enabled = False

@@ -55,12 +55,6 @@ Partial Public Class frmMain
     Dim dlg As DevExpress.Utils.WaitDialogForm
 
 
-    ''' <summary>
-    ''' Const members are implicitly Shared and cannot be assigned, so any "i = ..." or "For i =
-    ''' ..." in this class fails to compile unless that method declares its own local i. Such a
-    ''' local then hides this constant.
-    ''' </summary>
-    Public Const i As Integer = 0
     Private id As Integer
     ''' <summary>
     ''' PivotArea is an enum, so this field can never be Nothing. Before its first assignment it

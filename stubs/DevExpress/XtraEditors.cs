@@ -130,6 +130,29 @@ namespace DevExpress.XtraEditors.Controls
         protected override void OnClearComplete() { Changed?.Invoke(this, EventArgs.Empty); }
     }
 
+    /// <summary>The items of a combo editor: a Nothing item is found nowhere, as the original list answers.</summary>
+    public class ComboBoxItemCollection : IList
+    {
+        readonly ComboBox.ObjectCollection list;
+        internal ComboBoxItemCollection(ComboBox.ObjectCollection list) { this.list = list; }
+        public object this[int index] { get { return list[index]; } set { list[index] = value; } }
+        public int Count => list.Count;
+        public int Add(object item) { return list.Add(item); }
+        public void AddRange(object[] items) { list.AddRange(items); }
+        public void Clear() { list.Clear(); }
+        public bool Contains(object item) { return item != null && list.Contains(item); }
+        public int IndexOf(object item) { return item == null ? -1 : list.IndexOf(item); }
+        public void Insert(int index, object item) { list.Insert(index, item); }
+        public void Remove(object item) { if (item != null) list.Remove(item); }
+        public void RemoveAt(int index) { list.RemoveAt(index); }
+        public IEnumerator GetEnumerator() { return list.GetEnumerator(); }
+        bool IList.IsReadOnly => false;
+        bool IList.IsFixedSize => false;
+        object ICollection.SyncRoot => this;
+        bool ICollection.IsSynchronized => false;
+        void ICollection.CopyTo(Array array, int index) { ((ICollection)list).CopyTo(array, index); }
+    }
+
     public class ButtonPressedEventArgs : EventArgs
     {
         public ButtonPressedEventArgs(EditorButton button) { Button = button; }
@@ -186,7 +209,8 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemComboBox : RepositoryItemButtonEdit
     {
-        public ComboBox.ObjectCollection Items => ((ComboBox)OwnerEdit).Items;
+        ComboBoxItemCollection items;
+        public ComboBoxItemCollection Items => items ?? (items = new ComboBoxItemCollection(((ComboBox)OwnerEdit).Items));
         public bool Sorted { get { return ((ComboBox)OwnerEdit).Sorted; } set { ((ComboBox)OwnerEdit).Sorted = value; } }
         public int DropDownRows { get; set; } = 7;
         /// <summary>A value given before the items were added is shown once they are there.</summary>

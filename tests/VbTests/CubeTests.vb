@@ -1,0 +1,253 @@
+Imports DevExpress.XtraBars
+Imports DevExpress.XtraEditors
+Imports Cube
+
+''' <summary>Cube's jobs through frmMain's own code, as a person does them.</summary>
+Public Class CubeTests
+    Private ReadOnly book As String = CubePerson.Workbook()
+
+    ''' <summary>New report from a workbook (C2): the wizard, then the pivot of the workbook's data, exported to text.</summary>
+    <Fact>
+    Public Sub NewReportFromAWorkbookShowsItsDataSummarised()
+        Dim export = Path.ChangeExtension(book, ".txt")
+        Using person As New CubePerson("btn_New", book, export), main As New frmMain()
+            main.Show()
+            Dialogs.Settle()
+            CubePerson.AddToCube(main, "Region", "RowArea")
+            CubePerson.AddToCube(main, "Product", "ColumnArea")
+            CubePerson.AddToCube(main, "Amount", "DataArea")
+            CubePerson.Part(Of BarItem)(main, "ExpText").PerformClick()
+            Dialogs.Settle()
+
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+            Dim lines = File.ReadAllLines(export)
+            Assert.Equal("Region,Apple,Pear,Plum,Grand Total", lines(0))
+            Assert.Equal("East,38,12,,50", lines(1))
+            Assert.Equal("Grand Total,55.5,21,20,96.5", lines(4))
+        End Using
+        File.Delete(export)
+    End Sub
+
+    ''' <summary>Save with data (C5), then Open (C4): the fields, their areas and the summary type come back.</summary>
+    <Fact>
+    Public Sub ASavedReportReopensAsSaved()
+        Dim saved = Path.ChangeExtension(book, ".xml")
+        Dim first, second As String
+        Using person As New CubePerson("btn_New", book, saved), main As New frmMain()
+            person.Answers.Enqueue("Yes")
+            main.Show()
+            Dialogs.Settle()
+            CubePerson.AddToCube(main, "Region", "RowArea")
+            CubePerson.AddToCube(main, "Product", "ColumnArea")
+            CubePerson.AddToCube(main, "Amount", "DataArea")
+            CubePerson.Expand(main, "SingleTotal")
+            CubePerson.Pick(main, "cboField", "Amount")
+            CubePerson.Pick(main, "cboSummaryType", "Max")
+            Dialogs.Find(Of SimpleButton)(main, "btnSubmit").PerformClick()
+            first = Shown(main)
+            CubePerson.Part(Of BarItem)(main, "BarBtnItmSave").PerformClick()
+            Dialogs.Settle()
+            Assert.Equal("Do you want to save xml with data? | Report Saved Successfully.", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+        Using person As New CubePerson("btn_Open", saved), main As New frmMain()
+            main.Show()
+            Dialogs.Settle()
+            second = Shown(main)
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+        Assert.Contains("East|25.5|12||25.5", first)
+        Assert.Contains("Grand Total|25.5|12|20|25.5", first)
+        Assert.Equal(first, second)
+        File.Delete(saved)
+    End Sub
+
+    ''' <summary>The pivot's shown cells, a line per row.</summary>
+    Private Shared Function Shown(main As Control) As String
+        Dim grid = Dialogs.Find(Of DevExpress.XtraPivotGrid.PivotGridControl)(main, "PivotGridControl1").Controls.OfType(Of DataGridView)().Single()
+        Dialogs.Settle()
+        Dim lines As New List(Of String) From {String.Join("|", grid.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))}
+        lines.AddRange(grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+        Return String.Join(Environment.NewLine, lines)
+    End Function
+
+    ''' <summary>Starts a new report over the workbook with Region down, Product across and Amount summed.</summary>
+    Private Shared Sub Arrange(main As frmMain)
+        main.Show()
+        Dialogs.Settle()
+        CubePerson.AddToCube(main, "Region", "RowArea")
+        CubePerson.AddToCube(main, "Product", "ColumnArea")
+        CubePerson.AddToCube(main, "Amount", "DataArea")
+    End Sub
+
+    ''' <summary>Style conditions (C9): the dialog's condition colours the cells, is listed, and is kept in the report.</summary>
+    <Fact>
+    Public Sub AStyleConditionIsListedAndKeptInTheReport()
+        Using person As New CubePerson("btn_New", book), main As New frmMain()
+            Arrange(main)
+            CubePerson.Expand(main, "StyleCondition")
+            CubePerson.Pick(main, "cboStyleCondition", "Amount")
+            Dialogs.Find(Of SimpleButton)(main, "btnStyleConditions").PerformClick()
+            Dialogs.Settle()
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+            Assert.Equal("Filter For Amount  Greater 20", Dialogs.Find(Of ListView)(main, "lstfilterinfo").Items(0).Text)
+            Dim kept = frmMain.dsRpt.Tables("StyleConditions").Rows(0)
+            Assert.Equal({"Amount", "6", "20"}, {kept("ColumnName"), kept("Condition"), kept("Value1")}.Select(Function(v) CStr(v)).ToArray())
+        End Using
+    End Sub
+
+    ''' <summary>Exports (C11): HTML, PDF and Excel files hold the pivot's cells.</summary>
+    <Fact>
+    Public Sub ExportsHoldThePivotsCells()
+        Dim files = {".html", ".pdf", ".xls"}.Select(Function(x) Path.ChangeExtension(book, x)).ToArray()
+        Using person As New CubePerson("btn_New", {book}.Concat(files).ToArray()), main As New frmMain()
+            Arrange(main)
+            For Each item In {"ExpHtml", "ExpPDF", "ExpExcel"}
+                CubePerson.Part(Of BarItem)(main, item).PerformClick()
+                Dialogs.Settle()
+            Next
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+        Assert.Contains("<td>96.5</td>", File.ReadAllText(files(0)))
+        Assert.Contains("(Grand Total  55.5", File.ReadAllText(files(1)))
+        Using fs = File.OpenRead(files(2))
+            Dim sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(fs).GetSheetAt(0)
+            Assert.Equal("East", sheet.GetRow(1).GetCell(0).StringCellValue)
+            Assert.Equal("96.5", sheet.GetRow(4).GetCell(4).ToString())
+        End Using
+        For Each f In files
+            File.Delete(f)
+        Next
+    End Sub
+
+    ''' <summary>View toggles (C14): row grand totals off and on; expand all becomes collapse all and back.</summary>
+    <Fact>
+    Public Sub ViewTogglesChangeThePivot()
+        Using person As New CubePerson("btn_New", book), main As New frmMain()
+            Arrange(main)
+            Dim grand = CubePerson.Part(Of BarCheckItem)(main, "iShowRowGrandTotal")
+            grand.PerformClick()
+            Assert.DoesNotContain("Grand Total|", Shown(main))
+            grand.PerformClick()
+            Assert.Contains("Grand Total|55.5|21|20|96.5", Shown(main))
+            Dim expand = CubePerson.Part(Of BarItem)(main, "iExpandAll")
+            expand.PerformClick()
+            Assert.Equal({"Collapse All", "Collapse All Rows"}, {expand.Caption, CubePerson.Part(Of BarItem)(main, "iExpandAllRows").Caption})
+            expand.PerformClick()
+            Assert.Equal("Expand All", expand.Caption)
+        End Using
+    End Sub
+
+    ''' <summary>Interval grouping (C7) is saved under the interval's own name and replayed when the report is opened.</summary>
+    <Fact>
+    Public Sub AQuarterGroupingComesBackWithTheReport()
+        Dim saved = Path.ChangeExtension(book, ".xml")
+        Using person As New CubePerson("btn_New", book, saved), main As New frmMain()
+            person.Answers.Enqueue("Yes")
+            main.Show()
+            Dialogs.Settle()
+            CubePerson.AddToCube(main, "Region", "RowArea")
+            CubePerson.AddToCube(main, "Date", "ColumnArea")
+            CubePerson.AddToCube(main, "Amount", "DataArea")
+            CubePerson.Expand(main, "IntervalGrouping")
+            CubePerson.Pick(main, "cboGroupinterval", "DateQuarter")
+            Dialogs.Find(Of SimpleButton)(main, "btnIntervalGrouping").PerformClick()
+            Assert.StartsWith("Region|1|2|Grand Total", Shown(main))
+            CubePerson.Part(Of BarItem)(main, "BarBtnItmSave").PerformClick()
+            Dialogs.Settle()
+        End Using
+        Using person As New CubePerson("btn_Open", saved), main As New frmMain()
+            main.Show()
+            Dialogs.Settle()
+            Assert.StartsWith("Region|1|2|Grand Total", Shown(main))
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+        File.Delete(saved)
+    End Sub
+
+    ''' <summary>Chart (C10): shown, then exported from its menu as a picture and as HTML with its points.</summary>
+    <Fact>
+    Public Sub TheChartIsExportedAsItIsDrawn()
+        Dim png = Path.ChangeExtension(book, ".png"), html = Path.ChangeExtension(book, ".htm")
+        Using person As New CubePerson("btn_New", book, png, html), main As New frmMain()
+            Arrange(main)
+            CubePerson.Part(Of BarItem)(main, "btnShowChart").PerformClick()
+            Dim menu = CubePerson.Part(Of Control)(main, "ChartControl1").ContextMenu
+            menu.MenuItems(4).MenuItems(3).PerformClick()
+            menu.MenuItems(0).PerformClick()
+            Dialogs.Settle()
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+        Assert.Equal({137, 80, 78, 71}, File.ReadAllBytes(png).Take(4).Select(Function(b) CInt(b)).ToArray())
+        Assert.Contains("<td>Apple</td><td>East</td><td>38</td>", File.ReadAllText(html))
+        File.Delete(png)
+        File.Delete(html)
+    End Sub
+
+    ''' <summary>Percentage and formula columns (C8): each adds its cells to the pivot.</summary>
+    <Fact>
+    Public Sub PercentageAndFormulaColumnsAddTheirCells()
+        Using person As New CubePerson("btn_New", book), main As New frmMain()
+            Arrange(main)
+            CubePerson.Expand(main, "StyleCondition")
+            CubePerson.Pick(main, "cboStyleCondition", "Amount")
+            Dialogs.Find(Of SimpleButton)(main, "btnPercentageColumn").PerformClick()
+            Assert.Contains("East|38|76.00%|12|24.00%", Shown(main).Replace(" ", ""))
+            Dialogs.Find(Of SimpleButton)(main, "btnRemovePercentage").PerformClick()
+            Assert.Contains("East|38|12||50", Shown(main))
+            CubePerson.Expand(main, "NavBarGroup2")
+            Dialogs.Find(Of TextEdit)(main, "txtName").Text = "Twice"
+            Dialogs.Find(Of ButtonEdit)(main, "txtbtnFormula").Text = "[Amount] * 2"
+            Dialogs.Find(Of SimpleButton)(main, "btnFormula").PerformClick()
+            Assert.Contains("East|38|76.00|12|24.00", Shown(main))
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+    End Sub
+
+    ''' <summary>E-mail (C12): the Excel export goes through the mail dialog into the outbox as an attachment.</summary>
+    <Fact>
+    Public Sub AnExportIsMailedWithItsAttachment()
+        Dim outbox = Path.Combine(Path.GetTempPath(), "outbox-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("VELLEVO_OUTBOX", outbox)
+        Using person As New CubePerson("btn_New", book, Path.ChangeExtension(book, ".xls")), main As New frmMain()
+            Arrange(main)
+            CubePerson.Part(Of BarItem)(main, "btnEmailExcel").PerformClick()
+            Dialogs.Settle()
+            Assert.Equal("Message Send successfully", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+        Environment.SetEnvironmentVariable("VELLEVO_OUTBOX", Nothing)
+        Dim mail = File.ReadAllText(Directory.GetFiles(outbox, "*.eml").Single())
+        Assert.Contains("boss@example.com", mail)
+        Assert.Contains(Path.GetFileName(Path.ChangeExtension(book, ".xls")), mail)
+        Directory.Delete(outbox, True)
+    End Sub
+
+    ''' <summary>Remove from cube (C6): the field leaves the pivot and returns to the fields that can be added.</summary>
+    <Fact>
+    Public Sub ARemovedFieldLeavesThePivot()
+        Using person As New CubePerson("btn_New", book), main As New frmMain()
+            Arrange(main)
+            CubePerson.Expand(main, "RemoveCube")
+            CubePerson.Pick(main, "cboAvailableFields1", "Product")
+            Dialogs.Find(Of SimpleButton)(main, "btnRemovefromCube").PerformClick()
+            Assert.StartsWith("Region|Amount", Shown(main))
+            Assert.Contains("Product", Dialogs.Find(Of ComboBoxEdit)(main, "cboAvailableFields").Properties.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+    End Sub
+
+    ''' <summary>Panels (C15): runtime customization hides and shows its panel; the source files are named.</summary>
+    <Fact>
+    Public Sub PanelsToggleAndSourceFilesAreNamed()
+        Using person As New CubePerson("btn_New", book), main As New frmMain()
+            Arrange(main)
+            Dim panel = CubePerson.Part(Of Control)(main, "DockPanel6")
+            CubePerson.Part(Of BarItem)(main, "btnRuntimeCustomization").PerformClick()
+            Assert.False(panel.Visible)
+            CubePerson.Part(Of BarItem)(main, "btnRuntimeCustomization").PerformClick()
+            Assert.True(panel.Visible)
+            CubePerson.Part(Of BarItem)(main, "btnShowParameters").PerformClick()
+            Dialogs.Settle()
+            Assert.Contains("Selected Files : " & book, person.Messages)
+        End Using
+    End Sub
+End Class
