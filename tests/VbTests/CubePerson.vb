@@ -1,6 +1,5 @@
 Imports System.Reflection
 Imports DevExpress.XtraEditors
-Imports NPOI.SS.UserModel
 Imports NPOI.XSSF.UserModel
 
 ''' <summary>
@@ -32,17 +31,10 @@ Public NotInheritable Class CubePerson
     Public Shared Function Workbook() As String
         Dim book = Path.Combine(Path.GetTempPath(), "cube-" & Guid.NewGuid().ToString("N") & ".xlsx")
         Dim wb As New XSSFWorkbook()
-        Dim sheet = wb.CreateSheet("Sales")
-        Dim rows = {New Object() {"Region", "Product", "Date", "Quantity", "Amount"},
-                    New Object() {"East", "Apple", "2024-01-15", 10, 25.5}, New Object() {"East", "Pear", "2024-02-10", 4, 12},
-                    New Object() {"West", "Apple", "2024-01-20", 7, 17.5}, New Object() {"West", "Pear", "2024-04-05", 3, 9},
-                    New Object() {"East", "Apple", "2024-05-01", 5, 12.5}, New Object() {"North", "Plum", "2024-06-30", 8, 20}}
-        For r = 0 To rows.Length - 1
-            Dim row = sheet.CreateRow(r)
-            For c = 0 To rows(r).Length - 1
-                If TypeOf rows(r)(c) Is String Then row.CreateCell(c).SetCellValue(CStr(rows(r)(c))) Else row.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
-            Next
-        Next
+        Dialogs.AddSheet(wb, "Sales", New Object() {"Region", "Product", "Date", "Quantity", "Amount"},
+                         New Object() {"East", "Apple", "2024-01-15", 10, 25.5}, New Object() {"East", "Pear", "2024-02-10", 4, 12},
+                         New Object() {"West", "Apple", "2024-01-20", 7, 17.5}, New Object() {"West", "Pear", "2024-04-05", 3, 9},
+                         New Object() {"East", "Apple", "2024-05-01", 5, 12.5}, New Object() {"North", "Plum", "2024-06-30", 8, 20})
         Using fs As New FileStream(book, FileMode.Create)
             wb.Write(fs)
         End Using
@@ -70,15 +62,9 @@ Public NotInheritable Class CubePerson
                     Dialogs.Find(Of TextBox)(f, "txtSeperator").Text = ","
                     Dialogs.Find(Of Button)(f, "OK_Button").PerformClick()
                 Case "DialogForm"
-                    Dim buttons = f.Controls.OfType(Of Button)()
-                    If Files.Count = 0 Then
-                        buttons.First(Function(b) b.Text = "Cancel").PerformClick()
-                    Else
-                        f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Files.Dequeue()
-                        buttons.First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
-                    End If
+                    Dialogs.FileDialogAnswer(f, Files).PerformClick()
                 Case "MessageBoxForm"
-                    Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                    Messages.Add(Dialogs.MessageOf(f))
                     Dim button = If(Answers.Count = 0, Nothing, f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answers.Peek()))
                     If button Is Nothing Then f.Close() Else Answers.Dequeue() : button.PerformClick()
             End Select
@@ -86,9 +72,7 @@ Public NotInheritable Class CubePerson
     End Sub
 
     Private Shared Sub Wizard(wizard As Form)
-        Dim box = Dialogs.Find(Of ButtonEdit)(wizard, "bte_ExcelBrowse")
-        box.PerformClick(box.Properties.Buttons(0))
-        Dialogs.Settle()
+        Dialogs.Browse(wizard, "bte_ExcelBrowse")
         Dialogs.Find(Of ListBoxControl)(wizard, "lst_AvailableSheets").SelectedIndex = 0
         Dialogs.Find(Of Button)(wizard, "btn_Add").PerformClick()
         Dialogs.Find(Of Button)(wizard, "btn_Next").PerformClick()
@@ -109,11 +93,6 @@ Public NotInheritable Class CubePerson
         Dialogs.Find(Of SimpleButton)(dialog, "btnClose").PerformClick()
     End Sub
 
-    ''' <summary>A field of the form that is not a control (a bar item, a link).</summary>
-    Public Shared Function Part(Of T)(form As Object, name As String) As T
-        Return DirectCast(form.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(form), T)
-    End Function
-
     ''' <summary>Chooses the item whose text is given, as a person picks it from the list.</summary>
     Public Shared Sub Pick(form As Control, combo As String, text As String)
         Dim box = Dialogs.Find(Of ComboBoxEdit)(form, combo)
@@ -121,15 +100,9 @@ Public NotInheritable Class CubePerson
         Dialogs.Settle()
     End Sub
 
-    ''' <summary>Opens a group of the tool panel, as a click on its header does.</summary>
-    Public Shared Sub Expand(form As Object, group As String)
-        Part(Of DevExpress.XtraNavBar.NavBarGroup)(form, group).Expanded = True
-        Dialogs.Settle()
-    End Sub
-
     ''' <summary>Adds a field to an area through the Add To Cube panel.</summary>
     Public Shared Sub AddToCube(form As Control, field As String, area As String)
-        Expand(form, "AddToCube")
+        Dialogs.Expand(form, "AddToCube")
         Pick(form, "cboAvailableFields", field)
         Pick(form, "cboArea", area)
         Dialogs.Find(Of SimpleButton)(form, "btnAddToCube").PerformClick()

@@ -10,22 +10,12 @@ Public Class ErTests
 
     Public Sub New()
         Dim wb As New XSSFWorkbook()
-        AddSheet(wb, "Sales", {"Name", "Amount"}, {"apple", 1.5}, {"pear", 2})
-        AddSheet(wb, "Costs", {"Name", "Amount"}, {"rent", 10}, {"tax", 4})
+        Dialogs.AddSheet(wb, "Sales", {"Name", "Amount"}, {"apple", 1.5}, {"pear", 2})
+        Dialogs.AddSheet(wb, "Costs", {"Name", "Amount"}, {"rent", 10}, {"tax", 4})
         Using fs As New FileStream(book, FileMode.Create)
             wb.Write(fs)
         End Using
         ClsConstant.AppMode = ClsConstant.eMODE.AddNew
-    End Sub
-
-    Private Shared Sub AddSheet(wb As IWorkbook, name As String, ParamArray rows As Object()())
-        Dim sheet = wb.CreateSheet(name)
-        For r = 0 To rows.Length - 1
-            Dim row = sheet.CreateRow(r)
-            For c = 0 To rows(r).Length - 1
-                If TypeOf rows(r)(c) Is String Then row.CreateCell(c).SetCellValue(CStr(rows(r)(c))) Else row.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
-            Next
-        Next
     End Sub
 
     ''' <summary>Picks the workbook and adds both sheets, the second one with the given range.</summary>

@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports NPOI.SS.UserModel
 Imports NPOI.XSSF.UserModel
 Imports View
 
@@ -35,17 +34,12 @@ Public NotInheritable Class ViewPerson
             Dim buttons = f.Controls.OfType(Of Button)().ToList()
             Dim answer As Action = Nothing
             If name = "MessageBoxForm" Then
-                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                Messages.Add(Dialogs.MessageOf(f))
                 Dim text = If(Answers.Count > 0, Answers.Dequeue(), "OK")
                 Dim b = buttons.FirstOrDefault(Function(x) x.Text.Replace("&", "") = text)
                 answer = If(b Is Nothing, New Action(AddressOf f.Close), New Action(AddressOf b.PerformClick))
             ElseIf name = "DialogForm" Then
-                If Files.Count = 0 Then
-                    answer = AddressOf buttons.First(Function(b) b.Text = "Cancel").PerformClick
-                Else
-                    f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Files.Dequeue()
-                    answer = AddressOf buttons.First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick
-                End If
+                answer = AddressOf Dialogs.FileDialogAnswer(f, Files).PerformClick
             ElseIf OnForm.ContainsKey(name) Then
                 Dim act = OnForm(name)
                 OnForm.Remove(name)
@@ -75,15 +69,8 @@ Public Module ViewRun
     Public Function SalesBook() As String
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "view-" & Guid.NewGuid().ToString("N") & ".xlsx")
         Dim wb As New XSSFWorkbook()
-        Dim sheet = wb.CreateSheet("Sales")
-        Dim rows = {New Object() {"Region", "Product", "Amount"}, New Object() {"North", "Apple", 120.5}, New Object() {"North", "Pear", 80},
-                    New Object() {"South", "Apple", 45.25}, New Object() {"South", "Plum", 300}, New Object() {"East", "Pear", 15}, New Object() {"West", "Apple", 210}}
-        For r = 0 To rows.Length - 1
-            Dim row = sheet.CreateRow(r)
-            For c = 0 To 2
-                If TypeOf rows(r)(c) Is String Then row.CreateCell(c).SetCellValue(CStr(rows(r)(c))) Else row.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
-            Next
-        Next
+        Dialogs.AddSheet(wb, "Sales", New Object() {"Region", "Product", "Amount"}, New Object() {"North", "Apple", 120.5}, New Object() {"North", "Pear", 80},
+                         New Object() {"South", "Apple", 45.25}, New Object() {"South", "Plum", 300}, New Object() {"East", "Pear", 15}, New Object() {"West", "Apple", 210})
         Using fs As New FileStream(path, FileMode.Create)
             wb.Write(fs)
         End Using
@@ -105,15 +92,12 @@ Public Module ViewRun
     ''' <summary>In the Excel wizard: browse for the workbook (the next file of the person), take its sheet with its
     ''' header row, type Amount as a number, finish.</summary>
     Public Sub FillExcelWizard(wizard As FileReader.ER)
-        Settle()
-        Dim box = Dialogs.Find(Of DevExpress.XtraEditors.ButtonEdit)(wizard, "bte_ExcelBrowse")
-        box.PerformClick(box.Properties.Buttons(0))
-        Settle()
+        Dialogs.Browse(wizard, "bte_ExcelBrowse")
         Dialogs.Find(Of DevExpress.XtraEditors.ListBoxControl)(wizard, "lst_AvailableSheets").SelectedIndex = 0
         Dialogs.Find(Of Button)(wizard, "btn_Add").PerformClick()
         Dialogs.Find(Of DevExpress.XtraEditors.CheckEdit)(wizard, "Chk_ColumnHeader").Checked = True
         Dialogs.Find(Of Button)(wizard, "btn_Next").PerformClick()
-        Settle()
+        Dialogs.Settle()
         Dialogs.SelectColumn(Dialogs.Find(Of DataGridView)(wizard, "DGC_Data"), "Amount")
         Dialogs.Find(Of DevExpress.XtraEditors.ComboBoxEdit)(wizard, "cmb_DataType").SelectedIndex = 0
         Dialogs.Find(Of Button)(wizard, "btn_Finish").PerformClick()
@@ -132,40 +116,21 @@ Public Module ViewRun
         Next
         Dim form As New FrmView()
         form.Show()
-        Settle()
+        Dialogs.Settle()
         Return form
     End Function
 
     ''' <summary>A click into a control that is no button (a text box's Click).</summary>
     Public Sub ClickInto(box As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
-        Settle()
-    End Sub
-
-    Public Sub Settle()
-        For i = 1 To 10
-            Application.DoEvents()
-        Next
-    End Sub
-
-    ''' <summary>A form's designer field, as the person reaches it on screen.</summary>
-    Public Function Part(Of T)(form As Form, name As String) As T
-        Const flags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase
-        Dim p = form.GetType().GetProperty(name, flags)
-        Return DirectCast(If(p IsNot Nothing, p.GetValue(form), form.GetType().GetField(name, flags).GetValue(form)), T)
-    End Function
-
-    ''' <summary>Opens a group of the runtime customization panel, as a click on its header does.</summary>
-    Public Sub Expand(form As Form, group As String)
-        Part(Of DevExpress.XtraNavBar.NavBarGroup)(form, group).Expanded = True
-        Settle()
+        Dialogs.Settle()
     End Sub
 
     ''' <summary>Clicks a menu or toolbar item, or a button.</summary>
     Public Sub Click(form As Form, name As String)
-        Dim item = Part(Of Object)(form, name)
+        Dim item = Dialogs.Part(Of Object)(form, name)
         If TypeOf item Is DevExpress.XtraBars.BarItem Then DirectCast(item, DevExpress.XtraBars.BarItem).PerformClick() Else DirectCast(item, Button).PerformClick()
-        Settle()
+        Dialogs.Settle()
     End Sub
 
     ''' <summary>The main view's shown rows, one string each, cells joined by "|".</summary>

@@ -62,11 +62,11 @@ Public Class ViewTests
             person.OnForm("XMLViewer") = Sub(f)
                                              Dim box = Dialogs.Find(Of ButtonEdit)(f, "bte_ExcelBrowse")
                                              box.PerformClick(box.Properties.Buttons(0))
-                                             Settle()
+                                             Dialogs.Settle()
                                              Dialogs.Find(Of ListBoxControl)(f, "lst_AvailableSheets").SelectedIndex = 0
                                              Dialogs.Find(Of Button)(f, "btn_Add").PerformClick()
                                              Dialogs.Find(Of Button)(f, "btn_Next").PerformClick()
-                                             Settle()
+                                             Dialogs.Settle()
                                              Dialogs.Find(Of Button)(f, "btn_Finish").PerformClick()
                                          End Sub
             Using form As New FrmView()
@@ -88,15 +88,15 @@ Public Class ViewTests
     <Fact>
     Public Sub AutoFilterRowFiltersAndShowAllBringsAllBack()
         Using person As New ViewPerson(), form = Open(saved, person)
-            Expand(form, "AutoFilter")
-            Part(Of CheckEdit)(form, "chkRowFilter").Checked = True
+            Dialogs.Expand(form, "AutoFilter")
+            Dialogs.Part(Of CheckEdit)(form, "chkRowFilter").Checked = True
             Click(form, "btnRowFilter")
             Dim grid = Seen(form)
             grid.CurrentCell = grid.Rows(0).Cells(0)
             grid.BeginEdit(True)
             grid.EditingControl.Text = "So"
             grid.EndEdit()
-            Settle()
+            Dialogs.Settle()
             Assert.Equal({"South|Apple|45.25", "South|Plum|300"}, Shown(form))
             Click(form, "btnShowAll")
             Assert.Equal(allRows, Shown(form))
@@ -117,16 +117,16 @@ Public Class ViewTests
     <Fact>
     Public Sub IntervalGroupingGroupsTextByLetterAndNumbersByCustomInterval()
         Using person As New ViewPerson(), form = Open(saved, person)
-            Expand(form, "IntervalGrouping")
-            Part(Of ComboBoxEdit)(form, "cboGroupinterval").EditValue = DevExpress.XtraGrid.ColumnGroupInterval.Alphabetical
-            Part(Of ComboBoxEdit)(form, "cboStringField").EditValue = "Region"
+            Dialogs.Expand(form, "IntervalGrouping")
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboGroupinterval").EditValue = DevExpress.XtraGrid.ColumnGroupInterval.Alphabetical
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboStringField").EditValue = "Region"
             Click(form, "btnIntervalGrouping")
             Assert.Equal({"> Region(Alphabetical): E", "Pear|15", "> Region(Alphabetical): N", "Apple|120.5", "Pear|80", "> Region(Alphabetical): S", "Apple|45.25", "Plum|300", "> Region(Alphabetical): W", "Apple|210"}, SeenRows(form))
             Dim view = DirectCast(form.MyGrid.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
             view.Columns("Region").GroupIndex = -1
-            Part(Of ComboBoxEdit)(form, "cboGroupinterval").EditValue = "Custom Interval"
-            Part(Of ComboBoxEdit)(form, "cboNumberField").EditValue = "Amount"
-            Part(Of SpinEdit)(form, "txtInterval").EditValue = 100
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboGroupinterval").EditValue = "Custom Interval"
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboNumberField").EditValue = "Amount"
+            Dialogs.Part(Of SpinEdit)(form, "txtInterval").EditValue = 100
             Click(form, "btnIntervalGrouping")
             Assert.Equal(4, SeenRows(form).Count(Function(r) r.StartsWith("> Amount: ")))
             Assert.Equal("Amount", FrmView.dsRpt.Tables("InterValGrouping").Rows(0)("ColName"))
@@ -136,19 +136,19 @@ Public Class ViewTests
     <Fact>
     Public Sub FormulaColumnBuiltInTheDialogIsAddedAndRemoved()
         Using person As New ViewPerson(), form = Open(saved, person)
-            Expand(form, "FormulaColumn")
+            Dialogs.Expand(form, "FormulaColumn")
             person.OnForm("Form1") = Sub(f)
-                                         Part(Of TextEdit)(f, "txtFormula").Text = "[Amount] * 2"
+                                         Dialogs.Part(Of TextEdit)(f, "txtFormula").Text = "[Amount] * 2"
                                          Click(f, "btnOk")
                                      End Sub
-            Part(Of TextEdit)(form, "txtName").Text = "Twice"
-            Part(Of ComboBoxEdit)(form, "cboType").EditValue = "System.Decimal"
-            ClickInto(Part(Of TextEdit)(form, "txtbtnFormula"))
+            Dialogs.Part(Of TextEdit)(form, "txtName").Text = "Twice"
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboType").EditValue = "System.Decimal"
+            ClickInto(Dialogs.Part(Of TextEdit)(form, "txtbtnFormula"))
             Click(form, "btnFormula")
             Assert.Equal("North|Apple|120.5|241", Shown(form)(0))
             Assert.Equal(1, FrmView.dsRpt.Tables("ColumnDefination").Select("IsFormula = True").Length)
-            Expand(form, "AddRemFormulaCol")
-            Part(Of ComboBoxEdit)(form, "cboFormulaList").EditValue = "Twice"
+            Dialogs.Expand(form, "AddRemFormulaCol")
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboFormulaList").EditValue = "Twice"
             person.Answers.Enqueue("Yes")
             Click(form, "btnFormulaRemove")
             Assert.Equal("North|Apple|120.5", Shown(form)(0))
@@ -159,9 +159,9 @@ Public Class ViewTests
     <Fact>
     Public Sub DisplayFormatShowsAmountsWithTwoDecimalsAndDefaultUndoesIt()
         Using person As New ViewPerson(), form = Open(saved, person)
-            Expand(form, "nbg_DisplayFormat")
-            Part(Of ComboBoxEdit)(form, "cboDisplayFmtField").EditValue = "Amount"
-            Part(Of TextBox)(form, "txtDisplayFormat").Text = "#,##0.00"
+            Dialogs.Expand(form, "nbg_DisplayFormat")
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboDisplayFmtField").EditValue = "Amount"
+            Dialogs.Part(Of TextBox)(form, "txtDisplayFormat").Text = "#,##0.00"
             Click(form, "btnDisplayFormat")
             Assert.Equal("North|Apple|120.50", SeenRows(form)(0))
             Click(form, "btnDisplayFormatDef")
@@ -173,18 +173,18 @@ Public Class ViewTests
     Public Sub SavedWithDataReopensWithFormulaFormatConditionAndGrouping()
         Dim again = Path.ChangeExtension(saved, ".again.xml")
         Using person As New ViewPerson(), form = Open(saved, person)
-            Expand(form, "FormulaColumn")
+            Dialogs.Expand(form, "FormulaColumn")
             FrmView.dsRpt.Tables("Viewer").Columns.Add("Twice", GetType(Decimal), "[Amount] * 2")
             DirectCast(form.MyGrid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).PopulateColumns()
             FrmView.dsRpt.Tables("ColumnDefination").Rows.Add(3, "Twice", False, GetType(Decimal), True, "[Amount] * 2")
-            Expand(form, "nbg_DisplayFormat")
-            Part(Of ComboBoxEdit)(form, "cboDisplayFmtField").EditValue = "Amount"
-            Part(Of TextBox)(form, "txtDisplayFormat").Text = "#,##0.00"
+            Dialogs.Expand(form, "nbg_DisplayFormat")
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboDisplayFmtField").EditValue = "Amount"
+            Dialogs.Part(Of TextBox)(form, "txtDisplayFormat").Text = "#,##0.00"
             Click(form, "btnDisplayFormat")
-            Expand(form, "IntervalGrouping")
-            Part(Of ComboBoxEdit)(form, "cboGroupinterval").EditValue = "Custom Interval"
-            Part(Of ComboBoxEdit)(form, "cboNumberField").EditValue = "Amount"
-            Part(Of SpinEdit)(form, "txtInterval").EditValue = 100
+            Dialogs.Expand(form, "IntervalGrouping")
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboGroupinterval").EditValue = "Custom Interval"
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboNumberField").EditValue = "Amount"
+            Dialogs.Part(Of SpinEdit)(form, "txtInterval").EditValue = 100
             Click(form, "btnIntervalGrouping")
             AddGreaterThan100(person, form)
             person.Messages.Clear()
@@ -208,14 +208,14 @@ Public Class ViewTests
     Private Shared Sub AddGreaterThan100(person As ViewPerson, form As FrmView)
             person.OnForm("frmStyleCondition") = Sub(f)
                                                     Click(f, "sbAdd")
-                                                    Part(Of Object)(f, "icbCondition").EditValue = DevExpress.XtraGrid.FormatConditionEnum.Greater
-                                                    Part(Of SpinEdit)(f, "seValue1").EditValue = 100
-                                                    Part(Of Object)(f, "ColorBack").EditValue = Color.Yellow
+                                                    Dialogs.Part(Of Object)(f, "icbCondition").EditValue = DevExpress.XtraGrid.FormatConditionEnum.Greater
+                                                    Dialogs.Part(Of SpinEdit)(f, "seValue1").EditValue = 100
+                                                    Dialogs.Part(Of Object)(f, "ColorBack").EditValue = Color.Yellow
                                                     Click(f, "btnApply")
                                                     Click(f, "btnexit")
                                                 End Sub
-            Expand(form, "nbg_StyleConditions")
-            Part(Of ComboBoxEdit)(form, "cboStyleCondition").EditValue = "Amount"
+            Dialogs.Expand(form, "nbg_StyleConditions")
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboStyleCondition").EditValue = "Amount"
             Click(form, "btnStyleConditions")
     End Sub
 
@@ -230,7 +230,7 @@ Public Class ViewTests
         Dim target = Path.ChangeExtension(saved, extension)
         Using person As New ViewPerson(target), form = Open(saved, person)
             person.OnForm("Separator") = Sub(f)
-                                             Part(Of TextBox)(f, "txtSeperator").Text = ";"
+                                             Dialogs.Part(Of TextBox)(f, "txtSeperator").Text = ";"
                                              Click(f, "OK_Button")
                                          End Sub
             person.Answers.Enqueue("OK")
@@ -258,13 +258,13 @@ Public Class ViewTests
         Dim attachment = Path.ChangeExtension(saved, ".mail" & extension)
         Using person As New ViewPerson(attachment), form = Open(saved, person)
             person.OnForm("Separator") = Sub(f)
-                                             Part(Of TextBox)(f, "txtSeperator").Text = ";"
+                                             Dialogs.Part(Of TextBox)(f, "txtSeperator").Text = ";"
                                              Click(f, "OK_Button")
                                          End Sub
             person.OnForm("XtraForm2") = Sub(f)
-                                             Part(Of TextEdit)(f, "txt_To").Text = "boss@example.com"
-                                             Part(Of TextEdit)(f, "txt_subject").Text = "Sales"
-                                             Part(Of MemoEdit)(f, "me_draft").Text = "See the sheet."
+                                             Dialogs.Part(Of TextEdit)(f, "txt_To").Text = "boss@example.com"
+                                             Dialogs.Part(Of TextEdit)(f, "txt_subject").Text = "Sales"
+                                             Dialogs.Part(Of MemoEdit)(f, "me_draft").Text = "See the sheet."
                                              Click(f, "btn_Send")
                                          End Sub
             Click(form, item)
@@ -293,7 +293,7 @@ Public Class ViewTests
     <Fact>
     Public Sub PanelsShowAndHideAndExitAsksFirst()
         Using person As New ViewPerson(), form = Open(saved, person)
-            Dim panel = Part(Of Control)(form, "RuntimeCustomization")
+            Dim panel = Dialogs.Part(Of Control)(form, "RuntimeCustomization")
             Click(form, "BarCheckItem1")
             Assert.True(panel.Visible)
             Click(form, "BarCheckItem1")
