@@ -58,6 +58,7 @@ Partial Public Class frmMain
                 End If
                 field.TopValueCount = topCount
                 field.TopValueShowOthers = isShowOthers
+                field.SortBySummaryInfo.FieldName = valueForTheField
             End If
         Catch ex As Exception
             Throw (ex)

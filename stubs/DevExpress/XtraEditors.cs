@@ -133,13 +133,28 @@ namespace DevExpress.XtraEditors.Controls
     /// <summary>The items of a combo editor: a Nothing item is found nowhere, as the original list answers.</summary>
     public class ComboBoxItemCollection : IList
     {
+        readonly ComboBox combo;
         readonly ComboBox.ObjectCollection list;
-        internal ComboBoxItemCollection(ComboBox.ObjectCollection list) { this.list = list; }
+        internal ComboBoxItemCollection(ComboBox combo) { this.combo = combo; list = combo.Items; }
         public object this[int index] { get { return list[index]; } set { list[index] = value; } }
         public int Count => list.Count;
-        public int Add(object item) { return list.Add(item); }
-        public void AddRange(object[] items) { list.AddRange(items); }
-        public void Clear() { list.Clear(); }
+        /// <summary>An item equal to the value the editor keeps is selected as it comes back; the value has not changed, so nothing is raised.</summary>
+        public int Add(object item)
+        {
+            int i = list.Add(item);
+            if (combo is ComboBoxEdit edit && edit.PendingValue != null && combo.SelectedIndex < 0 && Equals(edit.PendingValue, item))
+                Quietly(edit, () => { combo.SelectedIndex = i; edit.PendingValue = null; });
+            return i;
+        }
+        public void AddRange(object[] items) { foreach (object item in items) Add(item); }
+        /// <summary>Emptying the list leaves the editor's value as it was, as the original editor keeps its EditValue.</summary>
+        public void Clear()
+        {
+            if (!(combo is ComboBoxEdit edit) || combo.SelectedIndex < 0) { list.Clear(); return; }
+            object kept = combo.Items[combo.SelectedIndex];
+            Quietly(edit, () => { list.Clear(); edit.PendingValue = kept; });
+        }
+        static void Quietly(ComboBoxEdit edit, Action change) { edit.Quiet = true; try { change(); } finally { edit.Quiet = false; } }
         public bool Contains(object item) { return item != null && list.Contains(item); }
         public int IndexOf(object item) { return item == null ? -1 : list.IndexOf(item); }
         public void Insert(int index, object item) { list.Insert(index, item); }
@@ -210,7 +225,7 @@ namespace DevExpress.XtraEditors.Repository
     public class RepositoryItemComboBox : RepositoryItemButtonEdit
     {
         ComboBoxItemCollection items;
-        public ComboBoxItemCollection Items => items ?? (items = new ComboBoxItemCollection(((ComboBox)OwnerEdit).Items));
+        public ComboBoxItemCollection Items => items ?? (items = new ComboBoxItemCollection((ComboBox)OwnerEdit));
         public bool Sorted { get { return ((ComboBox)OwnerEdit).Sorted; } set { ((ComboBox)OwnerEdit).Sorted = value; } }
         public int DropDownRows { get; set; } = 7;
         /// <summary>A value given before the items were added is shown once they are there.</summary>
@@ -370,9 +385,11 @@ namespace DevExpress.XtraEditors
             }
         }
         internal object PendingValue;
+        internal bool Quiet;
         public string ToolTip { get; set; }
         public event EventHandler EditValueChanged;
-        protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); EditValueChanged?.Invoke(this, EventArgs.Empty); }
+        protected override void OnSelectedIndexChanged(EventArgs e) { if (Quiet) return; base.OnSelectedIndexChanged(e); EditValueChanged?.Invoke(this, EventArgs.Empty); }
+        protected override void OnTextChanged(EventArgs e) { if (!Quiet) base.OnTextChanged(e); }
         public string ErrorText { get; set; }
     }
 

@@ -129,7 +129,7 @@ namespace DevExpress.XtraPivotGrid
         public void BeginUpdate() { updating++; }
         public void EndUpdate() { if (updating > 0) updating--; FieldsChanged(); }
         public void RefreshData() { dirty = true; Rebuild(); }
-        public override void Refresh() { Rebuild(); base.Refresh(); }
+        public override void Refresh() { dirty = true; Rebuild(); base.Refresh(); }
         public void ExpandAll() { rowsCollapsed = columnsCollapsed = false; FieldsChanged(); }
         public void CollapseAll() { rowsCollapsed = columnsCollapsed = true; FieldsChanged(); }
         public void ExpandAllRows() { rowsCollapsed = false; FieldsChanged(); }
@@ -274,7 +274,10 @@ namespace DevExpress.XtraPivotGrid
 
         internal IEnumerable<PivotGridField> Ordered(PivotArea area, bool visibleOnly = true)
         {
-            return Fields.Cast<PivotGridField>().Where(f => f.Area == area && (!visibleOnly || f.Visible)).OrderBy(f => f.AreaIndex).ThenBy(f => Fields.IndexOf(f));
+            // A group's fields stand together, in the group's order, where its first field stands.
+            Func<PivotGridField, PivotGridField> head = f => f.Follows ? f.Group.Fields[0] : f;
+            return Fields.Cast<PivotGridField>().Where(f => f.Area == area && (!visibleOnly || f.Visible))
+                .OrderBy(f => head(f).AreaIndex).ThenBy(f => Fields.IndexOf(head(f))).ThenBy(f => f.Group == null ? 0 : f.Group.Fields.IndexOf(f));
         }
 
         // ---- cells ----
@@ -298,7 +301,8 @@ namespace DevExpress.XtraPivotGrid
         void Grid_CellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
         {
             PivotResult r = shown;
-            if (r == null || e.RowIndex < 0 || e.RowIndex >= r.Cells.Count || e.ColumnIndex < r.RowHeaderCount) return;
+            // While the grid is laid out anew its old rows and columns may not match the new result.
+            if (r == null || e.RowIndex < 0 || e.RowIndex >= r.Cells.Count || e.ColumnIndex < r.RowHeaderCount || e.ColumnIndex - r.RowHeaderCount >= r.Cells[e.RowIndex].Count) return;
             PivotCell cell = r.Cells[e.RowIndex][e.ColumnIndex - r.RowHeaderCount];
             if (cell == null) return;
             var appearance = new AppearanceObject();
@@ -374,10 +378,13 @@ namespace DevExpress.XtraPivotGrid
             var dataFields = Ordered(PivotArea.DataArea).ToList();
             if (rowsCollapsed && rowFields.Count > 1) rowFields = rowFields.Take(1).ToList();
             if (columnsCollapsed && colFields.Count > 1) colFields = colFields.Take(1).ToList();
-            PivotGridField sortData = dataFields.FirstOrDefault();
+            // Values hidden by a top-values limit count in no total: only the rows under the shown values of both axes stay.
+            var shownByRows = new HashSet<DataRowView>(Leaves(Lines(rows, rowFields, false, false), rowFields.Count));
+            var shownByColumns = new HashSet<DataRowView>(Leaves(Lines(rows, colFields, false, false), colFields.Count));
+            rows = rows.Where(x => shownByRows.Contains(x) && shownByColumns.Contains(x)).ToList();
 
-            var rowLines = Lines(rows, rowFields, sortData, OptionsView.ShowRowTotals, OptionsView.ShowRowGrandTotals);
-            var colLines = Lines(rows, colFields, sortData, OptionsView.ShowColumnTotals, OptionsView.ShowColumnGrandTotals);
+            var rowLines = Lines(rows, rowFields, OptionsView.ShowRowTotals, OptionsView.ShowRowGrandTotals);
+            var colLines = Lines(rows, colFields, OptionsView.ShowColumnTotals, OptionsView.ShowColumnGrandTotals);
 
             var r = new PivotResult { RowHeaderCount = Math.Max(1, rowFields.Count), DataFields = dataFields, RowLines = rowLines, ColumnLines = colLines };
             if (rowFields.Count == 0) r.Captions.Add("");
@@ -464,21 +471,26 @@ namespace DevExpress.XtraPivotGrid
         }
 
         /// <summary>The lines of one axis: each value combination, the totals after each group, the grand total.</summary>
-        List<AxisLine> Lines(List<DataRowView> rows, List<PivotGridField> fields, PivotGridField sortData, bool totals, bool grandTotal)
+        static IEnumerable<DataRowView> Leaves(List<AxisLine> lines, int depth)
+        {
+            return lines.Where(l => l.Depth == depth).SelectMany(l => l.Rows);
+        }
+
+        List<AxisLine> Lines(List<DataRowView> rows, List<PivotGridField> fields, bool totals, bool grandTotal)
         {
             var lines = new List<AxisLine>();
             if (fields.Count == 0) { lines.Add(new AxisLine { Rows = rows, Depth = 0, Kind = CellKind.GrandTotal, Labels = new string[0], KeyText = "" }); return lines; }
-            int leaves = AddLines(lines, rows, fields, 0, new string[0], sortData, totals);
+            int leaves = AddLines(lines, rows, fields, 0, new string[0], totals);
             if (grandTotal && (leaves > 1 || OptionsView.ShowGrandTotalsForSingleValues))
                 lines.Add(new AxisLine { Rows = rows, Depth = 0, Kind = CellKind.GrandTotal, Labels = new string[0], KeyText = "" });
             return lines;
         }
 
-        int AddLines(List<AxisLine> lines, List<DataRowView> rows, List<PivotGridField> fields, int level, string[] labels, PivotGridField sortData, bool totals)
+        int AddLines(List<AxisLine> lines, List<DataRowView> rows, List<PivotGridField> fields, int level, string[] labels, bool totals)
         {
             PivotGridField f = fields[level];
             var groups = rows.GroupBy(r => PivotValues.Value(f, r), PivotValues.Comparer).Select(g => new { g.Key, Rows = g.ToList() }).ToList();
-            PivotGridField by = f.SortBySummaryInfo.Field;
+            PivotGridField by = f.SortBySummaryInfo.Field ?? Ordered(PivotArea.DataArea).FirstOrDefault(d => d.FieldName == f.SortBySummaryInfo.FieldName);
             if (by != null)
             {
                 var keyed = groups.Select(g => new { g, s = Summary(g.Rows, by, by.SummaryType) });
@@ -487,11 +499,6 @@ namespace DevExpress.XtraPivotGrid
             else groups = (f.SortOrder == PivotSortOrder.Descending ? groups.OrderByDescending(g => g.Key, PivotValues.Order) : groups.OrderBy(g => g.Key, PivotValues.Order)).ToList();
             if (f.TopValueCount > 0 && groups.Count > f.TopValueCount)
             {
-                if (by == null && sortData != null)
-                {
-                    var keyed = groups.Select(g => new { g, s = Summary(g.Rows, sortData, sortData.SummaryType) });
-                    groups = (f.SortOrder == PivotSortOrder.Descending ? keyed.OrderByDescending(x => x.s, PivotValues.Order) : keyed.OrderBy(x => x.s, PivotValues.Order)).Select(x => x.g).ToList();
-                }
                 var others = groups.Skip(f.TopValueCount).SelectMany(g => g.Rows).ToList();
                 groups = groups.Take(f.TopValueCount).ToList();
                 if (f.TopValueShowOthers) groups.Add(new { Key = (object)"Others", Rows = others });
@@ -503,7 +510,7 @@ namespace DevExpress.XtraPivotGrid
                 string key = AxisLine.Key(fields, g.Rows[0], level + 1);
                 if (level == fields.Count - 1) { lines.Add(new AxisLine { Rows = g.Rows, Depth = level + 1, Labels = mine, KeyText = key }); leaves++; continue; }
                 int before = lines.Count;
-                int n = AddLines(lines, g.Rows, fields, level + 1, mine, sortData, totals);
+                int n = AddLines(lines, g.Rows, fields, level + 1, mine, totals);
                 leaves += n;
                 bool single = lines.Count - before == 1;
                 if (!totals || f.TotalsVisibility == PivotTotalsVisibility.None || (single && !OptionsView.ShowTotalsForSingleValues)) continue;

@@ -32,8 +32,11 @@ namespace DevExpress.XtraPivotGrid
         readonly PivotGridField owner;
         PivotGridField field;
         internal PivotSortBySummaryInfo(PivotGridField owner) { this.owner = owner; }
+        string fieldName;
         /// <summary>The data field whose summary orders this field's values; Nothing orders by value.</summary>
-        public PivotGridField Field { get { return field; } set { field = value; owner.Changed(); } }
+        public PivotGridField Field { get { return this.field; } set { this.field = value; fieldName = null; owner.Changed(); } }
+        /// <summary>The FieldName of that data field, for one that is looked up when the pivot is computed.</summary>
+        public string FieldName { get { return this.field?.FieldName ?? fieldName; } set { this.field = null; fieldName = value; owner.Changed(); } }
     }
 
     public class PivotGridCustomTotal
@@ -138,7 +141,11 @@ namespace DevExpress.XtraPivotGrid
         public int Width { get; set; } = 100;
         public string Caption { get { return string.IsNullOrEmpty(caption) ? fieldName : caption; } set { caption = value; Changed(); } }
         public string FieldName { get { return fieldName; } set { fieldName = value ?? ""; Changed(); } }
-        public PivotArea Area { get { return area; } set { if (area == value) return; area = value; if (Owner != null) areaIndex = Owner.NextAreaIndex(this, value); Changed(); } }
+        /// <summary>A field after the first of its group stays in the first one's area; setting its own has no effect.</summary>
+        public PivotArea Area { get { return Follows ? Group.Fields[0].Area : area; } set { if (Follows || area == value) return; area = value; if (Owner != null) areaIndex = Owner.NextAreaIndex(this, value); Changed(); } }
+        internal bool Follows => Group != null && Group.Fields[0] != this;
+        /// <summary>Leaving its group, the field stays in the area the group is in.</summary>
+        internal void Leave() { area = Area; Group = null; }
         public int AreaIndex { get { return areaIndex; } set { areaIndex = value; Changed(); } }
         public bool Visible { get { return visible; } set { visible = value; Changed(); } }
         public PivotSummaryType SummaryType { get { return summaryType; } set { summaryType = value; Changed(); } }
@@ -235,9 +242,10 @@ namespace DevExpress.XtraPivotGrid
         public PivotGridField this[int index] => (PivotGridField)List[index];
         public void Add(PivotGridField field) { List.Add(field); }
         public bool Contains(PivotGridField field) { return List.Contains(field); }
+        internal int IndexOf(PivotGridField field) { return List.IndexOf(field); }
         internal bool Joined;
         protected override void OnInsertComplete(int index, object value) { if (Joined) ((PivotGridField)value).Group = group; }
-        protected override void OnRemoveComplete(int index, object value) { ((PivotGridField)value).Group = null; }
+        protected override void OnRemoveComplete(int index, object value) { ((PivotGridField)value).Leave(); }
     }
 
     public class PivotGridGroupCollection : CollectionBase
@@ -258,11 +266,11 @@ namespace DevExpress.XtraPivotGrid
             if (!List.Contains(group)) return;
             List.Remove(group);
             group.Fields.Joined = false;
-            foreach (PivotGridField f in group.Fields) f.Group = null;
+            foreach (PivotGridField f in group.Fields.Cast<PivotGridField>().Reverse()) f.Leave();
             owner.FieldsChanged();
         }
         public bool Contains(PivotGridGroup group) { return List.Contains(group); }
-        protected override void OnClear() { foreach (PivotGridGroup g in List) { g.Fields.Joined = false; foreach (PivotGridField f in g.Fields) f.Group = null; } }
+        protected override void OnClear() { foreach (PivotGridGroup g in List) { g.Fields.Joined = false; foreach (PivotGridField f in g.Fields.Cast<PivotGridField>().Reverse()) f.Leave(); } }
         public PivotGridGroup GetGroupByField(PivotGridField field) { return field?.Group != null && List.Contains(field.Group) ? field.Group : null; }
     }
 

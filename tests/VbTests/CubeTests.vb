@@ -199,6 +199,11 @@ Public Class CubeTests
             Dialogs.Find(Of ButtonEdit)(main, "txtbtnFormula").Text = "[Amount] * 2"
             Dialogs.Find(Of SimpleButton)(main, "btnFormula").PerformClick()
             Assert.Contains("East|38|76.00|12|24.00", Shown(main))
+            Dialogs.Find(Of CheckEdit)(main, "chkOnActualData").Checked = False
+            Dialogs.Find(Of TextEdit)(main, "txtName").Text = "Half"
+            Dialogs.Find(Of ButtonEdit)(main, "txtbtnFormula").Text = "[Amount] / 2"
+            Dialogs.Find(Of SimpleButton)(main, "btnFormula").PerformClick()
+            Assert.Contains("East|38|76.00|19.00|12|24.00|06.00", Shown(main))
             Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
         End Using
     End Sub
@@ -249,5 +254,75 @@ Public Class CubeTests
             Dialogs.Settle()
             Assert.Contains("Selected Files : " & book, person.Messages)
         End Using
+    End Sub
+    ''' <summary>Field groups (C6): grouped fields stand together where the first one stands; removing the group offers them again.</summary>
+    <Fact>
+    Public Sub AGroupKeepsItsFieldsTogether()
+        Using person As New CubePerson("btn_New", book), main As New frmMain()
+            Arrange(main)
+            Dialogs.Expand(main, "CreateGroup")
+            Dim fields = Dialogs.Find(Of ListBoxControl)(main, "lstFieldGroupList")
+            fields.SetSelected(0, True)
+            fields.SetSelected(1, True)
+            Dialogs.Find(Of SimpleButton)(main, "btnAddToList").PerformClick()
+            Dialogs.Find(Of SimpleButton)(main, "btnCreateGroup").PerformClick()
+            Assert.StartsWith("Region|Product|Amount" & Environment.NewLine & "East|Apple|38", Shown(main))
+            Assert.Equal("Amount", String.Join(",", fields.Items.Cast(Of Object)))
+            Dialogs.Expand(main, "RemoveGroup")
+            Dialogs.Find(Of SimpleButton)(main, "btnRemoveGroup").PerformClick()
+            Assert.Equal("Amount,Region,Product", String.Join(",", fields.Items.Cast(Of Object)))
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+    End Sub
+
+    ''' <summary>Summary variation (C7): the added column holds the change from the previous column.</summary>
+    <Fact>
+    Public Sub ASummaryVariationShowsTheChangeFromThePreviousColumn()
+        Using person As New CubePerson("btn_New", book), main As New frmMain()
+            Arrange(main)
+            Dialogs.Expand(main, "SummaryVariation")
+            CubePerson.Pick(main, "cboFieldForSummaryVariation", "Amount")
+            CubePerson.Pick(main, "cboSummaryVariationType", "AbsoluteVariation")
+            Dialogs.Find(Of SimpleButton)(main, "btnSummaryVariationType").PerformClick()
+            Assert.Contains("East|38||12|-26.0|", Shown(main))
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+    End Sub
+
+    ''' <summary>Sort by summary, top values and display format (C7) are saved and come back on Open (C4); values a top limit hides count in no total.</summary>
+    <Fact>
+    Public Sub TopValuesSortAndFormatComeBackWithTheReport()
+        Dim saved = Path.ChangeExtension(book, ".xml")
+        Dim first As String
+        Using person As New CubePerson("btn_New", book, saved), main As New frmMain()
+            person.Answers.Enqueue("Yes")
+            Arrange(main)
+            CubePerson.AddToCube(main, "Quantity", "DataArea")
+            Dialogs.Expand(main, "SortBySummary")
+            CubePerson.Pick(main, "cboFieldSortBy", "Quantity")
+            Dialogs.Find(Of SimpleButton)(main, "btnSortbySummary").PerformClick()
+            Dialogs.Expand(main, "TopValues")
+            CubePerson.Pick(main, "cboValueforthefield", "Product")
+            CubePerson.Pick(main, "cboBasedOn", "Amount")
+            Dialogs.Find(Of SpinEdit)(main, "spinShowTop").Value = 2
+            Dialogs.Find(Of SimpleButton)(main, "btnShowTop").PerformClick()
+            Dialogs.Expand(main, "NavBarGroup1")
+            CubePerson.Pick(main, "cboDisplayFmtField", "Amount")
+            Dialogs.Find(Of TextBox)(main, "txtDisplayFormat").Text = "0.00"
+            Dialogs.Find(Of SimpleButton)(main, "btnDisplayFormat").PerformClick()
+            first = Shown(main)
+            Dialogs.Part(Of BarItem)(main, "BarBtnItmSave").PerformClick()
+            Dialogs.Settle()
+        End Using
+        Assert.Equal({"Region|Apple | Amount|Apple | Quantity|Pear | Amount|Pear | Quantity|Grand Total | Amount|Grand Total | Quantity",
+                      "West|17.50|7|9.00|3|26.50|10", "East|38.00|15|12.00|4|50.00|19", "Grand Total|55.50|22|21.00|7|76.50|29"},
+                     first.Split({Environment.NewLine}, StringSplitOptions.None))
+        Using person As New CubePerson("btn_Open", saved), main As New frmMain()
+            main.Show()
+            Dialogs.Settle()
+            Assert.Equal(first, Shown(main))
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+        File.Delete(saved)
     End Sub
 End Class
