@@ -254,8 +254,11 @@ Partial Public Class frmMain
                 If Not dr_dt_RptColumn_temp("FilterString") Is DBNull.Value Then
                     If dr_dt_RptColumn_temp("FilterString") <> "" Then
                         Dim ss As New List(Of Object)(fld_temp.GetUniqueValues())
-                        Dim strarrfilterstringwithcondition() As String = dr_dt_RptColumn_temp("FilterString").ToString.Trim.Split(",")
-                        Dim strarrfilterstring() As String = dr_dt_RptColumn_temp("FilterString").ToString.Trim.Split(",")
+                        ' ShowFilterInfo saves a single value as "Caption  = v" or "Caption  <> v"; it is read as the
+                        ' one-value list "Caption  in (v )" or "Caption  not in (v )".
+                        Dim savedFilter As String = System.Text.RegularExpressions.Regex.Replace(dr_dt_RptColumn_temp("FilterString").ToString.Trim, "^([^(]*?)\s+(<>|=)\s+([^(]*)$", Function(m) m.Groups(1).Value & If(m.Groups(2).Value = "<>", "  not in (", "  in (") & m.Groups(3).Value & " )")
+                        Dim strarrfilterstringwithcondition() As String = savedFilter.Split(",")
+                        Dim strarrfilterstring() As String = savedFilter.Split(",")
                         Dim i As Integer = 0
                         ' The saved filter is a comma list wrapped in parentheses, optionally led
                         ' by "not". For example "not (A, B)" drops A and B from the field's values
@@ -267,7 +270,7 @@ Partial Public Class frmMain
                             ' The last item must contain ")", because its text is cut at that
                             ' bracket. Otherwise Substring throws and the outer handler reports
                             ' it.
-                            strarrfilterstring(strarrfilterstring.Length - 1) = strarrfilterstringwithcondition(strarrfilterstringwithcondition.Length - 1).Substring(0, strarrfilterstringwithcondition(strarrfilterstringwithcondition.Length - 1).IndexOf(")"))
+                            strarrfilterstring(strarrfilterstring.Length - 1) = strarrfilterstring(strarrfilterstring.Length - 1).Substring(0, strarrfilterstring(strarrfilterstring.Length - 1).IndexOf(")"))
                             strarrfilterstring(strarrfilterstring.Length - 1) = strarrfilterstring(strarrfilterstring.Length - 1).Trim()
                             ' The index advances only when nothing is removed, because RemoveAt
                             ' shifts the following values down into the current slot.
@@ -282,7 +285,7 @@ Partial Public Class frmMain
                         Else
                             strarrfilterstring(0) = strarrfilterstringwithcondition(0).Substring(strarrfilterstringwithcondition(0).IndexOf("(") + 1)
                             strarrfilterstring(0) = strarrfilterstring(0).Trim()
-                            strarrfilterstring(strarrfilterstring.Length - 1) = strarrfilterstringwithcondition(strarrfilterstringwithcondition.Length - 1).Substring(0, strarrfilterstringwithcondition(strarrfilterstringwithcondition.Length - 1).IndexOf(")"))
+                            strarrfilterstring(strarrfilterstring.Length - 1) = strarrfilterstring(strarrfilterstring.Length - 1).Substring(0, strarrfilterstring(strarrfilterstring.Length - 1).IndexOf(")"))
                             strarrfilterstring(strarrfilterstring.Length - 1) = strarrfilterstring(strarrfilterstring.Length - 1).Trim()
                             While (i < ss.Count)
                                 If MeetSomeCondition(ss(i), strarrfilterstring) = True Then

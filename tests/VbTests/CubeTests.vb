@@ -325,4 +325,48 @@ Public Class CubeTests
         End Using
         File.Delete(saved)
     End Sub
+
+    ''' <summary>Multiple totals (C7): a row field with a field nested in it shows five totals per value, then its one total again.</summary>
+    <Fact>
+    Public Sub MultipleTotalsAreShownAndHidden()
+        Using person As New CubePerson("btn_New", book), main As New frmMain()
+            main.Show()
+            Dialogs.Settle()
+            CubePerson.AddToCube(main, "Region", "RowArea")
+            CubePerson.AddToCube(main, "Product", "RowArea")
+            CubePerson.AddToCube(main, "Amount", "DataArea")
+            Dialogs.Expand(main, "SingleTotal")
+            CubePerson.Pick(main, "cboFieldMultipalTotal", "Region")
+            Dialogs.Find(Of SimpleButton)(main, "btnMultipalTotal").PerformClick()
+            Assert.Contains(String.Join(Environment.NewLine, "East Average||16.67", "East Sum||50", "East Max||25.5", "East Min||12", "East Count||3"), Shown(main))
+            Dialogs.Find(Of SimpleButton)(main, "btnHideMultipalTotal").PerformClick()
+            Assert.Contains("East Total||50" & Environment.NewLine & "North|Plum|20", Shown(main))
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+    End Sub
+
+    ''' <summary>Filter information (C15): each filter is listed as it changes, and filters come back on Open (C4).</summary>
+    <Fact>
+    Public Sub FiltersAreListedAndComeBackWithTheReport()
+        Dim saved = Path.ChangeExtension(book, ".xml")
+        Using person As New CubePerson("btn_New", book, saved), main As New frmMain()
+            person.Answers.Enqueue("Yes")
+            Arrange(main)
+            Dim pivot = Dialogs.Find(Of DevExpress.XtraPivotGrid.PivotGridControl)(main, "PivotGridControl1")
+            pivot.Fields("Region").FilterValues.ValuesExcluded = {"North"}
+            pivot.Fields("Product").FilterValues.ValuesExcluded = {"Plum", "Pear"}
+            Assert.StartsWith("Region|Apple" & Environment.NewLine & "East|38", Shown(main))
+            Assert.Equal({"Region  <> North", "Product  = Apple"}, Dialogs.Find(Of ListBox)(main, "lstFilter").Items.Cast(Of String))
+            Dialogs.Part(Of BarItem)(main, "BarBtnItmSave").PerformClick()
+            Dialogs.Settle()
+        End Using
+        Using person As New CubePerson("btn_Open", saved), main As New frmMain()
+            main.Show()
+            Dialogs.Settle()
+            Assert.StartsWith("Region|Apple" & Environment.NewLine & "East|38", Shown(main))
+            Assert.Equal({"Region  <> North", "Product  = Apple"}, Dialogs.Find(Of ListBox)(main, "lstFilter").Items.Cast(Of String))
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+        File.Delete(saved)
+    End Sub
 End Class
