@@ -369,4 +369,28 @@ Public Class CubeTests
         End Using
         File.Delete(saved)
     End Sub
+
+    ''' <summary>Edit formula column (C8): the formula is changed and the cells follow; removed, the column leaves the pivot.</summary>
+    <Fact>
+    Public Sub AFormulaColumnIsUpdatedAndRemoved()
+        Using person As New CubePerson("btn_New", book), main As New frmMain()
+            main.Show()
+            Dialogs.Settle()
+            CubePerson.AddToCube(main, "Region", "RowArea")
+            CubePerson.AddToCube(main, "Amount", "DataArea")
+            Dialogs.Expand(main, "NavBarGroup2")
+            Dialogs.Find(Of TextEdit)(main, "txtName").Text = "Twice"
+            Dialogs.Find(Of ButtonEdit)(main, "txtbtnFormula").Text = "[Amount] * 2"
+            Dialogs.Find(Of SimpleButton)(main, "btnFormula").PerformClick()
+            Dialogs.Expand(main, "NavBarGroup4")
+            CubePerson.Pick(main, "cboFormulaList", "Twice")
+            Assert.Equal("[Amount] * 2", Dialogs.Find(Of ButtonEdit)(main, "txtBtnFormulaEdit").Text)
+            Dialogs.Find(Of ButtonEdit)(main, "txtBtnFormulaEdit").Text = "[Amount] * 3"
+            Dialogs.Find(Of SimpleButton)(main, "btnFormulaUpdate").PerformClick()
+            Assert.Contains("East|50|150.0", Shown(main))
+            Dialogs.Find(Of SimpleButton)(main, "btnFormulaRemove").PerformClick()
+            Assert.StartsWith("Region|Amount" & Environment.NewLine & "East|50" & Environment.NewLine, Shown(main))
+            Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+        End Using
+    End Sub
 End Class
