@@ -151,7 +151,7 @@ namespace DevExpress.XtraEditors.Controls
         public void Clear()
         {
             if (!(combo is ComboBoxEdit edit) || combo.SelectedIndex < 0) { list.Clear(); return; }
-            object kept = combo.Items[combo.SelectedIndex];
+            object kept = list[combo.SelectedIndex];
             Quietly(edit, () => { list.Clear(); edit.PendingValue = kept; });
         }
         static void Quietly(ComboBoxEdit edit, Action change) { edit.Quiet = true; try { change(); } finally { edit.Quiet = false; } }

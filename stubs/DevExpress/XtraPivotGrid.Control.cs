@@ -379,9 +379,12 @@ namespace DevExpress.XtraPivotGrid
             if (rowsCollapsed && rowFields.Count > 1) rowFields = rowFields.Take(1).ToList();
             if (columnsCollapsed && colFields.Count > 1) colFields = colFields.Take(1).ToList();
             // Values hidden by a top-values limit count in no total: only the rows under the shown values of both axes stay.
-            var shownByRows = new HashSet<DataRowView>(Leaves(Lines(rows, rowFields, false, false), rowFields.Count));
-            var shownByColumns = new HashSet<DataRowView>(Leaves(Lines(rows, colFields, false, false), colFields.Count));
-            rows = rows.Where(x => shownByRows.Contains(x) && shownByColumns.Contains(x)).ToList();
+            if (rowFields.Concat(colFields).Any(f => f.TopValueCount > 0))
+            {
+                var shownByRows = new HashSet<DataRowView>(Leaves(Lines(rows, rowFields, false, false), rowFields.Count));
+                var shownByColumns = new HashSet<DataRowView>(Leaves(Lines(rows, colFields, false, false), colFields.Count));
+                rows = rows.Where(x => shownByRows.Contains(x) && shownByColumns.Contains(x)).ToList();
+            }
 
             var rowLines = Lines(rows, rowFields, OptionsView.ShowRowTotals, OptionsView.ShowRowGrandTotals);
             var colLines = Lines(rows, colFields, OptionsView.ShowColumnTotals, OptionsView.ShowColumnGrandTotals);

@@ -246,6 +246,8 @@ namespace DevExpress.XtraPivotGrid
         internal bool Joined;
         protected override void OnInsertComplete(int index, object value) { if (Joined) ((PivotGridField)value).Group = group; }
         protected override void OnRemoveComplete(int index, object value) { ((PivotGridField)value).Leave(); }
+        /// <summary>The group leaves the pivot: its fields stay where the group stood (the first one last, as the others follow it).</summary>
+        internal void Release() { Joined = false; foreach (PivotGridField f in List.Cast<PivotGridField>().Reverse()) f.Leave(); }
     }
 
     public class PivotGridGroupCollection : CollectionBase
@@ -265,12 +267,11 @@ namespace DevExpress.XtraPivotGrid
         {
             if (!List.Contains(group)) return;
             List.Remove(group);
-            group.Fields.Joined = false;
-            foreach (PivotGridField f in group.Fields.Cast<PivotGridField>().Reverse()) f.Leave();
+            group.Fields.Release();
             owner.FieldsChanged();
         }
         public bool Contains(PivotGridGroup group) { return List.Contains(group); }
-        protected override void OnClear() { foreach (PivotGridGroup g in List) { g.Fields.Joined = false; foreach (PivotGridField f in g.Fields.Cast<PivotGridField>().Reverse()) f.Leave(); } }
+        protected override void OnClear() { foreach (PivotGridGroup g in List) g.Fields.Release(); }
         public PivotGridGroup GetGroupByField(PivotGridField field) { return field?.Group != null && List.Contains(field.Group) ? field.Group : null; }
     }
 
