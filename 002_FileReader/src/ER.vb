@@ -230,6 +230,8 @@ Public Class ER
 
                 'Without range selection parser will give error.
                 'Hence change will be done from here instead of class
+                ' A column selected on an earlier Next is let go before the grid is rebound.
+                DGC_Data.ClearSelection()
                 DGC_Data.SelectionMode = DataGridViewSelectionMode.CellSelect
                 DGC_Data.DataSource = mGeneratedTable
 

@@ -352,7 +352,9 @@ Public Class XMLViewer
 
             ' Setting FullColumnSelect while any column still has automatic sorting throws. So the
             ' grid stays in CellSelect until every column is made NotSortable, and only then
-            ' switches to whole-column selection.
+            ' switches to whole-column selection. A column selected on an earlier Next is let go
+            ' before the grid is rebound.
+            DGC_Data.ClearSelection()
             DGC_Data.SelectionMode = DataGridViewSelectionMode.CellSelect
             DGC_Data.DataSource = mGeneratedTable
 

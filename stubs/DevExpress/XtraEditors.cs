@@ -388,8 +388,10 @@ namespace DevExpress.XtraEditors
         internal bool Quiet;
         public string ToolTip { get; set; }
         public event EventHandler EditValueChanged;
-        protected override void OnSelectedIndexChanged(EventArgs e) { if (Quiet) return; base.OnSelectedIndexChanged(e); EditValueChanged?.Invoke(this, EventArgs.Empty); }
-        protected override void OnTextChanged(EventArgs e) { if (!Quiet) base.OnTextChanged(e); }
+        /// <summary>As the original edit, a selection that changes the shown text raises TextChanged (Mono's list combo does not).</summary>
+        protected override void OnSelectedIndexChanged(EventArgs e) { if (Quiet) return; base.OnSelectedIndexChanged(e); EditValueChanged?.Invoke(this, EventArgs.Empty); if (Text != shown) OnTextChanged(EventArgs.Empty); }
+        string shown = "";
+        protected override void OnTextChanged(EventArgs e) { shown = Text; if (!Quiet) base.OnTextChanged(e); }
         public string ErrorText { get; set; }
     }
 

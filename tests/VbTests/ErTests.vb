@@ -67,6 +67,20 @@ Public Class ErTests
         File.Delete(saved)
     End Sub
 
+    ''' <summary>Next, Back, Next and Finish give the same rows as going straight on.</summary>
+    <Fact>
+    Public Sub BackAndNextAgainStillFinish()
+        Using dlg As New Dialogs(book), wizard As New ER()
+            PickSheets(wizard, "A2:B3")
+            Dialogs.Find(Of Button)(wizard, "btn_Back").PerformClick()
+            Dialogs.Find(Of Button)(wizard, "btn_Next").PerformClick()
+            Dialogs.Settle()
+            Dialogs.Find(Of Button)(wizard, "btn_Finish").PerformClick()
+            Assert.Equal("", String.Join(" | ", dlg.Messages))
+            Assert.Equal({"apple|1.5", "pear|2", "rent|10", "tax|4"}, Rows(wizard.GeneratedTable))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RangeOutsideTheSheetKeepsTheWizardOnItsFirstStep()
         Using dlg As New Dialogs(book), wizard As New ER()

@@ -38,4 +38,31 @@ Public Class XmlViewerTests
             IO.File.Delete(file)
         End Try
     End Sub
+
+    ''' <summary>After Back, another table chosen is the one that Next previews and Finish returns.</summary>
+    <Fact>
+    Public Sub AnotherTableChosenAfterBackIsTheOneReturned()
+        Dim file = Path.Combine(Path.GetTempPath(), "xmlviewer-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.WriteAllText(file, "<Shop><Item><Id>1</Id></Item><Owner><Who>me</Who></Owner></Shop>")
+        ClsConstant.AppMode = ClsConstant.eMODE.AddNew
+        Try
+            Using dlg As New Dialogs(file), wizard As New XMLViewer()
+                Dialogs.ShowAndBrowse(wizard, "bte_ExcelBrowse")
+                Dim available = Dialogs.Find(Of ListBoxControl)(wizard, "lst_AvailableSheets")
+                Dialogs.Find(Of Button)(wizard, "btn_Add").PerformClick()
+                Dialogs.Find(Of Button)(wizard, "btn_Next").PerformClick()
+                Dialogs.Settle()
+                Dialogs.Find(Of Button)(wizard, "btn_Back").PerformClick()
+                Dialogs.Find(Of Button)(wizard, "btn_Remove").PerformClick()
+                available.SelectedIndex = 1
+                Dialogs.Find(Of Button)(wizard, "btn_Add").PerformClick()
+                Dialogs.Find(Of Button)(wizard, "btn_Next").PerformClick()
+                Dialogs.Find(Of Button)(wizard, "btn_Finish").PerformClick()
+                Assert.Equal("", String.Join(" | ", dlg.Messages))
+                Assert.Equal("me", wizard.Ddetails.Tables("Viewer").Rows(0)("Who"))
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
 End Class
