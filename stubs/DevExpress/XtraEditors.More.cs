@@ -55,7 +55,7 @@ namespace DevExpress.XtraEditors.Controls
         public LookUpColumnInfo(string fieldName, string caption) : this(fieldName, caption, 20, FormatType.None, "", true, HorzAlignment.Default) { }
         public LookUpColumnInfo(string fieldName, string caption, int width, FormatType formatType, string formatString, bool visible, HorzAlignment alignment)
         {
-            FieldName = fieldName; Caption = caption; Width = width; FormatType = formatType; FormatString = formatString; Visible = visible; Alignment = alignment;
+            FieldName = fieldName; Caption = caption; Width = width; FormatType = formatType; FormatString = formatString; Visible = visible;
         }
         public string FieldName { get; set; }
         public string Caption { get; set; }
@@ -63,7 +63,6 @@ namespace DevExpress.XtraEditors.Controls
         public FormatType FormatType { get; set; }
         public string FormatString { get; set; }
         public bool Visible { get; set; }
-        public HorzAlignment Alignment { get; set; }
     }
 
     public class LookUpColumnInfoCollection : CollectionBase
@@ -218,7 +217,6 @@ namespace DevExpress.XtraEditors
         public RepositoryItemPopupContainerEdit Properties { get; }
         public event CancelEventHandler QueryPopUp;
         public event QueryResultValueEventHandler QueryResultValue;
-        public bool IsPopupOpen => dropDown != null && dropDown.Visible;
 
         public void ShowPopup()
         {
@@ -237,7 +235,7 @@ namespace DevExpress.XtraEditors
 
         public void ClosePopup()
         {
-            if (IsPopupOpen) dropDown.Close(); else TakeResult();
+            if (dropDown != null && dropDown.Visible) dropDown.Close(); else TakeResult();
         }
 
         void TakeResult()

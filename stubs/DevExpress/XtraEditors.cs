@@ -14,7 +14,6 @@ namespace DevExpress.Utils
 {
     public enum DefaultBoolean { True, False, Default }
     public enum HorzAlignment { Default, Near, Center, Far }
-    public enum VertAlignment { Default, Top, Center, Bottom }
     public enum WordWrap { Default, NoWrap, Wrap }
     public enum Trimming { Default, None, Character, Word, EllipsisCharacter, EllipsisWord, EllipsisPath }
     public enum FormatType { None, Numeric, DateTime, Custom }
@@ -24,15 +23,10 @@ namespace DevExpress.Utils
         public bool UseFont { get; set; }
         public bool UseForeColor { get; set; }
         public bool UseBackColor { get; set; }
-        public bool UseTextOptions { get; set; }
-        public bool UseBorderColor { get; set; }
-        public bool UseImage { get; set; }
     }
 
     public class TextOptions
     {
-        public HorzAlignment HAlignment { get; set; }
-        public VertAlignment VAlignment { get; set; }
         public WordWrap WordWrap { get; set; }
         public Trimming Trimming { get; set; }
     }
@@ -48,13 +42,8 @@ namespace DevExpress.Utils
         public Font Font { get { return font ?? owner?.Font ?? Control.DefaultFont; } set { font = value; Options.UseFont = true; if (owner != null) owner.Font = value; } }
         public Color ForeColor { get { return foreColor; } set { foreColor = value; Options.UseForeColor = true; if (owner != null) owner.ForeColor = value; } }
         public Color BackColor { get { return backColor; } set { backColor = value; Options.UseBackColor = true; if (owner != null) owner.BackColor = value; } }
-        public Color BackColor2 { get; set; }
-        public Color BorderColor { get; set; }
-        public Image Image { get; set; }
-        public System.Drawing.Drawing2D.LinearGradientMode GradientMode { get; set; }
         public AppearanceOptions Options { get; } = new AppearanceOptions();
         public TextOptions TextOptions { get; } = new TextOptions();
-        public void Assign(AppearanceObject source) { font = source.font; foreColor = source.foreColor; backColor = source.backColor; BackColor2 = source.BackColor2; }
         public void Reset() { font = null; foreColor = backColor = Color.Empty; }
     }
 
@@ -74,8 +63,6 @@ namespace DevExpress.LookAndFeel
         public static UserLookAndFeel Default { get; } = new UserLookAndFeel();
         public string SkinName { get; set; } = "";
         public LookAndFeelStyle Style { get; set; }
-        public bool UseDefaultLookAndFeel { get; set; } = true;
-        public bool UseWindowsXPTheme { get; set; }
         public void SetSkinStyle(string skinName) { SkinName = skinName; }
     }
 
@@ -186,9 +173,6 @@ namespace DevExpress.XtraEditors.Repository
         protected virtual void OnEndInit() { }
         protected internal Control OwnerEdit;
         public AppearanceObject Appearance { get; } = new AppearanceObject();
-        public AppearanceObject AppearanceReadOnly { get; } = new AppearanceObject();
-        public AppearanceObject AppearanceDisabled { get; } = new AppearanceObject();
-        public AppearanceObject AppearanceFocused { get; } = new AppearanceObject();
         public BorderStyles BorderStyle { get; set; }
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
         public bool AutoHeight { get; set; } = true;
@@ -200,8 +184,6 @@ namespace DevExpress.XtraEditors.Repository
     {
         public int MaxLength { get { return (OwnerEdit as TextBoxBase)?.MaxLength ?? 0; } set { if (OwnerEdit is TextBoxBase t) t.MaxLength = value == 0 ? 32767 : value; } }
         public override bool ReadOnly { get { return base.ReadOnly; } set { base.ReadOnly = value; if (OwnerEdit is TextBoxBase t) t.ReadOnly = value; } }
-        public char PasswordChar { get { return (OwnerEdit as TextBox)?.PasswordChar ?? '\0'; } set { if (OwnerEdit is TextBox t) t.PasswordChar = value; } }
-        public CharacterCasing CharacterCasing { get { return (OwnerEdit as TextBox)?.CharacterCasing ?? CharacterCasing.Normal; } set { if (OwnerEdit is TextBox t) t.CharacterCasing = value; } }
         public string NullText { get; set; } = "";
         TextEditStyles textEditStyle;
         /// <summary>Whether a person may type into the editor: a combo with no text editor is a fixed list.</summary>
@@ -238,7 +220,6 @@ namespace DevExpress.XtraEditors.Repository
         public decimal MinValue { get { return Spin.Minimum; } set { Spin.Minimum = value; } }
         public decimal MaxValue { get { return Spin.Maximum; } set { Spin.Maximum = value; } }
         public bool IsFloatValue { get; set; } = true;
-        public decimal Increment { get { return Spin.Increment; } set { Spin.Increment = value; } }
     }
 
     public partial class RepositoryItemCheckEdit : RepositoryItem
@@ -248,7 +229,6 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemMemoEdit : RepositoryItemTextEdit
     {
-        public ScrollBars ScrollBars { get { return ((TextBox)OwnerEdit).ScrollBars; } set { ((TextBox)OwnerEdit).ScrollBars = value; } }
         public bool WordWrap { get { return ((TextBox)OwnerEdit).WordWrap; } set { ((TextBox)OwnerEdit).WordWrap = value; } }
     }
 }
@@ -278,7 +258,6 @@ namespace DevExpress.XtraEditors
             get { return borderStyle; }
             set { borderStyle = value; base.BorderStyle = value == BorderStyles.NoBorder ? System.Windows.Forms.BorderStyle.None : System.Windows.Forms.BorderStyle.FixedSingle; }
         }
-        public bool ContentImageAlignmentSet { get; set; }
     }
 
     /// <summary>A panel with its caption drawn along the top.</summary>
@@ -286,13 +265,11 @@ namespace DevExpress.XtraEditors
     {
         public GroupControl() { Padding = new Padding(2, 20, 2, 2); AppearanceCaption = new AppearanceObject(); }
         public AppearanceObject AppearanceCaption { get; }
-        public bool ShowCaption { get; set; } = true;
         [Browsable(true), EditorBrowsable(EditorBrowsableState.Always)]
         public override string Text { get { return base.Text; } set { base.Text = value; Invalidate(); } }
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
-            if (!ShowCaption) return;
             using (var b = new SolidBrush(SystemColors.Control)) e.Graphics.FillRectangle(b, 0, 0, Width, 18);
             TextRenderer.DrawText(e.Graphics, Text, AppearanceCaption.Options.UseFont ? AppearanceCaption.Font : Font, new Point(4, 2), ForeColor);
         }
@@ -302,15 +279,10 @@ namespace DevExpress.XtraEditors
     {
         public LabelControl() { Appearance = new AppearanceObject(this); AutoSize = true; }
         public AppearanceObject Appearance { get; }
-        public LabelAutoSizeMode AutoSizeMode { get { return AutoSize ? LabelAutoSizeMode.Default : LabelAutoSizeMode.None; } set { AutoSize = value != LabelAutoSizeMode.None; } }
         public BorderStyles BorderStyle { get; set; }
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
         public string ToolTip { get; set; }
-        public LabelLineOrientation LineOrientation { get; set; }
-        public bool LineVisible { get; set; }
     }
-    public enum LabelAutoSizeMode { Default, None, Horizontal, Vertical }
-    public enum LabelLineOrientation { Default, Horizontal, Vertical }
 
     public partial class SimpleButton : Button
     {
@@ -346,7 +318,6 @@ namespace DevExpress.XtraEditors
         protected override RepositoryItemTextEdit CreateProperties() { return new RepositoryItemButtonEdit(); }
         public new RepositoryItemButtonEdit Properties => (RepositoryItemButtonEdit)base.Properties;
         public event ButtonPressedEventHandler ButtonClick;
-        public event ButtonPressedEventHandler ButtonPressed;
         void LayoutButtons()
         {
             strip.Controls.Clear();
@@ -361,7 +332,6 @@ namespace DevExpress.XtraEditors
         public void PerformClick(EditorButton button)
         {
             var args = new ButtonPressedEventArgs(button);
-            ButtonPressed?.Invoke(this, args);
             ButtonClick?.Invoke(this, args);
         }
         protected override void OnReadOnlyChanged(EventArgs e) { base.OnReadOnlyChanged(e); }
@@ -462,7 +432,6 @@ namespace DevExpress.XtraEditors.DXErrorProvider
         public DXErrorProvider() { }
         public DXErrorProvider(IContainer container) : base(container) { }
         readonly ArrayList marked = new ArrayList();
-        public bool HasErrors => marked.Count > 0;
         public void SetError(Control control, string errorText, ErrorType errorType) { SetError(control, errorText); }
         public new void SetError(Control control, string errorText)
         {

@@ -32,8 +32,6 @@ namespace DevExpress.Data
 
     public class CustomSummaryEventArgs : EventArgs
     {
-        public object TotalValue { get; set; }
-        public object FieldValue { get; set; }
     }
 }
 
@@ -176,7 +174,7 @@ namespace DevExpress.XtraGrid
     public class GridLevelNode
     {
         public GridLevelNode() { }
-        public GridLevelNode(GridLevelNode parent, string relationName, BaseView template) { RelationName = relationName; LevelTemplate = template; }
+        public GridLevelNode(GridLevelNode parent, string relationName, BaseView template) { LevelTemplate = template; }
         /// <summary>The node under this one (or this one) whose view is the given view.</summary>
         public GridLevelNode Find(BaseView view)
         {
@@ -184,7 +182,6 @@ namespace DevExpress.XtraGrid
             foreach (GridLevelNode n in Nodes) { var f = n.Find(view); if (f != null) return f; }
             return null;
         }
-        public string RelationName { get; set; } = "";
         public BaseView LevelTemplate { get; set; }
         public GridLevelNodeCollection Nodes { get; } = new GridLevelNodeCollection();
     }
@@ -192,7 +189,7 @@ namespace DevExpress.XtraGrid
     public class GridLevelNodeCollection : CollectionBase
     {
         public GridLevelNode this[int index] => (GridLevelNode)List[index];
-        public GridLevelNode Add(string relationName, BaseView template) { var n = new GridLevelNode { RelationName = relationName, LevelTemplate = template }; List.Add(n); return n; }
+        public GridLevelNode Add(string relationName, BaseView template) { var n = new GridLevelNode { LevelTemplate = template }; List.Add(n); return n; }
         public int Add(GridLevelNode node) { return List.Add(node); }
         public void AddRange(GridLevelNode[] nodes) { foreach (var n in nodes) List.Add(n); }
     }
@@ -614,7 +611,6 @@ namespace DevExpress.XtraGrid.Columns
             set { filterInfo = value ?? ColumnFilterInfo.Empty; OwnerView?.ApplyColumnFilters(); }
         }
         public void ClearFilter() { FilterInfo = ColumnFilterInfo.Empty; }
-        public void BestFit() { }
         public override string ToString() { return GetCaption(); }
     }
 

@@ -111,7 +111,6 @@ namespace DevExpress.XtraGrid.Views.Base
         /// <summary>Off shows every row and keeps the filter, to be switched on again.</summary>
         public bool ActiveFilterEnabled { get { return filterEnabled; } set { filterEnabled = value; ActiveFilterString = activeFilter; } }
         public event CustomColumnSortEventHandler CustomColumnGroup;
-        public event CustomColumnSortEventHandler CustomColumnSort;
         public event EventHandler ShowCustomizationForm;
         public event EventHandler HideCustomizationForm;
 
@@ -330,7 +329,6 @@ namespace DevExpress.XtraGrid.Views.Grid
 {
     public enum GroupFooterShowMode { Hidden, VisibleIfExpanded, VisibleAlways }
     public enum DetailExpandButtonMode { Default, AlwaysEnabled, CheckDefaultDetail, CheckAllDetails }
-    public enum GridMenuType { User, Summary, Column, Group, Row }
 
     public class CalcPreviewTextEventArgs : EventArgs
     {
@@ -349,8 +347,7 @@ namespace DevExpress.XtraGrid.Views.Grid
 
     public class GridMenuEventArgs : EventArgs
     {
-        public GridMenuEventArgs(GridMenuType menuType, DXPopupMenu menu) { MenuType = menuType; Menu = menu; }
-        public GridMenuType MenuType { get; }
+        public GridMenuEventArgs(DXPopupMenu menu) { Menu = menu; }
         public DXPopupMenu Menu { get; set; }
         public bool Allow { get; set; } = true;
     }
@@ -459,7 +456,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             menu.Items.Add(new DXMenuItem(column.GroupIndex < 0 ? "Group By This Column" : "UnGroup", (o, e) => column.GroupIndex = column.GroupIndex < 0 ? GroupedColumns.Count : -1) { BeginGroup = true });
             menu.Items.Add(new DXMenuItem("Best Fit", (o, e) => BestFitColumns()));
             menu.Items.Add(new DXMenuItem("Column Chooser", (o, e) => ColumnsCustomization()));
-            var args = new GridMenuEventArgs(GridMenuType.Column, menu);
+            var args = new GridMenuEventArgs(menu);
             ShowGridMenu?.Invoke(this, args);
             if (!args.Allow || args.Menu == null) return;
             var strip = new ContextMenuStrip();
@@ -501,8 +498,6 @@ namespace DevExpress.XtraGrid.Views.BandedGrid
         public object Tag { get; set; }
         public FixedStyle Fixed { get; set; }
         public GridBandColumnCollection Columns { get; } = new GridBandColumnCollection();
-        public GridBandCollection Children { get; } = new GridBandCollection();
-        public AppearanceObject AppearanceHeader { get; } = new AppearanceObject();
         public override string ToString() { return Caption; }
     }
 

@@ -20,8 +20,7 @@ namespace DevExpress.XtraTreeList
 
     public class FocusedNodeChangedEventArgs : NodeEventArgs
     {
-        public FocusedNodeChangedEventArgs(TreeListNode oldNode, TreeListNode node) : base(node) { OldNode = oldNode; }
-        public TreeListNode OldNode { get; }
+        public FocusedNodeChangedEventArgs(TreeListNode node) : base(node) { }
     }
     public delegate void FocusedNodeChangedEventHandler(object sender, FocusedNodeChangedEventArgs e);
 
@@ -85,12 +84,11 @@ namespace DevExpress.XtraTreeList
             set
             {
                 if (value == focused) return;
-                TreeListNode old = focused;
                 focused = value;
                 settingFocus = true;
                 try { SelectedNode = value?.TreeNode; }
                 finally { settingFocus = false; }
-                FocusedNodeChanged?.Invoke(this, new FocusedNodeChangedEventArgs(old, value));
+                FocusedNodeChanged?.Invoke(this, new FocusedNodeChangedEventArgs(value));
                 AfterFocusNode?.Invoke(this, new NodeEventArgs(value));
             }
         }

@@ -26,8 +26,7 @@ namespace Microsoft.Office.Interop.Outlook
 
     public class NameSpace
     {
-        public bool LoggedOn { get; private set; }
-        public void Logon(object Profile = null, object Password = null, object ShowDialog = null, object NewSession = null) { LoggedOn = true; }
+        public void Logon(object Profile = null, object Password = null, object ShowDialog = null, object NewSession = null) { }
         public MAPIFolder GetDefaultFolder(OlDefaultFolders folder)
         {
             if (folder != OlDefaultFolders.olFolderOutbox) throw new NotSupportedException("Only the Outbox is kept: " + folder);
@@ -111,8 +110,6 @@ namespace Microsoft.Office.Interop.Outlook
         public OlImportance Importance { get; set; } = OlImportance.olImportanceNormal;
         public Recipients Recipients { get; } = new Recipients();
         public Attachments Attachments { get; } = new Attachments();
-        /// <summary>The .eml file Send wrote.</summary>
-        public string SentFile { get; private set; }
 
         static string Header(string s) { return s.Any(c => c > 126) ? "=?utf-8?B?" + Convert.ToBase64String(Encoding.UTF8.GetBytes(s)) + "?=" : s; }
 
@@ -143,8 +140,8 @@ namespace Microsoft.Office.Interop.Outlook
                 sb.Append(Convert.ToBase64String(File.ReadAllBytes(a.PathName), Base64FormattingOptions.InsertLineBreaks)).Append("\r\n");
             }
             sb.Append("--").Append(boundary).Append("--\r\n");
-            SentFile = Path.Combine(outbox.FolderPath, DateTime.Now.ToString("yyyyMMdd-HHmmss-fff") + "-" + Guid.NewGuid().ToString("N").Substring(0, 8) + ".eml");
-            File.WriteAllText(SentFile, sb.ToString(), Encoding.ASCII);
+            string sentFile = Path.Combine(outbox.FolderPath, DateTime.Now.ToString("yyyyMMdd-HHmmss-fff") + "-" + Guid.NewGuid().ToString("N").Substring(0, 8) + ".eml");
+            File.WriteAllText(sentFile, sb.ToString(), Encoding.ASCII);
         }
     }
 }

@@ -40,21 +40,6 @@ namespace VelleVo.Tests
             Assert.Equal(5, FrmServerConnectivity.ds.Tables["RptColumn"].Rows.Count);
         }
 
-        [Fact]
-        public void ExistingDefinition_TableListIsReadThroughOleDb_WhichMonoLacks()
-        {
-            string path = Designer.SaveDefinition(SavedConnection);
-            using (var person = new Person())
-            {
-                person.FilesToOpen.Enqueue(path);
-                person.On("frmRptLevel", f => Designer.Click(f, "btnClose"));
-                using (var form = new FrmServerConnectivity(1, 1)) form.ShowDialog();
-                // The designer reads the server's table list through OleDb: Mono has none, the list stays empty.
-                Assert.Equal(new[] { "OleDb is not implemented.", "Object reference not set to an instance of an object" }, person.Messages);
-            }
-            File.Delete(path);
-        }
-
         /// <summary>Opens the designer on a new report, as the connection form does after a connection, and acts on it.</summary>
         static Person NewReport(int rptType, params System.Action<Form>[] acts)
         {

@@ -70,9 +70,10 @@ namespace VelleVo.Tests
                 Assert.Empty(person.Messages);
             }
             Assert.Equal("SQLOLEDB.1", FrmServerConnectivity.Provider);
-            // Accepted: the next step closes the OleDb connection, which Mono cannot make.
-            Assert.NotNull(stop);
+            // Accepted: the next step closes the OleDb connection, which Mono could not make, so none is there to close.
             Assert.Null(clsConstants.OLEDBcon);
+            Assert.IsType<System.NullReferenceException>(stop);
+            Assert.Contains("CloseConnection", stop.StackTrace);
         }
 
         [Fact]
