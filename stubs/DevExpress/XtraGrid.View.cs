@@ -191,7 +191,6 @@ namespace DevExpress.XtraGrid
         public GridLevelNode this[int index] => (GridLevelNode)List[index];
         public GridLevelNode Add(string relationName, BaseView template) { var n = new GridLevelNode { LevelTemplate = template }; List.Add(n); return n; }
         public int Add(GridLevelNode node) { return List.Add(node); }
-        public void AddRange(GridLevelNode[] nodes) { foreach (var n in nodes) List.Add(n); }
     }
 
     public class GridLevelTree : GridLevelNode { }
