@@ -38,6 +38,26 @@ namespace VelleVo.Classes
             return "";
         }
 
+        private static Dictionary<GridColumn, RepositoryItem> SaveColumnEdits(GridControl grid)
+        {
+            Dictionary<GridColumn, RepositoryItem> edits = new Dictionary<GridColumn, RepositoryItem>();
+            foreach (object item in grid.MainView.ViewRepository.Views)
+            {
+                GridView view = item as GridView;
+                if (view == null)
+                    continue;
+                foreach (GridColumn gc in view.Columns)
+                    edits[gc] = gc.ColumnEdit;
+            }
+            return edits;
+        }
+
+        private static void RestoreColumnEdits(Dictionary<GridColumn, RepositoryItem> edits)
+        {
+            foreach (KeyValuePair<GridColumn, RepositoryItem> kv in edits)
+                kv.Key.ColumnEdit = kv.Value;
+        }
+
         private static void OpenFile(string fileName)
         {
             if (MessageBox.Show("Do you want to open this file?", clsConstants.ProductName,
@@ -102,13 +122,14 @@ namespace VelleVo.Classes
                         XlsExportOptions Options = new XlsExportOptions();
                         Options.Suppress256ColumnsWarning = true;
                         Options.Suppress65536RowsWarning = true;
+                        Dictionary<GridColumn, RepositoryItem> columnEdits = SaveColumnEdits(hpcView);
                         try
                         {
                             if (!string.IsNullOrEmpty(ExName))
                             {
                                 DialogResult DSResult = MessageBox.Show("Do you want to Export Report with expanded group?", "Export Report", MessageBoxButtons.YesNoCancel);
 
-                                if (DSResult == DialogResult.Yes)
+                                if (DSResult == DialogResult.Yes && hpcView.MainView is GridView)
                                 {
                                     bool expandsetting = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.PrintDetails;
                                     bool expanddetails = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails;
@@ -136,7 +157,7 @@ namespace VelleVo.Classes
                                     ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails = expanddetails;
                                     ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllGroups = expandgroup;
                                 }
-                                else if (DSResult == DialogResult.No)
+                                else if (DSResult == DialogResult.No && hpcView.MainView is GridView)
                                 {
                                     bool expandsetting = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.PrintDetails;
                                     bool expanddetails = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails;
@@ -179,7 +200,7 @@ namespace VelleVo.Classes
                                 {
                                     DialogResult DSResult = MessageBox.Show("Do you want to Export Report with expanded group?", "Export Report", MessageBoxButtons.YesNoCancel);
 
-                                    if (DSResult == DialogResult.Yes)
+                                    if (DSResult == DialogResult.Yes && hpcView.MainView is GridView)
                                     {
                                         bool expandsetting = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.PrintDetails;
                                         bool expanddetails = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails;
@@ -206,7 +227,7 @@ namespace VelleVo.Classes
                                         ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails = expanddetails;
                                         ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllGroups = expandgroup;
                                     }
-                                    else if (DSResult == DialogResult.No)
+                                    else if (DSResult == DialogResult.No && hpcView.MainView is GridView)
                                     {
                                         bool expandsetting = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.PrintDetails;
                                         bool expanddetails = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails;
@@ -247,6 +268,10 @@ namespace VelleVo.Classes
                         catch (Exception ex)
                         {
                             throw ex;
+                        }
+                        finally
+                        {
+                            RestoreColumnEdits(columnEdits);
                         }
                         break;
                     }
@@ -432,18 +457,19 @@ namespace VelleVo.Classes
 	                break;
                 case clsConstants.FormatTypes.XLSX:
                     {
+                        Dictionary<GridColumn, RepositoryItem> columnEdits = SaveColumnEdits(hpcView);
                         if (!string.IsNullOrEmpty(ExName))
                         {
                             DialogResult DSResult = MessageBox.Show("Do you want to Export Report with expanded group?", "Export Report", MessageBoxButtons.YesNoCancel);
 
-                            if ((DSResult == DialogResult.Yes) || (DSResult == DialogResult.No))
+                            if (((DSResult == DialogResult.Yes) || (DSResult == DialogResult.No)) && hpcView.MainView is GridView)
                             {
                                 bool expandsetting = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.PrintDetails;
                                 bool expanddetails = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails;
                                 bool expandgroup = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllGroups;
 
-                                ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails = true;
-                                ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllGroups = true;
+                                ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails = DSResult == DialogResult.Yes;
+                                ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllGroups = DSResult == DialogResult.Yes;
                                 ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.PrintDetails = true;
 
                                 RepositoryItemMemoEdit memoEdit = new RepositoryItemMemoEdit();
@@ -480,7 +506,7 @@ namespace VelleVo.Classes
                             {
                                 DialogResult DSResult = MessageBox.Show("Do you want to Export Report with expanded group?", "Export Report", MessageBoxButtons.YesNoCancel);
 
-                                if (DSResult == DialogResult.Yes)
+                                if (DSResult == DialogResult.Yes && hpcView.MainView is GridView)
                                 {
                                     bool expandsetting = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.PrintDetails;
                                     bool expanddetails = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails;
@@ -508,7 +534,7 @@ namespace VelleVo.Classes
                                     ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails = expanddetails;
                                     ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllGroups = expandgroup;
                                 }
-                                else if (DSResult == DialogResult.No)
+                                else if (DSResult == DialogResult.No && hpcView.MainView is GridView)
                                 {
                                     bool expandsetting = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.PrintDetails;
                                     bool expanddetails = ((DevExpress.XtraGrid.Views.Grid.GridView)hpcView.MainView).OptionsPrint.ExpandAllDetails;
@@ -545,6 +571,7 @@ namespace VelleVo.Classes
                                 OpenFile(FilePath);
                             }
                         }
+                        RestoreColumnEdits(columnEdits);
                         break;
                     }
                 default:
