@@ -167,8 +167,8 @@ namespace VelleVo.Classes
             }
             finally
             {
-                con.Close();
-                cmd.Dispose();
+                if (con != null) con.Close();
+                if (cmd != null) cmd.Dispose();
             }
         }
         // to display names of dash
@@ -199,8 +199,8 @@ namespace VelleVo.Classes
             }
             finally
             {
-                con.Close();
-                cmd.Dispose();
+                if (con != null) con.Close();
+                if (cmd != null) cmd.Dispose();
             }
         }
         public static void GetSelReportRightsUserWise(DataSet ds, string conStr, int UserID, string ReportID)
@@ -263,8 +263,8 @@ namespace VelleVo.Classes
             }
             finally
             {
-                con.Close();
-                cmd.Dispose();
+                if (con != null) con.Close();
+                if (cmd != null) cmd.Dispose();
             }
         }
 
