@@ -595,7 +595,7 @@ namespace VelleVo.Classes
             {
                 string sQuery = "";
 
-                if (UserID != 1)
+                if (UserID == 1)
                 {
                     sQuery = "select UserID,UserName" + UserParams + " from UserMaster";
                 }
