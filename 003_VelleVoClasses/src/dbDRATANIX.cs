@@ -100,7 +100,7 @@ namespace VelleVo.Classes
         {
             try
             {
-                odbcConn = new System.Data.Odbc.OdbcConnection(conStr);
+                odbcConn.ConnectionString = conStr;
                 odbcConn.ConnectionTimeout = 0;
                 odbcConn.Open();
             }
@@ -138,7 +138,7 @@ namespace VelleVo.Classes
             try
             {
                 conStr += ";Connect Timeout=0";
-                OLEDBConn = new System.Data.OleDb.OleDbConnection(conStr);
+                OLEDBConn.ConnectionString = conStr;
                 OLEDBConn.Open();
             }
             catch (Exception ex)
@@ -237,7 +237,7 @@ namespace VelleVo.Classes
             MySqlDataAdapter Adptr = new MySqlDataAdapter(msSQlCmd);
             if (string.IsNullOrEmpty(tblNm))
             {
-                rec = Adptr.Fill(ds, 0, Rows, tblNm);
+                rec = Adptr.Fill(ds, 0, Rows, System.Data.Common.DbDataAdapter.DefaultSourceTableName);
             }
             else
             {
@@ -290,7 +290,7 @@ namespace VelleVo.Classes
                 }
                 else
                 {
-                    rec = Adptr1.Fill(ds, 1, Rows, tblNm);
+                    rec = Adptr1.Fill(ds, 0, Rows, tblNm);
                 }
             }
             catch (Exception ex)
