@@ -170,6 +170,23 @@ namespace VelleVo.Tests
         }
 
         [Fact]
+        public void Wrap_UncheckedOnANamedLevel_ClearsItsWrapAndHeaderHeight()
+        {
+            using (Designer.OpenDefinition(true, f =>
+                {
+                    Designer.Focus(f, "Orders");
+                    Person.Find<CheckEdit>(f, "chkIsWrap").Checked = true;
+                    Person.Find<SpinEdit>(f, "spinEdit1").EditValue = 30;
+                    Person.Find<CheckEdit>(f, "chkIsWrap").Checked = false;
+                    Designer.Click(f, "btnClose");
+                }))
+            {
+            }
+            Assert.Equal(false, Designer.Level("Orders")["IsWrap"]);
+            Assert.Equal(0, Convert.ToInt32(Designer.Level("Orders")["Col_HeaderHeight"]));
+        }
+
+        [Fact]
         public void ReportName_AnInvalidOneIsRefused_AValidOneIsKeptForTheReport()
         {
             string refused = null;

@@ -926,12 +926,13 @@ namespace DataServer.Forms
 
                             if (FrmServerConnectivity.ds.Tables.Contains("FIELDNAME"))
                             {
-                                if (FrmServerConnectivity.ds.Tables["FIELDNAME"].Rows.Count == 0)
+                                if (FrmServerConnectivity.ds.Tables["FIELDNAME"].Rows.Count != 0)
                                 {
                                     DataRow FoundRow = null;
                                     foreach (DataRow row in FrmServerConnectivity.ds.Tables["RptColumn"].Rows)
                                     {
-                                        FoundRow = FrmServerConnectivity.ds.Tables["FIELDNAME"].Select("FIELDNAME ='" + row["FieldName"] + "'")[0];
+                                        DataRow[] FoundRows = FrmServerConnectivity.ds.Tables["FIELDNAME"].Select("FIELDNAME ='" + row["FieldName"] + "'");
+                                        FoundRow = FoundRows.Length > 0 ? FoundRows[0] : null;
                                         if (FoundRow != null)
                                         {
                                             row["ColCaption"] = FoundRow["DATATEXT"];
@@ -1185,7 +1186,7 @@ namespace DataServer.Forms
                 if (chkAllowCardCaption.CheckState == CheckState.Unchecked)
                 {
                     cboCardCaptionFormat.SelectedIndex = -1;
-                    FrmServerConnectivity.ds.Tables["RptLevel"].Rows[0]["CardCaptionFormat"] = null;
+                    CurrentLevel["CardCaptionFormat"] = DBNull.Value;
                     cboCardCaptionFormat.Enabled = false;
                 }
                 else
@@ -1218,7 +1219,7 @@ namespace DataServer.Forms
                 }
                 else
                 {
-                    if (rptlvlID == txtLevNm.Text.Substring(5))
+                    if (txtLevNm.Text.Trim() == currentLvl["LevelHead"].ToString().Trim())
                     {
                         Rows = FrmServerConnectivity.ds.Tables["RptLevel"].Select("RptLevelId = '" + rptlvlID + "'");
                         if (Rows.Length > 0)
@@ -1664,7 +1665,7 @@ namespace DataServer.Forms
                     {
                         if (FrmServerConnectivity.ds.Tables["RptColumn"].Rows.Count > 0)//Checking for existing columns
                         {
-                            sqlCond = "RptID = 000001" + " and RptLevelId = '" + CurrentLevel["RptLevelID"] + "'";
+                            sqlCond = "RptID = '000001'" + " and RptLevelId = '" + CurrentLevel["RptLevelID"] + "'";
                             DataRow[] foundrows = FrmServerConnectivity.ds.Tables["RptColumn"].Select(sqlCond);
                             if (foundrows.Length > 0)
                             {
