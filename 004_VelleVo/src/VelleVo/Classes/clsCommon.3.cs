@@ -48,7 +48,7 @@ namespace VelleVo.Classes
                 {
                     clsCommonReportFun.dsRpt.Tables.Remove("TaskMaster");
                 }
-                string qry = @" Select Task_Master.* , SchReport_Master.UserID as SchUserID, Schedule_Master.Previous_run_date as Schedule_Previous, Schedule_Master.CreatedDateTime as Schedule_Created  from TaskMaster ,SchReport_Master,Schedule_Master where Task_Master.scheduleid = " + clsConstants.ScheduleID + @" and Task_Master.scheduleid = SchReport_Master.schedule_id  and Task_Master.scheduleid = Schedule_Master.Schedule_Id ";
+                string qry = @" Select Task_Master.* , SchReport_Master.UserID as SchUserID, Schedule_Master.Previous_run_date as Schedule_Previous, Schedule_Master.CreatedDateTime as Schedule_Created  from Task_Master ,SchReport_Master,Schedule_Master where Task_Master.scheduleid = " + clsConstants.ScheduleID + @" and Task_Master.scheduleid = SchReport_Master.schedule_id  and Task_Master.scheduleid = Schedule_Master.Schedule_Id ";
                 clsData.GetDataSet("OLEDB", clsCommonReportFun.dsRpt, qry, mCn.ConnectionString, "TaskMaster");
 
                 if(clsCommonReportFun.dsRpt.Tables["TaskMaster"].Rows.Count > 0)
@@ -141,7 +141,7 @@ namespace VelleVo.Classes
             }
 
 
-            if (!(clsCommonReportFun.dsRpt.Tables["UserEmail"].Rows.Count > 0))
+            if (!clsCommonReportFun.dsRpt.Tables.Contains("UserEmail") || !(clsCommonReportFun.dsRpt.Tables["UserEmail"].Rows.Count > 0))
             {
                 return "";
             }
@@ -364,9 +364,11 @@ namespace VelleVo.Classes
                                     {
                                         if (Convert.ToBoolean(selectQuery[0]["IsOraClient"]))
                                         {
-                                            OracleConnection cn = new OracleConnection(OraConStr(OleDBCon1[I].ConnectionString));
-                                            cn.Open();
-                                            clsCommon.ExecureOraCursor(cn, Convert.ToString(selectQuery[0]["Query"]), dschk, Convert.ToString(strid[I]), 0, 0);
+                                            using (OracleConnection cn = new OracleConnection(OraConStr(connectionString)))
+                                            {
+                                                cn.Open();
+                                                clsCommon.ExecureOraCursor(cn, Convert.ToString(selectQuery[0]["Query"]), dschk, Convert.ToString(strid[I]), 0, 0);
+                                            }
                                         }
                                         else
                                         {
@@ -374,16 +376,16 @@ namespace VelleVo.Classes
                                             {
                                                 if (minRecord == 0 && maxRecord == 0)
                                                 {
-                                                    clsData.GetDataSet("OLEDB", dschk, Commandquery, OleDBCon1[I].ConnectionString.ToString(), Convert.ToString(strid[I]));
+                                                    clsData.GetDataSet("OLEDB", dschk, Commandquery, connectionString, Convert.ToString(strid[I]));
                                                 }
                                                 else
                                                 {
-                                                    clsData.GetDataSet("OLEDB", dschk, Commandquery, OleDBCon1[I].ConnectionString.ToString(), Convert.ToString(strid[I]), minRecord, maxRecord);
+                                                    clsData.GetDataSet("OLEDB", dschk, Commandquery, connectionString, Convert.ToString(strid[I]), minRecord, maxRecord);
                                                 }
                                             }
                                             else
                                             {
-                                                clsData.GetDataSet("OLEDB", dschk, Commandquery, OleDBCon1[I].ConnectionString.ToString(), Convert.ToString(strid[I]));
+                                                clsData.GetDataSet("OLEDB", dschk, Commandquery, connectionString, Convert.ToString(strid[I]));
                                             }
                                         }
                                     }
@@ -392,6 +394,10 @@ namespace VelleVo.Classes
                                         if (string.IsNullOrEmpty(Convert.ToString(clsConstants.ScheduleID)))
                                         {
                                             MessageBox.Show("Cannot Execute Query : " + ex.Message, "Server Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                                        }
+                                        else
+                                        {
+                                            UpdateScheduleStatus(ex.Message, false);
                                         }
                                     }
                                     OleDBCon1[I].Close();
@@ -405,16 +411,16 @@ namespace VelleVo.Classes
                                         {
                                             if (minRecord == 0 && maxRecord == 0)
                                             {
-                                                clsData.GetDataSet("SQL", dschk, Commandquery, SqlCon[I].ConnectionString.ToString(), Convert.ToString(strid[I]));
+                                                clsData.GetDataSet("SQL", dschk, Commandquery, connectionString, Convert.ToString(strid[I]));
                                             }
                                             else
                                             {
-                                                clsData.GetDataSet("SQL", dschk, Commandquery, SqlCon[I].ConnectionString.ToString(), Convert.ToString(strid[I]), minRecord, maxRecord);
+                                                clsData.GetDataSet("SQL", dschk, Commandquery, connectionString, Convert.ToString(strid[I]), minRecord, maxRecord);
                                             }
                                         }
                                         else
                                         {
-                                            clsData.GetDataSet("SQL", dschk, Commandquery, SqlCon[I].ConnectionString.ToString(), Convert.ToString(strid[I]));
+                                            clsData.GetDataSet("SQL", dschk, Commandquery, connectionString, Convert.ToString(strid[I]));
                                         }
                                     }
                                     catch (Exception ex)
@@ -505,7 +511,7 @@ namespace VelleVo.Classes
                                 {
                                     try
                                     {
-                                        clsData.GetDataSet("OLEDB", dschk, Commandquery, OdbcCon1[I].ToString(), Convert.ToString(strid[I]));
+                                        new OdbcDataAdapter(Commandquery, OdbcCon1[I]).Fill(dschk, Convert.ToString(strid[I]));
                                     }
                                     catch (Exception ex)
                                     {
