@@ -243,6 +243,22 @@ namespace VelleVo.Classes
                             }
                             else
                             {
+                                try
+                                {
+                                    OdbcDataAdapter _OdbcDataAdapter = new OdbcDataAdapter(QueryForMaster, strODBCApp[_with1]);
+                                    _OdbcDataAdapter.Fill(GetDataTable, string.IsNullOrEmpty(strid[_with1]) ? "000001" : strid[_with1]);
+                                }
+                                catch (Exception ex)
+                                {
+                                    if (string.IsNullOrEmpty(Convert.ToString(clsConstants.ScheduleID)) == false)
+                                    {
+                                        UpdateScheduleStatus("Can Not Execute Query", false);
+                                    }
+                                    else
+                                    {
+                                        dlg.Close();
+                                    }
+                                }
                                 strODBCApp[_with1].Close();
                             }
                         }
@@ -342,7 +358,7 @@ namespace VelleVo.Classes
                 }
                 if (isDefaultLayout)
                 {
-                    if (!(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[_with1]["QueryID"] == null))
+                    if (!(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[_with1]["QueryID"] is DBNull))
                     {
                         CurrentLevelRows = clsCommonReportFun.dsRpt.Tables["QueryMaster"].Select("QueryId=" + Convert.ToString(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[_with1]["QueryID"]));
                         //Bugid: 3998-assigning modified query
@@ -533,7 +549,8 @@ namespace VelleVo.Classes
                                 {
                                     try
                                     {
-                                        clsData.GetDataSet("OLEDB", GetDataTable, UserLevelQry[_with1], strODBCApp[_with1].ToString(), Convert.ToString(strid[_with1]));
+                                        OdbcDataAdapter _OdbcDataAdapter = new OdbcDataAdapter(UserLevelQry[_with1], strODBCApp[_with1]);
+                                        _OdbcDataAdapter.Fill(GetDataTable, string.IsNullOrEmpty(strid[_with1]) ? "000001" : strid[_with1]);
                                     }
                                     catch (Exception ex)
                                     {
@@ -673,7 +690,10 @@ namespace VelleVo.Classes
                 cmdRetry.Parameters.AddWithValue("@ScheduleID", Convert.ToString(clsConstants.ScheduleID));
                 cmdRetry.Parameters.AddWithValue("@UserName", clsConstants.strUserName ?? "");
                 cmdRetry.ExecuteNonQuery();
-                Interaction.MsgBox(ex.Message + " = " + strQuery, MsgBoxStyle.OkOnly, null);
+                if (string.IsNullOrEmpty(Convert.ToString(clsConstants.ScheduleID)))
+                {
+                    Interaction.MsgBox(ex.Message + " = " + strQuery, MsgBoxStyle.OkOnly, null);
+                }
             }
         }
     }
