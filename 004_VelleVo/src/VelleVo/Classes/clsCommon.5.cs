@@ -248,7 +248,7 @@ namespace VelleVo.Classes
                                     for (int para = 0; para <= clsConstants.AppNPCountN - 1; para++)
                                     {
                                         SelectDr = ds.Tables["ParaQueryMaster"].Select("paramname='" + clsConstants.AppParaN[para] + "'")[0];
-                                        if (!(SelectDr == null))
+                                        if (!(SelectDr == null) && Convert.ToString(SelectDr["ParameterID"]) == Convert.ToString(ToDr["ParameterID"]))
                                         {
                                             double value= Convert.ToDouble(clsConstants.AppParaValN[para]);
                                             Args[colCount] = value;  
@@ -263,7 +263,7 @@ namespace VelleVo.Classes
                                     for (int para = 0; para <= clsConstants.AppNPCountD - 1; para++)
                                     {
                                         SelectDr = ds.Tables["ParaQueryMaster"].Select("paramname='" + (clsConstants.AppParaD[para] + "'"))[0];
-                                        if (!(SelectDr == null))
+                                        if (!(SelectDr == null) && Convert.ToString(SelectDr["ParameterID"]) == Convert.ToString(ToDr["ParameterID"]))
                                         {
                                             DateTime value = Convert.ToDateTime(clsConstants.AppParaValD[para]);
                                             Args[colCount] = value;
@@ -278,7 +278,7 @@ namespace VelleVo.Classes
                                     for (int para = 0; para <= clsConstants.AppNPCountS - 1; para++)
                                     {
                                         SelectDr = ds.Tables["ParaQueryMaster"].Select("paramname='" + (clsConstants.AppParaS[para] + "'"))[0];
-                                        if (!(SelectDr == null))
+                                        if (!(SelectDr == null) && Convert.ToString(SelectDr["ParameterID"]) == Convert.ToString(ToDr["ParameterID"]))
                                         {
                                             string value = clsConstants.AppParaValS[para];
                                             Args[colCount] = value;
@@ -568,10 +568,10 @@ namespace VelleVo.Classes
             string qry = "Select * From  UserMaster  Where userName = '" + SqlText(username) + "'";
             clsData.GetDataSet("OLEDB", clsCommonReportFun.dsRpt, qry, clsConstants.CON1KEY, "UserMaster");
 
-            qry = "Select * From  UserReportRights  Where Rptid = '" + SqlText(rptid) + "' and UserId = " + SqlNumber(Convert.ToString(clsCommonReportFun.dsRpt.Tables["UserMaster"].Rows[0]["UserId"]));
+            qry = "Select * From  UserReportRights  Where Rptid = '" + SqlText(rptid) + "' and UserId = " + SqlNumber(Convert.ToString(clsCommonReportFun.dsRpt.Tables["UserMaster"].Select("userName = '" + SqlText(username) + "'")[0]["UserId"]));
             clsData.GetDataSet("OLEDB", clsCommonReportFun.dsRpt, qry, clsConstants.CON1KEY, "UserReportRights");
 
-            dr = clsCommonReportFun.dsRpt.Tables["UserReportRights"].Select("RptId = " + rptid);
+            dr = clsCommonReportFun.dsRpt.Tables["UserReportRights"].Select("RptId = '" + SqlText(rptid) + "'");
             return clsCommonReportFun.dsRpt;
 
         }

@@ -63,7 +63,7 @@ namespace VelleVo.Classes
         public static string Query = "", AppQuery = "";
         public static string RptId = "", AppRptId = "";
         public static string RptType = "", AppRptType = "";
-        public static int ScheduleID, AppScheduleID;
+        public static int? ScheduleID, AppScheduleID;
         public static string SkinName = "", AppSkinName = "";
         public static string SvrPort = "", AppSvrPort = "";
         public static string TaskType = "", AppTaskType = "";
