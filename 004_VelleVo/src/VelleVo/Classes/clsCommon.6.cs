@@ -1,6 +1,7 @@
 using System;
 
 using System.Data;
+using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
 namespace VelleVo.Classes
@@ -221,16 +222,16 @@ namespace VelleVo.Classes
             {
                 if (BackEnd == 0)
                 {
-                    Query = Strings.Replace(Query, "sdate", "#" + clsConstants.sDate + "#",1,-1,CompareMethod.Binary);
+                    Query = Regex.Replace(Query, @"\bsdate\b", m => "#" + clsConstants.sDate + "#");
                 
                 }
                 else if (BackEnd == 4)
                 {
-                    Query = Strings.Replace(Query, "sdate", "CtoD('" + clsConstants.sDate + "')",1,-1,CompareMethod.Binary);
+                    Query = Regex.Replace(Query, @"\bsdate\b", m => "CtoD('" + clsConstants.sDate + "')");
                 }
                 else if (BackEnd == 1)
                 {
-                    Query = Strings.Replace(Query, "sdate", "'" + clsConstants.sDate + "'",1,-1,CompareMethod.Binary);
+                    Query = Regex.Replace(Query, @"\bsdate\b", m => "'" + clsConstants.sDate + "'");
                 }
                 
             }
@@ -239,15 +240,15 @@ namespace VelleVo.Classes
 
                 if (BackEnd == 0)
                 {
-                    Query = Strings.Replace(Query, "edate", "#" + clsConstants.EDate + "#",1,-1,CompareMethod.Binary);
+                    Query = Regex.Replace(Query, @"\bedate\b", m => "#" + clsConstants.EDate + "#");
                 }
                 else if (BackEnd == 4)
                 {
-                    Query = Strings.Replace(Query, "edate", "CtoD('" + clsConstants.EDate + "')",1,-1,CompareMethod.Binary);
+                    Query = Regex.Replace(Query, @"\bedate\b", m => "CtoD('" + clsConstants.EDate + "')");
                 }
                 else if (BackEnd == 1)
                 {
-                    Query = Strings.Replace(Query, "edate", "'" + clsConstants.EDate + "'",1,-1,CompareMethod.Binary);
+                    Query = Regex.Replace(Query, @"\bedate\b", m => "'" + clsConstants.EDate + "'");
                }
             }
             
