@@ -41,10 +41,10 @@ namespace VelleVo.Tests
         }
 
         [Fact]
-        public void ReadCommandParameter_SkipsAParameterAtTheVeryStartWhereTheStaticReaderTakesIt()
+        public void ReadCommandParameter_TakesAParameterAtTheVeryStartAsTheStaticReaderDoes()
         {
             string line = "[RptType=Text] [AppMode=1]";
-            Assert.Equal("", clsCommon.ReadCommandParameter(line, "RptType"));
+            Assert.Equal("Text", clsCommon.ReadCommandParameter(line, "RptType"));
             Assert.Equal("Text", clsCommon.ReadCommandParameter_Static(line, "RptType"));
             Assert.Equal("1", clsCommon.ReadCommandParameter_Static(line, "AppMode"));
         }

@@ -201,7 +201,7 @@ namespace VelleVo.Classes
                 sStr = sCommand;
                 sLen = sStr.ToUpper().IndexOf(sSearch);
 
-                if (sLen > 0)
+                if (sLen >= 0)
                 {
                     sLen = sLen + (sSearch.Length + 1);
                     sStr = sStr.Substring((sLen - 1), sStr.Length - sLen + 1);
@@ -217,7 +217,7 @@ namespace VelleVo.Classes
                     if (sLen > 0)
                     {
                         sLen = sLen + "App.Path".Length;
-                        sStr = Application.ExecutablePath + sStr.Substring(sLen - 1, sStr.Length - sLen + 1);
+                        sStr = Application.StartupPath + sStr.Substring(sLen - 1, sStr.Length - sLen + 1);
                     }
 
                 }
@@ -245,7 +245,7 @@ namespace VelleVo.Classes
                 ConnType = mySvr;
 
                 temp = ReadCommandParameter(sCommand, "NC_CountS");
-                if ((temp != null))
+                if (!string.IsNullOrEmpty(temp))
                 {
                     clsConstants.NC_CountS = Convert.ToInt32(temp);
                 }
@@ -336,7 +336,7 @@ namespace VelleVo.Classes
                 int iCount;
                 for (iCount = 0; iCount <= (clsConstants.NC_CountS - 1); iCount++)
                 {
-                    DataRow1 = dtOpt.Select("Value='" + clsConstants.ParaS[iCount] + "'")[0];
+                    DataRow1 = dtOpt.Select("Value='" + clsConstants.ParaS[iCount] + "'").FirstOrDefault();
                     if (DataRow1 != null)
                     {
                         DataRow1["Value"] = clsConstants.ParaValS[iCount];
@@ -751,6 +751,7 @@ namespace VelleVo.Classes
                 if (blbDlg.ShowDialog() == DialogResult.OK)
                 {
                     fname = blbDlg.FileName;
+                    XMLEncryptor(userNm, Passwd);
                     WriteEncryptedXML(ds, fname);
                     return true;
                 }
@@ -1037,10 +1038,11 @@ namespace VelleVo.Classes
                 foreach (string sUsers_loopVariable in strUsers)
                 {
                     sUsers = sUsers_loopVariable;
-                    if (sUsers.ToUpper().Substring(0, StrUser.Length) == StrUser.ToUpper())
+                    if (sUsers.ToUpper().StartsWith(StrUser.ToUpper(), StringComparison.Ordinal))
                     {
                         srights = sUsers.ToUpper().Substring(StrUser.Length, sUsers.Length - StrUser.Length);
-                        functionReturnValue = Convert.ToBoolean((srights.IndexOf(StrRight.Trim().ToUpper()) + "1") == "Y" ? 1 : 0);
+                        int iPos = srights.IndexOf(StrRight.Trim().ToUpper()) + 1;
+                        functionReturnValue = iPos < srights.Length && srights.Substring(iPos, 1) == "Y";
                         break;
                     }
                 }
