@@ -287,14 +287,14 @@ namespace VelleVo.Classes
                         if (TblName == "")
                             RecordCount = dadapter.Fill(ds);
                         else
-                            RecordCount = dadapter.Fill(ds, 1, Rows, TblName);
+                            RecordCount = dadapter.Fill(ds, 0, Rows, TblName);
                         break;
                     case ("ODBC"):
                         OdbcDataAdapter dadaptero = new OdbcDataAdapter(sqlSource, ConStr);
                         if (TblName == "")
                             RecordCount = dadaptero.Fill(ds);
                         else
-                            RecordCount = dadaptero.Fill(ds, 1, Rows, TblName);
+                            RecordCount = dadaptero.Fill(ds, 0, Rows, TblName);
                         break;
                     case ("OLEDB"):
                         OpenConnection("OLEDB", ConStr);
@@ -306,7 +306,7 @@ namespace VelleVo.Classes
                         if (TblName == "")
                             RecordCount = dadaptero1.Fill(ds);
                         else
-                            RecordCount = dadaptero1.Fill(ds,1, Rows, TblName);
+                            RecordCount = dadaptero1.Fill(ds,0, Rows, TblName);
                         break;
                     case ("SQL"):
                         if (clsConstants.Sqlcon.State == System.Data.ConnectionState.Closed)
@@ -319,7 +319,7 @@ namespace VelleVo.Classes
                             if (TblName == "")
                                 RecordCount = sqldadapter.Fill(ds);
                             else
-                                RecordCount = sqldadapter.Fill(ds,1, Rows, TblName);
+                                RecordCount = sqldadapter.Fill(ds,0, Rows, TblName);
                         }
                         break;
                 }
@@ -1206,10 +1206,10 @@ namespace VelleVo.Classes
                                             OleDbConnection objCon2 = null;
 
                                             OpenConnection("OLEDB", ds.Tables["DataServer"].Rows[0]["ServerConnStr"].ToString());
-                                            if (objCon2.State == System.Data.ConnectionState.Open)
+                                            if (clsConstants.OLEDBcon.State == System.Data.ConnectionState.Open)
                                             {
                                                 TmpSql = clsCommon.Generate_Exact_Query(ds.Tables["QueryMaster"].Rows[0]["query"].ToString(), Params);
-                                                GetDataSet("OLEDB", ds, StrSql, ConStr, dr["RptLevelId"].ToString());
+                                                GetDataSet("OLEDB", dsData, TmpSql, ds.Tables["DataServer"].Rows[0]["ServerConnStr"].ToString(), dr["RptLevelId"].ToString());
                                             }
 
                                             CloseConnection("OLEDB");
@@ -1843,7 +1843,7 @@ namespace VelleVo.Classes
                                 strQuery = ds.Tables["QueryMaster"].Rows[0]["Query"].ToString().Trim();
 
                                 string[] cmdStr = strQuery.Split(' ');
-                                if (cmdStr[0].IndexOf("ORCL_") > 0) { cmdStr[0] = cmdStr[0].Substring(5); }
+                                if (cmdStr[0].IndexOf("ORCL_") == 0) { cmdStr[0] = cmdStr[0].Substring(5); }
                                 strQuery = cmdStr[0].ToString();
 
                                 // creating command object
@@ -1859,7 +1859,7 @@ namespace VelleVo.Classes
                                         {
                                             //Varchar
                                             OracleParameter prmInParam = new OracleParameter();
-                                            prmInParam.ParameterName = "ParaName";
+                                            prmInParam.ParameterName = dr["ParaName"].ToString().Trim();
                                             prmInParam.Value = dr["ParaValue"];
                                             objCommand.Parameters.Add(prmInParam);
                                         }
@@ -1868,7 +1868,7 @@ namespace VelleVo.Classes
                                             //Date
                                             OracleParameter prmInParam = new OracleParameter();
                                             prmInParam.OracleType = OracleType.DateTime;
-                                            prmInParam.ParameterName = "ParaName";
+                                            prmInParam.ParameterName = dr["ParaName"].ToString().Trim();
                                             if (dr["ParaValue"] == null)
                                                 prmInParam.Value = DateTime.Now.ToString();
                                             else
@@ -1880,7 +1880,7 @@ namespace VelleVo.Classes
                                             //Numbers
                                             OracleParameter prmInParam = new OracleParameter();
                                             prmInParam.OracleType = OracleType.VarChar;
-                                            prmInParam.ParameterName = "ParaName";
+                                            prmInParam.ParameterName = dr["ParaName"].ToString().Trim();
                                             prmInParam.Value = dr["ParaValue"];
                                             objCommand.Parameters.Add(prmInParam);
                                         }
@@ -2088,7 +2088,7 @@ namespace VelleVo.Classes
                                     }
                                 }
                                 dt.TableName = TableName;
-                                if (ds.Tables.Contains(TableName)) { ds.Tables[TableName].Clear(); }
+                                if (ds.Tables.Contains(TableName)) { ds.Tables.Remove(TableName); }
 
                                 ds.Tables.Add(dt);
                             }
@@ -2113,7 +2113,7 @@ namespace VelleVo.Classes
                                             }
                                         }
                                         dt.TableName = TableName;
-                                        if (ds.Tables.Contains(TableName)) { ds.Tables[TableName].Clear(); }
+                                        if (ds.Tables.Contains(TableName)) { ds.Tables.Remove(TableName); }
 
                                         ds.Tables.Add(dt);
                                     }
@@ -2129,7 +2129,7 @@ namespace VelleVo.Classes
                                         DataTable dt = new DataTable(TableName);
                                         dt = objPES.ExecuteCode((DataTable)ds.Tables["ParaQueryMaster"], "VB", ds.Tables["QueryMaster"].Rows[0]["Query"].ToString(), strTlyWPConStr, 7, "");
                                         dt.TableName = TableName;
-                                        if (ds.Tables.Contains(TableName)) { ds.Tables[TableName].Clear(); }
+                                        if (ds.Tables.Contains(TableName)) { ds.Tables.Remove(TableName); }
 
                                         ds.Tables.Add(dt);
                                         objPES = null;
@@ -2150,6 +2150,7 @@ namespace VelleVo.Classes
                                         // Replacing Parameters in Query String
                                         if (ds.Tables["ParaQueryMaster"].Rows.Count != 0)
                                         {
+                                            if (strQuery.Contains("''")) { strQuery = strQuery.Replace("''", "'"); }
                                             foreach (DataRow dr in ds.Tables["ParaQueryMaster"].Rows)
                                             {
                                                 if ((int)dr["ParaType"] != 2)
@@ -2165,7 +2166,6 @@ namespace VelleVo.Classes
                                                 }
                                             }
 
-                                            if (strQuery.Contains("''")) { strQuery = strQuery.Replace("''", "'"); }
                                             if (strQuery.Contains("'{ReportID}'")) { strQuery = strQuery.Replace("'{ReportID}'", "'Default'"); }
                                             if (strQuery.Contains("'{UserID}'")) { strQuery = strQuery.Replace("'{UserID}'", "'" + SqlText(UserId) + "'"); }
                                         }
