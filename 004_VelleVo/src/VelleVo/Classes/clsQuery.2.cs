@@ -157,9 +157,9 @@ namespace VelleVo.Classes
         {
             try
             {
-                if (ds.Tables.Contains("StaticRelation"))
+                if (ds.Tables.Contains("Layout_static"))
                 {
-                    ds.Tables["StaticRelation"].Clear();
+                    ds.Tables["Layout_static"].Clear();
                 }
                 strStaticQuery = "Select * From Layout_Static Where Rptid='" + QuoteSql(RptId) + "' and DomainId=" + DomainId + "";
                 clsData.GetDataSet("OLEDB", ds, strStaticQuery, conStr, "Layout_static");
@@ -560,7 +560,7 @@ namespace VelleVo.Classes
             try
             {
                 cmdStr = "Select Count(*) from UserServerRights where UserID = " + UserId + " and ServerID = " + ServerId + "";
-                rowcount = (int)clsData.ExecuteCmdScalar("OLEDB", cmdStr, str);
+                rowcount = Convert.ToInt32(clsData.ExecuteCmdScalar("OLEDB", cmdStr, str));
 
             }
             catch (Exception)
@@ -581,7 +581,7 @@ namespace VelleVo.Classes
                 {
                     if (Backend == (int)clsMain.DataBase.Oracle)
                     {
-                        cmdStr = "insert into UserServerRights(ServerID, UserID, ServerRights, OwnerUser,CreatedDateTime,LastModifiedUserID,LastModifiedDateTime) values (" + ServerId + "," + UserId + ",'" + QuoteSql(rights) + "'," + LoginUserID + ",'TIMESTAMP '" + System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "'," + LoginUserID + ",'TIMESTAMP '" + System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "')";
+                        cmdStr = "insert into UserServerRights(ServerID, UserID, ServerRights, OwnerUser,CreatedDateTime,LastModifiedUserID,LastModifiedDateTime) values (" + ServerId + "," + UserId + ",'" + QuoteSql(rights) + "'," + LoginUserID + ",TIMESTAMP '" + System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "'," + LoginUserID + ",TIMESTAMP '" + System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "')";
                         clsData.ExecuteCommand("OLEDB", cmdStr, str);
                     }
                     else if (Backend == (int)clsMain.DataBase.MSSQL)
@@ -594,7 +594,7 @@ namespace VelleVo.Classes
                 {
                     if (Backend == (int)clsMain.DataBase.Oracle)
                     {
-                        cmdStr = "update UserServerRights set ServerRights = '" + QuoteSql(rights) + "',LastModifiedUserID = " + LoginUserID + ",LastModifiedDateTime = 'TIMESTAMP '" + System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "' where ServerID = " + ServerId + " and UserID = " + UserId + "";
+                        cmdStr = "update UserServerRights set ServerRights = '" + QuoteSql(rights) + "',LastModifiedUserID = " + LoginUserID + ",LastModifiedDateTime = TIMESTAMP '" + System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "' where ServerID = " + ServerId + " and UserID = " + UserId + "";
                         clsData.ExecuteCommand("OLEDB", cmdStr, str);
                     }
                     else if (Backend == (int)clsMain.DataBase.MSSQL)
