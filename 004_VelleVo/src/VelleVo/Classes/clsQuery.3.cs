@@ -251,7 +251,8 @@ namespace VelleVo.Classes
             {
                 cmdStr = "Select Max(TrendImgID) from KPITrendImages";
 
-                KPIID = Convert.ToInt32(clsData.ExecuteCmdScalar("OLEDB", cmdStr, str));
+                object maxId = clsData.ExecuteCmdScalar("OLEDB", cmdStr, str);
+                KPIID = maxId == DBNull.Value ? 0 : Convert.ToInt32(maxId);
             }
             catch (Exception)
             {
