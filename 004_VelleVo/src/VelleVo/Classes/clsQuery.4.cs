@@ -72,13 +72,13 @@ namespace VelleVo.Classes
 
                         foreach (var item in StrOpt.Split(';'))
                         {
-                            if (item.Split('=').ToString() == "Data Source")
+                            if (item.Split('=')[0].Trim() == "Data Source")
                                 MySQLConnectionString = "DataBase= " + item.Split('=')[1].ToString() + ";";
-                            if (item.Split('=').ToString() == "User ID")
+                            if (item.Split('=')[0].Trim() == "User ID")
                                 MySQLConnectionString += "User Id= " + item.Split('=')[1].ToString() + ";";
-                            if (item.Split('=').ToString() == "Password")
+                            if (item.Split('=')[0].Trim() == "Password")
                                 MySQLConnectionString += "Password= " + item.Split('=')[1].ToString() + ";";
-                            if (item.Split('=').ToString() == "Location")
+                            if (item.Split('=')[0].Trim() == "Location")
                                 MySQLConnectionString += "Server= " + item.Split('=')[1].ToString() + ";";
                         }
 
@@ -225,7 +225,7 @@ namespace VelleVo.Classes
                             Qstr = ds.Tables["QueryMaster"].Rows[0]["Query"].ToString().Trim();
                             string[] getParaNames = Qstr.Split(' ');
 
-                            if (getParaNames[0].IndexOf("ORCL_") > 0)
+                            if (getParaNames[0].StartsWith("ORCL_"))
                             {
                                 getParaNames[0] = getParaNames[0].Substring(5);
                             }
@@ -243,7 +243,7 @@ namespace VelleVo.Classes
                                     if ((int)dr["ParaType"] == 1)
                                     {
                                         OracleParameter ds1 = new OracleParameter();
-                                        ds1.ParameterName = "ParaName";
+                                        ds1.ParameterName = dr["ParaName"].ToString().Trim();
                                         ds1.Value = dr["ParaValue"];
                                         ORACLEcmd.Parameters.Add(ds1);
 
@@ -252,7 +252,7 @@ namespace VelleVo.Classes
                                     {
                                         OracleParameter ds1 = new OracleParameter();
                                         ds1.OracleType = OracleType.DateTime;
-                                        ds1.ParameterName = "ParaName";
+                                        ds1.ParameterName = dr["ParaName"].ToString().Trim();
                                         if (dr["ParaValue"] == null)
                                             ds1.Value = DateTime.Now.ToString();
                                         else
@@ -264,7 +264,7 @@ namespace VelleVo.Classes
                                     {
                                         OracleParameter ds1 = new OracleParameter();
                                         ds1.OracleType = OracleType.VarChar;
-                                        ds1.ParameterName = "ParaName";
+                                        ds1.ParameterName = dr["ParaName"].ToString().Trim();
                                         ds1.Value = dr["ParaValue"];
                                         ORACLEcmd.Parameters.Add(ds1);
                                     }
@@ -335,6 +335,7 @@ namespace VelleVo.Classes
                             ORACLEcmd.Parameters.Add(ORAprm).Direction = ParameterDirection.Output;
                             OracleDataAdapter ORAda1 = new OracleDataAdapter(ORACLEcmd);
                             ORAda1.Fill(ds, 0, TopRow, TableName);
+                            clsConstants.ORACLEcon.Close();
                         }
                     }
 
@@ -553,7 +554,7 @@ namespace VelleVo.Classes
                     dt.TableName = TableName;
 
                     if (ds.Tables.Contains(TableName) == true)
-                        ds.Tables[TableName].Clear();
+                        ds.Tables.Remove(TableName);
 
                     ds.Tables.Add(dt);
 
@@ -583,7 +584,7 @@ namespace VelleVo.Classes
                         dt.TableName = TableName;
 
                         if (ds.Tables.Contains(TableName) == true)
-                            ds.Tables[TableName].Clear();
+                            ds.Tables.Remove(TableName);
 
                         ds.Tables.Add(dt);
                      
@@ -606,7 +607,7 @@ namespace VelleVo.Classes
                         dt.TableName = TableName;
 
                         if (ds.Tables.Contains(TableName) == true)
-                            ds.Tables[TableName].Clear();
+                            ds.Tables.Remove(TableName);
 
                         ds.Tables.Add(dt);
 
