@@ -71,7 +71,7 @@ namespace VelleVo.Classes
             try
             {
                 OLEDBConn.Open();
-                myTrans = OLEDBConn.BeginTransaction(System.Data.IsolationLevel.Chaos);
+                myTrans = OLEDBConn.BeginTransaction(System.Data.IsolationLevel.ReadCommitted);
                 if (OLEDBConn.State == ConnectionState.Open)
                 {
                     OleDbCommand cmd = new OleDbCommand("Delete from UserMaster where UserID=" + selUserID, OLEDBConn);
@@ -649,14 +649,16 @@ namespace VelleVo.Classes
             try
             {
                 string deleteQuery = "";
-                OleDbConnection myConnection = new OleDbConnection(connStr);
-                myConnection.Open();
-                if (myConnection.State == ConnectionState.Open)
+                using (OleDbConnection myConnection = new OleDbConnection(connStr))
                 {
-                    deleteQuery = "Delete from " + tableName + " where " + colName + " = ? and UserID = " + userID;
-                    OleDbCommand deletecmd = new OleDbCommand(deleteQuery, myConnection);
-                    deletecmd.Parameters.AddWithValue("?", (object)id ?? DBNull.Value);
-                    deletecmd.ExecuteNonQuery();
+                    myConnection.Open();
+                    if (myConnection.State == ConnectionState.Open)
+                    {
+                        deleteQuery = "Delete from " + tableName + " where " + colName + " = ? and UserID = " + userID;
+                        OleDbCommand deletecmd = new OleDbCommand(deleteQuery, myConnection);
+                        deletecmd.Parameters.AddWithValue("?", (object)id ?? DBNull.Value);
+                        deletecmd.ExecuteNonQuery();
+                    }
                 }
             }
             catch (Exception)
