@@ -65,6 +65,13 @@ namespace VelleVo.Classes
             {
                 throw;
             }
+            finally
+            {
+                if (clsConstants.OLEDBcon != null)
+                {
+                    clsConstants.OLEDBcon.Close();
+                }
+            }
         }
         #endregion
     }
