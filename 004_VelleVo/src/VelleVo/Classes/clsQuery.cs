@@ -56,7 +56,7 @@ namespace VelleVo.Classes
             try
             {
                 StrDomain = "Select * From DomainMaster Where DomainParentId=" + DomainId;
-                Isparent = (int)clsData.ExecuteCommand("OLEDB", StrDomain, conStr);
+                Isparent = Convert.ToInt32(clsData.GetDataTable("OLEDB", new DataTable(), StrDomain, conStr, "DomainMaster"));
                 if (Isparent == 0)
                 {
                     //Don't delete the UserRights if the Login user is Administrator
@@ -230,7 +230,7 @@ namespace VelleVo.Classes
             int MaxDomainID = 0; ;
             try
             {
-                MaxDomainID = (int)clsData.ExecuteCmdScalar("OLEDB", "Select DomainId from DomainMaster Where DomainId>" + ParentDomainId + " and domainName='" + SqlText(DomainName) + "'", conStr);
+                MaxDomainID = Convert.ToInt32(clsData.ExecuteCmdScalar("OLEDB", "Select DomainId from DomainMaster Where DomainId>" + ParentDomainId + " and domainName='" + SqlText(DomainName) + "'", conStr));
             }
             catch (Exception ex)
             {
@@ -244,7 +244,7 @@ namespace VelleVo.Classes
             int RecCount;
             try
             {
-                RecCount = (int)clsData.ExecuteCommand("OLEDB", "Select * from UserRights Where DomainID=" + DomainId, conStr);
+                RecCount = Convert.ToInt32(clsData.GetDataTable("OLEDB", new DataTable(), "Select * from UserRights Where DomainID=" + DomainId, conStr, "UserRights"));
 			}
             catch (Exception ex)
             {
@@ -478,7 +478,8 @@ namespace VelleVo.Classes
             try
             {
                 strUserGroup = "select Max(UserGroupId) from UserGroupMaster";
-                MaxID = (int)clsData.ExecuteCmdScalar("OLEDB", strUserGroup, conStr);
+                object result = clsData.ExecuteCmdScalar("OLEDB", strUserGroup, conStr);
+                MaxID = result == System.DBNull.Value ? 0 : (int)result;
             }
             catch (Exception ex)
             {
