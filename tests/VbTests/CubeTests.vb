@@ -6,7 +6,7 @@ Imports Cube
 Public Class CubeTests
     Private ReadOnly book As String = CubePerson.Workbook()
 
-    ''' <summary>New report from a workbook (C2): the wizard, then the pivot of the workbook's data, exported to text.</summary>
+    ''' <summary>New report from a workbook: the wizard, then the pivot of the workbook's data, exported to text.</summary>
     <Fact>
     Public Sub NewReportFromAWorkbookShowsItsDataSummarised()
         Dim export = Path.ChangeExtension(book, ".txt")
@@ -28,7 +28,7 @@ Public Class CubeTests
         File.Delete(export)
     End Sub
 
-    ''' <summary>Save with data (C5), then Open (C4): the fields, their areas and the summary type come back.</summary>
+    ''' <summary>Save with data, then Open: the fields, their areas and the summary type come back.</summary>
     <Fact>
     Public Sub ASavedReportReopensAsSaved()
         Dim saved = Path.ChangeExtension(book, ".xml")
@@ -79,7 +79,7 @@ Public Class CubeTests
         CubePerson.AddToCube(main, "Amount", "DataArea")
     End Sub
 
-    ''' <summary>Style conditions (C9): the dialog's condition colours the cells, is listed, and is kept in the report.</summary>
+    ''' <summary>Style conditions: the dialog's condition colours the cells, is listed, and is kept in the report.</summary>
     <Fact>
     Public Sub AStyleConditionIsListedAndKeptInTheReport()
         Using person As New CubePerson("btn_New", book), main As New frmMain()
@@ -95,7 +95,7 @@ Public Class CubeTests
         End Using
     End Sub
 
-    ''' <summary>Exports (C11): HTML, PDF and Excel files hold the pivot's cells.</summary>
+    ''' <summary>Exports: HTML, PDF and Excel files hold the pivot's cells.</summary>
     <Fact>
     Public Sub ExportsHoldThePivotsCells()
         Dim files = {".html", ".pdf", ".xls"}.Select(Function(x) Path.ChangeExtension(book, x)).ToArray()
@@ -119,7 +119,7 @@ Public Class CubeTests
         Next
     End Sub
 
-    ''' <summary>View toggles (C14): row grand totals off and on; expand all becomes collapse all and back.</summary>
+    ''' <summary>View toggles: row grand totals off and on; expand all becomes collapse all and back.</summary>
     <Fact>
     Public Sub ViewTogglesChangeThePivot()
         Using person As New CubePerson("btn_New", book), main As New frmMain()
@@ -137,7 +137,7 @@ Public Class CubeTests
         End Using
     End Sub
 
-    ''' <summary>Interval grouping (C7) is saved under the interval's own name and replayed when the report is opened.</summary>
+    ''' <summary>Interval grouping is saved under the interval's own name and replayed when the report is opened.</summary>
     <Fact>
     Public Sub AQuarterGroupingComesBackWithTheReport()
         Dim saved = Path.ChangeExtension(book, ".xml")
@@ -164,7 +164,7 @@ Public Class CubeTests
         File.Delete(saved)
     End Sub
 
-    ''' <summary>Chart (C10): shown, then exported from its menu as a picture and as HTML with its points.</summary>
+    ''' <summary>Chart: shown, then exported from its menu as a picture and as HTML with its points.</summary>
     <Fact>
     Public Sub TheChartIsExportedAsItIsDrawn()
         Dim png = Path.ChangeExtension(book, ".png"), html = Path.ChangeExtension(book, ".htm")
@@ -183,7 +183,7 @@ Public Class CubeTests
         File.Delete(html)
     End Sub
 
-    ''' <summary>Percentage and formula columns (C8): each adds its cells to the pivot.</summary>
+    ''' <summary>Percentage and formula columns: each adds its cells to the pivot.</summary>
     <Fact>
     Public Sub PercentageAndFormulaColumnsAddTheirCells()
         Using person As New CubePerson("btn_New", book), main As New frmMain()
@@ -208,7 +208,7 @@ Public Class CubeTests
         End Using
     End Sub
 
-    ''' <summary>E-mail (C12): the Excel export goes through the mail dialog into the outbox as an attachment.</summary>
+    ''' <summary>E-mail: the Excel export goes through the mail dialog into the outbox as an attachment.</summary>
     <Fact>
     Public Sub AnExportIsMailedWithItsAttachment()
         Dim outbox = Path.Combine(Path.GetTempPath(), "outbox-" & Guid.NewGuid().ToString("N"))
@@ -226,7 +226,7 @@ Public Class CubeTests
         Directory.Delete(outbox, True)
     End Sub
 
-    ''' <summary>Remove from cube (C6): the field leaves the pivot and returns to the fields that can be added.</summary>
+    ''' <summary>Remove from cube: the field leaves the pivot and returns to the fields that can be added.</summary>
     <Fact>
     Public Sub ARemovedFieldLeavesThePivot()
         Using person As New CubePerson("btn_New", book), main As New frmMain()
@@ -240,7 +240,7 @@ Public Class CubeTests
         End Using
     End Sub
 
-    ''' <summary>Panels (C15): runtime customization hides and shows its panel; the source files are named.</summary>
+    ''' <summary>Panels: runtime customization hides and shows its panel; the source files are named.</summary>
     <Fact>
     Public Sub PanelsToggleAndSourceFilesAreNamed()
         Using person As New CubePerson("btn_New", book), main As New frmMain()
@@ -255,7 +255,7 @@ Public Class CubeTests
             Assert.Contains("Selected Files : " & book, person.Messages)
         End Using
     End Sub
-    ''' <summary>Field groups (C6): grouped fields stand together where the first one stands; removing the group offers them again.</summary>
+    ''' <summary>Field groups: grouped fields stand together where the first one stands; removing the group offers them again.</summary>
     <Fact>
     Public Sub AGroupKeepsItsFieldsTogether()
         Using person As New CubePerson("btn_New", book), main As New frmMain()
@@ -279,7 +279,7 @@ Public Class CubeTests
         End Using
     End Sub
 
-    ''' <summary>Summary variation (C7): the added column holds the change from the previous column.</summary>
+    ''' <summary>Summary variation: the added column holds the change from the previous column.</summary>
     <Fact>
     Public Sub ASummaryVariationShowsTheChangeFromThePreviousColumn()
         Using person As New CubePerson("btn_New", book), main As New frmMain()
@@ -293,7 +293,7 @@ Public Class CubeTests
         End Using
     End Sub
 
-    ''' <summary>Sort by summary, top values and display format (C7) are saved and come back on Open (C4); values a top limit hides count in no total.</summary>
+    ''' <summary>Sort by summary, top values and display format are saved and come back on Open; values a top limit hides count in no total.</summary>
     <Fact>
     Public Sub TopValuesSortAndFormatComeBackWithTheReport()
         Dim saved = Path.ChangeExtension(book, ".xml")
@@ -330,7 +330,7 @@ Public Class CubeTests
         File.Delete(saved)
     End Sub
 
-    ''' <summary>Multiple totals (C7): a row field with a field nested in it shows five totals per value, then its one total again.</summary>
+    ''' <summary>Multiple totals: a row field with a field nested in it shows five totals per value, then its one total again.</summary>
     <Fact>
     Public Sub MultipleTotalsAreShownAndHidden()
         Using person As New CubePerson("btn_New", book), main As New frmMain()
@@ -349,7 +349,7 @@ Public Class CubeTests
         End Using
     End Sub
 
-    ''' <summary>Filter information (C15): each filter is listed as it changes, and filters come back on Open (C4).</summary>
+    ''' <summary>Filter information: each filter is listed as it changes, and filters come back on Open.</summary>
     <Fact>
     Public Sub FiltersAreListedAndComeBackWithTheReport()
         Dim saved = Path.ChangeExtension(book, ".xml")
@@ -374,7 +374,7 @@ Public Class CubeTests
         File.Delete(saved)
     End Sub
 
-    ''' <summary>Edit formula column (C8): the formula is changed and the cells follow; removed, the column leaves the pivot.</summary>
+    ''' <summary>Edit formula column: the formula is changed and the cells follow; removed, the column leaves the pivot.</summary>
     <Fact>
     Public Sub AFormulaColumnIsUpdatedAndRemoved()
         Using person As New CubePerson("btn_New", book), main As New frmMain()

@@ -3,7 +3,7 @@ Imports FileReader
 Imports NPOI.SS.UserModel
 Imports NPOI.XSSF.UserModel
 
-''' <summary>The Excel import wizard (F4) and its silent replay (F5).</summary>
+''' <summary>The Excel import wizard and its silent replay.</summary>
 Public Class ErTests
     Implements IDisposable
     Private ReadOnly book As String = Path.Combine(Path.GetTempPath(), "er-" & Guid.NewGuid().ToString("N") & ".xlsx")

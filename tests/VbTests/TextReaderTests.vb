@@ -1,6 +1,6 @@
 Imports FileReader
 
-''' <summary>The text import wizard (F1 to F3), driven through its own buttons.</summary>
+''' <summary>The text import wizard, driven through its own buttons.</summary>
 Public Class TextReaderTests
     Implements IDisposable
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "textreader-" & Guid.NewGuid().ToString("N"))

@@ -1,7 +1,7 @@
 Imports DevExpress.XtraEditors
 Imports FileReader
 
-''' <summary>The XML import wizard (F6), driven through its own buttons.</summary>
+''' <summary>The XML import wizard, driven through its own buttons.</summary>
 Public Class XmlViewerTests
     <Fact>
     Public Sub ChosenTableOfTheFileBecomesTheViewerWithTypesAndSkippedColumns()

@@ -9,7 +9,7 @@ using Xunit;
 
 namespace VelleVo.Tests
 {
-    /// <summary>D2 (a saved definition reopened) and D3 (the level designer), driven through the forms.</summary>
+    /// <summary>A saved definition reopened, and the level designer, driven through the forms.</summary>
     public class LevelDesignerTests
     {
         const string SavedConnection = "Provider=SQLOLEDB.1;Password=s3cret;Persist Security Info=True;User ID=reporter;Initial Catalog=Sales;Data Source=reports-server";

@@ -6,7 +6,7 @@ using Xunit;
 
 namespace VelleVo.Tests
 {
-    /// <summary>D1: a new connection through the Data Link dialog, as Cube and View ask for it.</summary>
+    /// <summary>A new connection through the Data Link dialog, as Cube and View ask for it.</summary>
     public class ServerConnectivityTests
     {
         /// <summary>A person fills the Data Link dialog and presses OK.</summary>

@@ -361,7 +361,7 @@ namespace VelleVo.Classes
                     if (!(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[_with1]["QueryID"] is DBNull))
                     {
                         CurrentLevelRows = clsCommonReportFun.dsRpt.Tables["QueryMaster"].Select("QueryId=" + Convert.ToString(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[_with1]["QueryID"]));
-                        //Bugid: 3998-assigning modified query
+                        //assigning modified query
                         //if default query is not having any error while opening the report userdefined query passed as input
                         if (CurrentLevelRows.Length > 0)
                         {
@@ -583,7 +583,6 @@ namespace VelleVo.Classes
                         string[] strtest = null;
                         strfilename = clsConstants.AppFileName;
                         strtest = Strings.Split(strfilename, ".", -1, CompareMethod.Binary);
-                        //Bug ID: 4632
                         strfilename = "";
                         int i = 0;
                         for (i = 0; i <= strtest.Length - 2; i++)
