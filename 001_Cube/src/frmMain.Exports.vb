@@ -189,9 +189,9 @@ Partial Public Class frmMain
                 If callflag <> "Email" Then
                     OpenFile(fileName)
                 Else
-                    ' XtraForm2 sends the mail. The file is deleted afterwards whether it was sent
+                    ' frmSendEmail sends the mail. The file is deleted afterwards whether it was sent
                     ' or cancelled, so in e-mail mode the export is only temporary.
-                    Dim msgfrm As New XtraForm2
+                    Dim msgfrm As New frmSendEmail
                     msgfrm.str_FileName = fileName.ToString()
                     msgfrm.ShowDialog()
                     If msgfrm.DialogResult = Windows.Forms.DialogResult.Cancel Then

@@ -57,7 +57,7 @@ Partial Public Class FrmView
                 PrintableComponentLink1.CreateDocument()
                 PrintableComponentLink1.PrintingSystem.ExportToPdf(filePath)
 
-                Dim xfrm As New XtraForm2
+                Dim xfrm As New frmSendEmail
                 xfrm.str_FileName = filePath.ToString
 
                 xfrm.ShowDialog()
@@ -98,7 +98,7 @@ Partial Public Class FrmView
                 ' The grid's rows go through the comma-separated text provider set up above.
                 ExportTo(exporter, False)
 
-                Dim xfrm As New XtraForm2
+                Dim xfrm As New frmSendEmail
                 xfrm.str_FileName = filepath.ToString
 
                 xfrm.ShowDialog()

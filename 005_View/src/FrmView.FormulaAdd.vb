@@ -367,7 +367,7 @@ Partial Public Class FrmView
             Dim Formulaname As String
             Dim grid As GridView = MyGrid.MainView
             Dim MyFormulaName As String = Trim(cboType.EditValue)
-            Dim frm As New Form1(grid, txtbtnFormulas.Text, MyFormulaName, dsRpt.Tables("Viewer"), "")
+            Dim frm As New frmFormulaBuilder(grid, txtbtnFormulas.Text, MyFormulaName, dsRpt.Tables("Viewer"), "")
             Dim sKey As String
             sKey = frm.ShowDialog
             ' The formula is replaced only when the dialog returns OK. Cancel keeps the earlier

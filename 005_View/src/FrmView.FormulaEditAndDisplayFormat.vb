@@ -7,7 +7,7 @@ Partial Public Class FrmView
     Private Sub txtBtnFormulaEdit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles txtBtnFormulaEdit.Click
         Try
             Dim dk As New Object
-            Dim frm As Form1
+            Dim frm As frmFormulaBuilder
             If cboFormulaList.EditValue Is Nothing Then Exit Sub
             ' An empty report type means level mode: the formula is edited against the level's own
             ' table. Otherwise it is edited against the main view and the "Viewer" table.
@@ -15,7 +15,7 @@ Partial Public Class FrmView
                 Dim gvw As GridView
                 gvw = MyGrid.MainView
 
-                frm = New Form1(gvw, txtBtnFormulaEdit.Text, Trim(txtFormulaType.Text), dsRpt.Tables("Viewer"), cboFormulaList.EditValue.FieldName.ToString)
+                frm = New frmFormulaBuilder(gvw, txtBtnFormulaEdit.Text, Trim(txtFormulaType.Text), dsRpt.Tables("Viewer"), cboFormulaList.EditValue.FieldName.ToString)
                 Dim ret As String = frm.ShowDialog()
                 ' Only OK copies the edited formula back. Cancelling leaves the text box
                 ' unchanged.
@@ -30,7 +30,7 @@ Partial Public Class FrmView
                 ' An unknown level name gives Nothing, so no editor is opened.
                 If dk Is Nothing Then Exit Sub
 
-                frm = New Form1(dk, txtBtnFormulaEdit.Text, Trim(txtFormulaType.Text), dsRpt.Tables(str), cboFormulaList.EditValue.FieldName.ToString)
+                frm = New frmFormulaBuilder(dk, txtBtnFormulaEdit.Text, Trim(txtFormulaType.Text), dsRpt.Tables(str), cboFormulaList.EditValue.FieldName.ToString)
                 Dim ret As String = frm.ShowDialog()
                 If frm.DialogResult = DialogResult.OK Then
                     txtBtnFormulaEdit.Text = frm.formulaString

@@ -143,7 +143,7 @@ Partial Public Class FrmView
                     PrintableComponentLink1.PrintingSystem.ExportToXlsx(vFilePath)
                 End If
 
-                Dim frm As New XtraForm2
+                Dim frm As New frmSendEmail
                 frm.str_FileName = vFilePath.ToString()
                 frm.ShowDialog()
 
@@ -177,7 +177,7 @@ Partial Public Class FrmView
                 Dim FilePath As FileInfo = New FileInfo(vFilePath)
                 ExportTo(New ExportXmlProvider(vFilePath), False)
 
-                Dim frm As New XtraForm2
+                Dim frm As New frmSendEmail
                 frm.str_FileName = vFilePath.ToString()
                 frm.ShowDialog()
 
@@ -208,7 +208,7 @@ Partial Public Class FrmView
 
                 PrintableComponentLink1.PrintingSystem.ExportToHtml(vFilePath)
 
-                Dim frm As New XtraForm2
+                Dim frm As New frmSendEmail
                 frm.str_FileName = vFilePath.ToString()
                 frm.ShowDialog()
 
@@ -271,8 +271,8 @@ Partial Public Class FrmView
             Next
 
             str = str + "</tr>" + "</table>" & "</body>" & "</html>"
-            Dim frm As XtraForm2
-            frm = New XtraForm2()
+            Dim frm As frmSendEmail
+            frm = New frmSendEmail()
             frm.str_FileName = ""
             ' With withCont set and no file name, the form receives the HTML table as message
             ' content instead of an attachment.
@@ -308,7 +308,7 @@ Partial Public Class FrmView
 
                 PrintableComponentLink1.PrintingSystem.ExportToText(vFilePath)
 
-                Dim frm As New XtraForm2
+                Dim frm As New frmSendEmail
                 frm.str_FileName = vFilePath.ToString()
                 frm.ShowDialog()
 

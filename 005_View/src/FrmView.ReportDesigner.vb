@@ -40,7 +40,7 @@ Partial Public Class FrmView
             ' MainView and the viewer table.
             If System.Convert.ToString(cln_Data.AppRptType) <> "" Then
                 Dim View As GridView = CType(MyGrid.MainView, GridView)
-                Dim frm As New Form1(View, txtbtnFormula.Text, Trim(cboType.EditValue), dsRpt.Tables("viewer"), "")
+                Dim frm As New frmFormulaBuilder(View, txtbtnFormula.Text, Trim(cboType.EditValue), dsRpt.Tables("viewer"), "")
                 Dim flagForm As String = frm.ShowDialog()
                 If frm.DialogResult = Windows.Forms.DialogResult.OK Then
                     txtbtnFormula.Text = frm.formulaString
@@ -64,7 +64,7 @@ Partial Public Class FrmView
                     ' the loop has reached.
                     If cboLevelFormulaColumn.SelectedIndex = 0 Then
                         View = CType(MyGrid.MainView, GridView)
-                        Dim frmLevel As New Form1(View, txtbtnFormula.Text, Trim(cboType.EditValue), dsRpt.Tables(Trim(View.Name)), "")
+                        Dim frmLevel As New frmFormulaBuilder(View, txtbtnFormula.Text, Trim(cboType.EditValue), dsRpt.Tables(Trim(View.Name)), "")
                         Dim flagForm As String = frmLevel.ShowDialog()
                         If frmLevel.DialogResult = Windows.Forms.DialogResult.OK Then
                             txtbtnFormula.Text = frmLevel.formulaString
@@ -74,7 +74,7 @@ Partial Public Class FrmView
                         End If
                         Exit For
                     ElseIf ViewId = Trim(dr(0)("RptLevelId")) Then
-                        Dim obj As Form1 = New Form1(GetLevelByID(View.Name), txtbtnFormula.Text, Trim(cboType.EditValue), dsRpt.Tables(Trim(View.Name)), "")
+                        Dim obj As frmFormulaBuilder = New frmFormulaBuilder(GetLevelByID(View.Name), txtbtnFormula.Text, Trim(cboType.EditValue), dsRpt.Tables(Trim(View.Name)), "")
                         Dim flag1 As String = obj.ShowDialog()
                         If obj.DialogResult = Windows.Forms.DialogResult.OK Then
                             txtbtnFormula.Text = obj.formulaString

@@ -53,7 +53,7 @@ Public NotInheritable Class CubePerson
                 Case "frmStyleConditions"
                     Dim styles = f
                     styles.BeginInvoke(New MethodInvoker(Sub() CubePerson.StyleCondition(styles)))
-                Case "XtraForm2"
+                Case "frmSendEmail"
                     Dialogs.Find(Of TextEdit)(f, "txt_To").Text = "boss@example.com"
                     Dialogs.Find(Of TextEdit)(f, "txt_subject").Text = "Cube report"
                     Dim send = Dialogs.Find(Of SimpleButton)(f, "btn_Send")

@@ -137,7 +137,7 @@ Public Class ViewTests
     Public Sub FormulaColumnBuiltInTheDialogIsAddedAndRemoved()
         Using person As New ViewPerson(), form = Open(saved, person)
             Dialogs.Expand(form, "FormulaColumn")
-            person.OnForm("Form1") = Sub(f)
+            person.OnForm("frmFormulaBuilder") = Sub(f)
                                          Dialogs.Part(Of TextEdit)(f, "txtFormula").Text = "[Amount] * 2"
                                          Click(f, "btnOk")
                                      End Sub
@@ -261,7 +261,7 @@ Public Class ViewTests
                                              Dialogs.Part(Of TextBox)(f, "txtSeperator").Text = ";"
                                              Click(f, "OK_Button")
                                          End Sub
-            person.OnForm("XtraForm2") = Sub(f)
+            person.OnForm("frmSendEmail") = Sub(f)
                                              Dialogs.Part(Of TextEdit)(f, "txt_To").Text = "boss@example.com"
                                              Dialogs.Part(Of TextEdit)(f, "txt_subject").Text = "Sales"
                                              Dialogs.Part(Of MemoEdit)(f, "me_draft").Text = "See the sheet."

@@ -2,7 +2,7 @@ Imports Microsoft.Office.Interop
 Imports System.IO.IsolatedStorage
 Imports System.IO
 Imports DevExpress.XtraEditors
-Public Class XtraForm2
+Public Class frmSendEmail
 
     ''' <summary>
     ''' The Outlook application is created when the form is constructed, so construction needs
@@ -15,7 +15,7 @@ Public Class XtraForm2
     Public withCont As Boolean
     Public strHtml As String = ""
 
-    Private Sub XtraForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSendEmail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ns = ol.GetNamespace("MAPI")
             ns.Logon(, , True, True)

@@ -11,7 +11,7 @@ Imports Report_Query_Designer
 ''' A dialog that builds a formula over the columns of myview, checked against the column types in
 ''' tab. The result is read from formulaString after the dialog closes with OK.
 ''' </summary>
-Public Class Form1
+Public Class frmFormulaBuilder
     Dim myview As GridView
     ''' <summary>
     ''' This is set only by OK. Cancel leaves it as it was.
@@ -38,7 +38,7 @@ Public Class Form1
         formulaName = forName
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmFormulaBuilder_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' The single root node. Every column becomes its child, so columns sit at level 1.
             Dim node As New TreeNode
@@ -143,7 +143,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmFormulaBuilder_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Try
         Catch ex As Exception
             MessageBox.Show(ex.Message, "View", MessageBoxButtons.OK, MessageBoxIcon.Error)

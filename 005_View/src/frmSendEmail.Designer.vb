@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class XtraForm2
+Partial Class frmSendEmail
     Inherits DevExpress.XtraEditors.XtraForm
 
     'Form overrides dispose to clean up the component list.
@@ -20,7 +20,7 @@ Partial Class XtraForm2
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(XtraForm2))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSendEmail))
         Me.PanelControl1 = New DevExpress.XtraEditors.PanelControl()
         Me.txt_subject = New DevExpress.XtraEditors.TextEdit()
         Me.txt_bcc = New DevExpress.XtraEditors.TextEdit()
@@ -178,7 +178,7 @@ Partial Class XtraForm2
         '
         Me.ep.ContainerControl = Me
         '
-        'XtraForm2
+        'frmSendEmail
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -187,7 +187,7 @@ Partial Class XtraForm2
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "XtraForm2"
+        Me.Name = "frmSendEmail"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Send Email . . . ."
