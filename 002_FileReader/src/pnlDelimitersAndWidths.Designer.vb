@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class PNL3
+Partial Class pnlDelimitersAndWidths
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -264,7 +264,7 @@ Partial Class PNL3
         Me.btn_btnPreviewFixedData.TabIndex = 6
         Me.btn_btnPreviewFixedData.Text = "Click here to load  data"
         '
-        'PNL3
+        'pnlDelimitersAndWidths
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -275,7 +275,7 @@ Partial Class PNL3
         Me.Controls.Add(Me.btn_Next)
         Me.Controls.Add(Me.btn_Back)
         Me.Controls.Add(Me.btn_Cancel)
-        Me.Name = "PNL3"
+        Me.Name = "pnlDelimitersAndWidths"
         Me.Text = "PNL3"
         CType(Me.pnlThreeA, System.ComponentModel.ISupportInitialize).EndInit()
         Me.pnlThreeA.ResumeLayout(False)

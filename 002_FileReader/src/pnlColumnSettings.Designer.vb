@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class pnl_four4
+Partial Class pnlColumnSettings
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -201,14 +201,14 @@ Partial Class pnl_four4
         Me.dgv_DataPreview.Size = New System.Drawing.Size(470, 161)
         Me.dgv_DataPreview.TabIndex = 0
         '
-        'pnl_four4
+        'pnlColumnSettings
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(696, 388)
         Me.Controls.Add(Me.grp_Datapreview)
         Me.Controls.Add(Me.pnlfour)
-        Me.Name = "pnl_four4"
+        Me.Name = "pnlColumnSettings"
         Me.Text = "pnlfour"
         CType(Me.pnlfour, System.ComponentModel.ISupportInitialize).EndInit()
         Me.pnlfour.ResumeLayout(False)

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Controls are built in the designer partial; pnlfour and grp_Datapreview start hidden.
 ''' </summary>
-Public Class pnl_four4
+Public Class pnlColumnSettings
 
 End Class

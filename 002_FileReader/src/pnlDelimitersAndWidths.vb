@@ -1,13 +1,13 @@
 Imports DevExpress.XtraEditors
 Imports DevExpress.LookAndFeel
 
-Public Class PNL3
+Public Class pnlDelimitersAndWidths
 
     Private Sub grp_Delimiters_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles grp_Delimiters.Paint
 
     End Sub
 
-    Private Sub PNL3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub pnlDelimitersAndWidths_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         DevExpress.Skins.SkinManager.EnableFormSkins()
         ' Registration must come before SetSkinStyle so the named skin can be found.
         DevExpress.UserSkins.BonusSkins.Register()
