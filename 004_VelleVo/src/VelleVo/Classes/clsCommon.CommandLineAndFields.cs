@@ -30,46 +30,46 @@ namespace VelleVo.Classes
             //************************************************************
 
             _sCommandLinData = CommandLineParameter;
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "RptId")));
+            _sData = ReadCommandParameter(_sCommandLinData, "RptId");
             if (_sData != "") {
                 clsConstants.RptId = _sData;
                 clsConstants.AppRptId = _sData;
             }
 
             ////StartDate
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "SDate")));
+            _sData = ReadCommandParameter(_sCommandLinData, "SDate");
             if (_sData != "") {
                 clsConstants.sDate = Convert.ToDateTime(_sData);
                 clsConstants.AppSDate = Convert.ToDateTime(_sData);
             }
 
             ////Enddate
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "EDate")));
+            _sData = ReadCommandParameter(_sCommandLinData, "EDate");
             if (_sData != "") {
                 clsConstants.EDate = Convert.ToDateTime(_sData);
                 clsConstants.AppEDate = Convert.ToDateTime(_sData);
             }
 
             ////DataPath
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "DataPath")));
+            _sData = ReadCommandParameter(_sCommandLinData, "DataPath");
             if (_sData != "") {
                 clsConstants.DataPath = _sData;
                 clsConstants.AppDataPath = _sData;
             }
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "Query")));
+            _sData = ReadCommandParameter(_sCommandLinData, "Query");
             if (!string.IsNullOrEmpty(_sData)) {
                 clsConstants.Query = _sData;
                 clsConstants.AppQuery = _sData;
             }
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "File")));
+            _sData = ReadCommandParameter(_sCommandLinData, "File");
             if (!string.IsNullOrEmpty(_sData)) {
                 clsConstants.File = _sData;
                 clsConstants.AppFile = _sData;
             }
             //'DataServerName
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "DataServerName")));
+            _sData = ReadCommandParameter(_sCommandLinData, "DataServerName");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.DataServerName = Strings.Trim(_sData);
             } else {
@@ -77,7 +77,7 @@ namespace VelleVo.Classes
             }
 
             //'Exchange Format Typ
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "FormatTyp")));
+            _sData = ReadCommandParameter(_sCommandLinData, "FormatTyp");
 
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.FormatTyp = _sData;
@@ -87,7 +87,7 @@ namespace VelleVo.Classes
 
 
             //'Exchange Email Typ
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "EmailTyp")));
+            _sData = ReadCommandParameter(_sCommandLinData, "EmailTyp");
 
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.EmailTyp = _sData;
@@ -96,7 +96,7 @@ namespace VelleVo.Classes
 
 
             //'Exchange Email Server Name
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "ExName")));
+            _sData = ReadCommandParameter(_sCommandLinData, "ExName");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.Exname = _sData;
                 clsConstants.AppExname = _sData;
@@ -104,21 +104,21 @@ namespace VelleVo.Classes
 
 
             //'Exchange Email Server User Name
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "UserName")));
+            _sData = ReadCommandParameter(_sCommandLinData, "UserName");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.Usernm = _sData;
                 clsConstants.AppUsernm = _sData;
             }
 
             ///'Company
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "Company")));
+            _sData = ReadCommandParameter(_sCommandLinData, "Company");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.Company = _sData;
                 clsConstants.AppCompany = _sData;
             }
 
             //'Exchange Email Server Name
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "ExSvrName")));
+            _sData = ReadCommandParameter(_sCommandLinData, "ExSvrName");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.ExServerName = _sData;
                 clsConstants.AppExServerName = _sData;
@@ -126,14 +126,14 @@ namespace VelleVo.Classes
 
 
             //'Exchange Email Server Port
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "ExSvrPort")));
+            _sData = ReadCommandParameter(_sCommandLinData, "ExSvrPort");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.SvrPort = _sData;
                 clsConstants.AppSvrPort = _sData;
             }
 
             //'to assign INT schedule id of reports
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "ScheduleID")));
+            _sData = ReadCommandParameter(_sCommandLinData, "ScheduleID");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.ScheduleID = Convert.ToInt32(_sData);
                 clsConstants.AppScheduleID = Convert.ToInt32(_sData);
@@ -141,7 +141,7 @@ namespace VelleVo.Classes
 
 
             //'to check BOOL is mail mass or single
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "IsMassMail")));
+            _sData = ReadCommandParameter(_sCommandLinData, "IsMassMail");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.IsMassMail = Convert.ToBoolean(_sData);
                 clsConstants.AppIsMassMail = Convert.ToBoolean(_sData);
@@ -149,14 +149,14 @@ namespace VelleVo.Classes
 
 
             //'to assign layoutid of report
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "LayoutID")));
+            _sData = ReadCommandParameter(_sCommandLinData, "LayoutID");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.LayoutID = Convert.ToInt32(_sData);
                 clsConstants.AppLayoutID = Convert.ToInt32(_sData);
             }
 
             //'to assign login key for scheduler web service
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "CON1KEY")));
+            _sData = ReadCommandParameter(_sCommandLinData, "CON1KEY");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.CON1KEY = _sData;
                 clsConstants.AppCON1KEY = _sData;
@@ -169,21 +169,21 @@ namespace VelleVo.Classes
 
          
             //'to indicate the task type from schedule
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "TaskType")));
+            _sData = ReadCommandParameter(_sCommandLinData, "TaskType");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.TaskType = _sData;
                 clsConstants.AppTaskType = _sData;
             }
 
             //'to indicate if output is in zip format or not
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "IsZip")));
+            _sData = ReadCommandParameter(_sCommandLinData, "IsZip");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.IsZip = Convert.ToBoolean(_sData);
                 clsConstants.AppIsZip = Convert.ToBoolean(_sData);
             }
 
             //'to indicate report is DEFINITION or SNAPSHOT
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "RptType")));
+            _sData = ReadCommandParameter(_sCommandLinData, "RptType");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.RptType = _sData;
                 clsConstants.AppRptType = _sData;
@@ -191,7 +191,7 @@ namespace VelleVo.Classes
 
 
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "DomainID")));
+            _sData = ReadCommandParameter(_sCommandLinData, "DomainID");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.DomainId = Convert.ToInt32(_sData);
                 clsConstants.DomainID = Convert.ToInt32(_sData);
@@ -206,12 +206,12 @@ namespace VelleVo.Classes
 
             //'String Array Parameters
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "NC_CountS")));
+            _sData = ReadCommandParameter(_sCommandLinData, "NC_CountS");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.NPCountS = Convert.ToInt32(_sData);
                 clsConstants.AppNPCountS = Convert.ToInt32(_sData);
             }
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "NC_ParaS")));
+            _sData = ReadCommandParameter(_sCommandLinData, "NC_ParaS");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.NC_ParaS = Strings.Trim(_sData);
                 clsConstants.NParaS = Strings.Trim(_sData);
@@ -225,12 +225,12 @@ namespace VelleVo.Classes
             clsConstants.AppParaValS = new string[clsConstants.AppNPCountS];
 
             for (i = 0; i <= clsConstants.AppNPCountS - 1; i++) {
-                _sData = ((string)(ReadCommandParameter(_sCommandLinData, Convert.ToString(clsConstants.AppParaS[i]))));
+                _sData = ReadCommandParameter(_sCommandLinData, Convert.ToString(clsConstants.AppParaS[i]));
                 clsConstants.ParaValS[i] = Strings.Trim(_sData);
                 clsConstants.AppParaValS[i] = Strings.Trim(_sData);
             }
             //'Numeric Array Parameters
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "NC_CountN")));
+            _sData = ReadCommandParameter(_sCommandLinData, "NC_CountN");
 
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.NC_CountN = Convert.ToInt32(_sData);
@@ -238,7 +238,7 @@ namespace VelleVo.Classes
                 clsConstants.AppNPCountN = Convert.ToInt32(_sData);
             }
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "NC_ParaN")));
+            _sData = ReadCommandParameter(_sCommandLinData, "NC_ParaN");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.NC_ParaN = Strings.Trim(_sData);
                 clsConstants.NParaN = Strings.Trim(_sData);
@@ -253,19 +253,19 @@ namespace VelleVo.Classes
             clsConstants.AppParaValN = new string[clsConstants.AppNPCountN];
 
             for (i = 0; i <= clsConstants.AppNPCountN - 1; i++) {
-                _sData = ((string)(ReadCommandParameter(_sCommandLinData, clsConstants.ParaN[i])));
+                _sData = ReadCommandParameter(_sCommandLinData, clsConstants.ParaN[i]);
                 clsConstants.ParaValN[i] = Strings.Trim(_sData);
                 clsConstants.AppParaValN[i] = Strings.Trim(_sData);
             }
 
             //'DateTime Array Parameters
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "NC_CountD")));
+            _sData = ReadCommandParameter(_sCommandLinData, "NC_CountD");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.NC_CountD = Convert.ToInt32(_sData);
                 clsConstants.AppNPCountD = Convert.ToInt32(_sData);
             }
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "NC_ParaD")));
+            _sData = ReadCommandParameter(_sCommandLinData, "NC_ParaD");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.NC_ParaD = Strings.Trim(_sData);
                 clsConstants.NParaD = Strings.Trim(_sData);
@@ -279,57 +279,57 @@ namespace VelleVo.Classes
             clsConstants.AppParaValD = new string[clsConstants.AppNPCountD];
 
             for (i = 0; i <= clsConstants.AppNPCountD - 1; i++) {
-                _sData = ((string)(ReadCommandParameter(_sCommandLinData, clsConstants.ParaD[i])));
+                _sData = ReadCommandParameter(_sCommandLinData, clsConstants.ParaD[i]);
                 clsConstants.ParaValD[i] = Strings.Trim(_sData);
                 clsConstants.AppParaValD[i] = Strings.Trim(_sData);
             }
 
             //'END OF DATETIME ARRAY PARAMS
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "IsImported")));
+            _sData = ReadCommandParameter(_sCommandLinData, "IsImported");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.IsImported = Convert.ToBoolean(_sData);
                 clsConstants.AppIsImported = Convert.ToBoolean(_sData);
             }
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "ImportedData")));
+            _sData = ReadCommandParameter(_sCommandLinData, "ImportedData");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.ImportedData = _sData;
                 clsConstants.AppImportedData = _sData;
             }
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "FileName")));
+            _sData = ReadCommandParameter(_sCommandLinData, "FileName");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.FileName = _sData;
                 clsConstants.AppFileName = _sData;
             }
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "IsRolap")));
+            _sData = ReadCommandParameter(_sCommandLinData, "IsRolap");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.isRolap = Convert.ToBoolean(_sData);
             }
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "RowArea")));
+            _sData = ReadCommandParameter(_sCommandLinData, "RowArea");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.RowArea = _sData;
             }
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "DataFunctions")));
+            _sData = ReadCommandParameter(_sCommandLinData, "DataFunctions");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.DataFunctions = _sData;
             }
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "IsDrillDown")));
+            _sData = ReadCommandParameter(_sCommandLinData, "IsDrillDown");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.IsDrillDown = Convert.ToBoolean(_sData);
             }
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "SkinName")));
+            _sData = ReadCommandParameter(_sCommandLinData, "SkinName");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.SkinName = _sData;
                 clsConstants.AppSkinName = _sData;
             }
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "SnapShotID")));
+            _sData = ReadCommandParameter(_sCommandLinData, "SnapShotID");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.SnapShotId = Convert.ToInt32(_sData);
             }
 
-            _sData = ((string)(ReadCommandParameter(_sCommandLinData, "IsDefault")));
+            _sData = ReadCommandParameter(_sCommandLinData, "IsDefault");
             if ((!string.IsNullOrEmpty(_sData))) {
                 clsConstants.IsDefault = Convert.ToBoolean(_sData);
             }

@@ -189,7 +189,7 @@ namespace VelleVo.Classes
                                     object[] _arg = null;
                                     Build_Args((_arg), _paraConfigDSet);
                                     DataTable _DataTable = new DataTable("TestData");
-                                    _DataTable = ProxyWebService.ExecuteCode((DataTable)(_paraConfigDSet.Tables["ParaQueryMaster"]), "C#", QueryForMaster, strConn, 5, "");
+                                    _DataTable = ProxyWebService.ExecuteCode(_paraConfigDSet.Tables["ParaQueryMaster"], "C#", QueryForMaster, strConn, 5, "");
                                     _DataTable.TableName = "TestData";
                                     if ((GetDataTable.Tables.Contains("TestData")))
                                     {
@@ -498,7 +498,7 @@ namespace VelleVo.Classes
                                         object[] _arg = null;
                                         Build_Args((_arg), _paraConfigDSet);
                                         DataTable _DataTable = new DataTable("TestData");
-                                        _DataTable = ProxyWebService.ExecuteCode((DataTable)(_paraConfigDSet.Tables["ParaQueryMaster"]), "C#", QueryForMaster, strConn, 5, "");
+                                        _DataTable = ProxyWebService.ExecuteCode(_paraConfigDSet.Tables["ParaQueryMaster"], "C#", QueryForMaster, strConn, 5, "");
                                         _DataTable.TableName = "TestData";
                                         if ((GetDataTable.Tables.Contains("TestData")))
                                         {

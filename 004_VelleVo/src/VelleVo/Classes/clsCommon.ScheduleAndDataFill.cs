@@ -448,7 +448,7 @@ namespace VelleVo.Classes
 
                                         Build_Args(newArgs, dsPara);
                                         DataTable DtTestData = new DataTable("TestData");
-                                        DtTestData = c.ExecuteCode((System.Data.DataTable)dsPara.Tables["ParaQueryMaster"], "C#", Commandquery, connectionString, 5, "");
+                                        DtTestData = c.ExecuteCode(dsPara.Tables["ParaQueryMaster"], "C#", Commandquery, connectionString, 5, "");
                                         DtTestData.TableName = "TestData";
                                         if (dschk.Tables.Contains("TestData"))
                                         {

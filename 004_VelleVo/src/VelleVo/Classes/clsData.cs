@@ -1283,11 +1283,11 @@ namespace VelleVo.Classes
                                             DataTable dt5 = new DataTable(dr["RptLevelId"].ToString());
                                             if (MyCnType == 5)
                                             {
-                                                dt5 = objPES.ExecuteCode((DataTable)ds2.Tables["ParaQueryMaster"], "C#", ds.Tables["QueryMaster"].Rows[0]["qi_Query"].ToString(), ds.Tables["DataServer"].Rows[0]["ServerConnStr"].ToString(), 5, "");
+                                                dt5 = objPES.ExecuteCode(ds2.Tables["ParaQueryMaster"], "C#", ds.Tables["QueryMaster"].Rows[0]["qi_Query"].ToString(), ds.Tables["DataServer"].Rows[0]["ServerConnStr"].ToString(), 5, "");
                                             }
                                             else
                                             {
-                                                dt5 = objPES.ExecuteCode((DataTable)ds2.Tables["ParaQueryMaster"], "C#", ds.Tables["QueryMaster"].Rows[0]["qi_Query"].ToString(), ds.Tables["DataServer"].Rows[0]["ServerConnStr"].ToString(), 7, "");
+                                                dt5 = objPES.ExecuteCode(ds2.Tables["ParaQueryMaster"], "C#", ds.Tables["QueryMaster"].Rows[0]["qi_Query"].ToString(), ds.Tables["DataServer"].Rows[0]["ServerConnStr"].ToString(), 7, "");
                                             }
                                             dt5.TableName = dr["RptLevelId"].ToString();
                                             if (dsData.Tables.Contains(dr["RptLevelId"].ToString())) { dsData.Tables.Remove(dr["RptLevelId"].ToString()); }
@@ -1481,7 +1481,7 @@ namespace VelleVo.Classes
                     int Value;
                     for (Value = (int)clsConstants.TableId.RptMain; Value <= (int)clsConstants.TableId.PrefsMaster; Value++)
                     {
-                        switch ((int)Value)
+                        switch (Value)
                         {
                             case (int)clsConstants.TableId.ECEReason:
                             case (int)clsConstants.TableId.SqlDefaultReportId:
@@ -2127,7 +2127,7 @@ namespace VelleVo.Classes
                                         object[] Args;
                                         Args = null;
                                         DataTable dt = new DataTable(TableName);
-                                        dt = objPES.ExecuteCode((DataTable)ds.Tables["ParaQueryMaster"], "VB", ds.Tables["QueryMaster"].Rows[0]["Query"].ToString(), strTlyWPConStr, 7, "");
+                                        dt = objPES.ExecuteCode(ds.Tables["ParaQueryMaster"], "VB", ds.Tables["QueryMaster"].Rows[0]["Query"].ToString(), strTlyWPConStr, 7, "");
                                         dt.TableName = TableName;
                                         if (ds.Tables.Contains(TableName)) { ds.Tables.Remove(TableName); }
 
