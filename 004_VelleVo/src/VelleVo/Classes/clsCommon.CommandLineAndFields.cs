@@ -19,7 +19,6 @@ namespace VelleVo.Classes
         {
             string _sData = null;
             string _sCommandLinData = null;
-            string _StrTemp = null;
             int i = 0;
             //***********************************************************
             //Function Name : ReadEXECommand

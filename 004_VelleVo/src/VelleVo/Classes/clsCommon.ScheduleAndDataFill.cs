@@ -245,7 +245,6 @@ namespace VelleVo.Classes
             DataRow[] selectQuery = null;
             DataRow[] selectServer = null;
 
-            OleDbConnection[] OleDBCon = null;
             OleDbConnection[] OleDBCon1 = new OleDbConnection[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
             OdbcConnection[] OdbcCon1 = new OdbcConnection[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
             SqlConnection[] SqlCon = new SqlConnection[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
@@ -253,11 +252,9 @@ namespace VelleVo.Classes
             string[] QueryArray = new string[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
             strid = new string[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
 
-            short CNT = 0;
             string Commandquery = "";
             string CaitTableName = "";
             short I = 0;
-            short J = 0;
 
 
             for (I = 0; I <= clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count - 1; I++)

@@ -1203,7 +1203,6 @@ namespace VelleVo.Classes
                                     case (8):
                                         if (!(bool)ds.Tables["QueryMaster"].Rows[0]["IsOraClient"])
                                         {
-                                            OleDbConnection objCon2 = null;
 
                                             OpenConnection("OLEDB", ds.Tables["DataServer"].Rows[0]["ServerConnStr"].ToString());
                                             if (clsConstants.OLEDBcon.State == System.Data.ConnectionState.Open)
@@ -1274,7 +1273,6 @@ namespace VelleVo.Classes
                                             ProxyExecutionServices objPES = new ProxyExecutionServices();
                                             objPES.Timeout = WSTO;
                                             objPES.Url = ProxyWSPath;
-                                            object[] Args = null;
 
                                             DataSet ds2 = new DataSet();
 

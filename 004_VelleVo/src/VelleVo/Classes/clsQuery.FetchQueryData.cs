@@ -598,7 +598,6 @@ namespace VelleVo.Classes
                      
 
                        
-                        object[] objargs = null;
 
                         DataTable dt = new System.Data.DataTable(TableName);
                         dt = proxyWS.ExecuteCode(ds.Tables["ParaQueryMaster"], "VB", ds.Tables["QueryMaster"].Rows[0]["Query"].ToString(),

@@ -694,7 +694,6 @@ namespace VelleVo.Classes
         {
             try
             {
-                string cmdString = "";
                 OleDbCommand cmd = new OleDbCommand();
                 OleDbDataAdapter da = null;
                 clsData.OpenConnection("OLEDB", conStr);
