@@ -9,7 +9,6 @@ Partial Public Class FrmView
 
     Public Sub TextViewer()
         Try
-            Dim str As String
             Dim clmn As System.Data.DataColumn
             Dim gCol As DevExpress.XtraGrid.Columns.GridColumn
             Dim cnt As Integer

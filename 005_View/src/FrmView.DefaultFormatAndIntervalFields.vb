@@ -16,7 +16,6 @@ Partial Public Class FrmView
 			Dim MyGrdColumn As GridColumn
 			Dim levelView As Object
 			Dim Name As String
-			Dim DispCol As DevExpress.XtraGrid.Views.Grid.GridView
 			' An empty AppRptType means a level must be chosen. levelSelectflag sends the change
 			' to the main view instead of the named level.
 			If Convert.ToString(cln_Data.AppRptType) = "" Then

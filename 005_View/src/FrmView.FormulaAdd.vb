@@ -22,8 +22,6 @@ Partial Public Class FrmView
             Dim dc As DataColumn
             Dim dr As DataRow
             Dim ExistingColNM As String
-            Dim tempformula As String
-            Dim dispfmt As String
             Dim idx As Integer
             Dim scol As GridColumn
             Dim sdr As DataRow
@@ -242,7 +240,6 @@ Partial Public Class FrmView
     End Function
 
     Private Sub savedetails()
-        Dim row As DataRow
         Dim cntr As Short
         Dim cntr1 As Short
         Dim lvname As String
@@ -353,7 +350,6 @@ Partial Public Class FrmView
     ''' This runs when the formula text changes, not on a click, and does nothing for a report type.
     ''' </summary>
     Private Sub txtbtnFormula_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtbtnFormulas.EditValueChanged
-        Dim idx As Integer
 
         Try
             If Trim(txtName.Text) = "" Then
@@ -364,7 +360,6 @@ Partial Public Class FrmView
                 Return
             End If
 
-            Dim Formulaname As String
             Dim grid As GridView = MyGrid.MainView
             Dim MyFormulaName As String = Trim(cboType.EditValue)
             Dim frm As New frmFormulaBuilder(grid, txtbtnFormulas.Text, MyFormulaName, dsRpt.Tables("Viewer"), "")

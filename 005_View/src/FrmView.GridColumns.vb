@@ -5,8 +5,7 @@ Partial Public Class FrmView
         Try
             Dim strMain As String
             Dim pnode As New DevExpress.XtraGrid.GridLevelNode
-            Dim i As Short, j As Integer, k As Integer, drT() As DataRow, levelID As String
-            Dim cln As DevExpress.XtraGrid.Columns.GridColumn
+            Dim i As Short, k As Integer, drT() As DataRow, levelID As String
             Dim level As Short
             Dim ch As DevExpress.XtraGrid.GridLevelNode
             strMain = frmMain.FindParentId(dsRpt)

@@ -35,7 +35,6 @@ Public Class frmCubeOptions
     Public Shared Function GetData(ByVal ds As DataSet) As DataSet
         Dim Qry As String = ""
         Dim constr As String = ""
-        Dim dr As DataRow()
         Dim dscount As DataSet = New DataSet
         Dim Key(10) As String
         Dim CgFg As Boolean = False

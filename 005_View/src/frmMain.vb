@@ -44,7 +44,6 @@ Public Class frmMain
             pnl_one.Visible = False
             pnl_two.Visible = False
             Dim Q As String = ""
-            Dim RName As String
             Dim str As String = ""
             Q = "[RptType=Excel]"
             ' If no value is read, RptType and AppRptType keep whatever they held before, while
@@ -97,7 +96,6 @@ Public Class frmMain
     End Sub
     Shared Function GetData(ByVal ds As DataSet) As DataSet
         Dim dsnew As New DataSet
-        Dim drlevel As DataRow
         Dim ConStr As String = ""
         Dim str_Qry As String = ""
         Dim LevelKeys(10) As String
@@ -226,14 +224,11 @@ Public Class frmMain
             ' relations already added stay on dsdata.
             dsactdata = New DataSet
             Dim ParentFound As Boolean
-            Dim Level As Int16
             Dim KeyIndex As Int16
             Dim j As Int16
             Dim i As Int16
             Dim k As Int16
             Dim m As Int16
-            Dim ParentKeysFlag As Boolean
-            Dim ChildKeysFlag As Boolean
             Dim ParentId As String
 
             ' FindParentId and KeyMaker are instance methods, so they are reached through the
@@ -344,7 +339,6 @@ Public Class frmMain
     Private Sub btn_TextView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_TextView.Click
         Try
             Dim Q As String = ""
-            Dim RName As String
             Dim str As String = ""
             Q = "[RptType=Text]"
             str = FrmView.ReadCommandParameter(Q, "RptType")
@@ -362,7 +356,6 @@ Public Class frmMain
     Private Sub btn_View_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ExcelReader.Click
         Try
             Dim Q As String = ""
-            Dim RName As String
             Dim str As String = ""
             Q = "[RptType=Excel]"
             str = FrmView.ReadCommandParameter(Q, "RptType")
@@ -433,7 +426,6 @@ Public Class frmMain
     Private Sub btn_XmlReader_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_XmlReader.Click
         Try
             Dim Q As String = ""
-            Dim RName As String
             Dim str As String = ""
             Q = "[RptType=XML]"
             str = FrmView.ReadCommandParameter(Q, "RptType")
