@@ -116,10 +116,10 @@ namespace VelleVo.Classes
             {
                 switch (BackEnd)
                 {
-                    case 3:
+                    case (int)clsMain.DataBase.Oracle:
                         sQuery = "insert into UserDashboardRights(DashboardID, UserID,DashboardRights, OwnerUser,CreatedDateTime,LastModifiedUserID,LastModifiedDateTime) values ('" + EscapeSqlText(dashId) + "'," + userID + ",'" + EscapeSqlText(dashURights) + "'," + OwnerUserID + ",TimeStamp '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "'," + OwnerUserID + ",TimeStamp '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "')";
                         break;
-                    case 9:
+                    case (int)clsMain.DataBase.MSSQL:
                         sQuery = "insert into UserDashboardRights(DashboardID, UserID,DashboardRights, OwnerUser,CreatedDateTime,LastModifiedUserID,LastModifiedDateTime) values ('" + EscapeSqlText(dashId) + "'," + userID + ",'" + EscapeSqlText(dashURights) + "'," + OwnerUserID + ",'" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "'," + OwnerUserID + ",'" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "')";
                         break;
                 }
@@ -140,10 +140,10 @@ namespace VelleVo.Classes
             {
                 switch (BackEnd)
                 {
-                    case 3:
+                    case (int)clsMain.DataBase.Oracle:
                         sQuery = "update UserDashboardRights set DashboardRights = '" + EscapeSqlText(dashURights) + "',LastModifiedUserID = " + OwnerUserId + ",LastModifiedDateTime = TIMESTAMP '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "' where DashboardID = '" + EscapeSqlText(dashId) + "' and UserID = " + userId;
                         break;
-                    case 9:
+                    case (int)clsMain.DataBase.MSSQL:
                         sQuery = "update UserDashboardRights set DashboardRights = '" + EscapeSqlText(dashURights) + "',LastModifiedUserID = " + OwnerUserId + ",LastModifiedDateTime = '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "' where DashboardID = '" + EscapeSqlText(dashId) + "' and UserID = " + userId;
                         break;
                 }
@@ -221,10 +221,10 @@ namespace VelleVo.Classes
             {
                 switch (BackEnd)
                 {
-                    case 3:
+                    case (int)clsMain.DataBase.Oracle:
                         sQuery = "insert into UserLayoutRights(RptID, UserID,LayoutID,LayoutRights, OwnerUser,CreatedDateTime,LastModifiedUserID,LastModifiedDateTime) values ('" + EscapeSqlText(RptId) + "'," + userID +","+ layoutID + ",'" + EscapeSqlText(layoutURights) + "'," + OwnerUserID + ",TIMESTAMP '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "'," + OwnerUserID + ",TIMESTAMP '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "')";
                         break;
-                    case 9:
+                    case (int)clsMain.DataBase.MSSQL:
                         sQuery = "insert into UserLayoutRights(RptID, UserID,LayoutID,LayoutRights, OwnerUser,CreatedDateTime,LastModifiedUserID,LastModifiedDateTime) values ('" + EscapeSqlText(RptId) + "'," + userID + "," + layoutID +",'" + EscapeSqlText(layoutURights) + "'," + OwnerUserID + ",'" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "'," + OwnerUserID + ",'" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "')";
                         break;
                 }
@@ -245,10 +245,10 @@ namespace VelleVo.Classes
             {
                 switch (BackEnd)
                 {
-                    case 3:
+                    case (int)clsMain.DataBase.Oracle:
                         sQuery = "update UserLayoutRights set LayoutRights = '" + EscapeSqlText(layoutURights) + "',LastModifiedUserID = " + OwnerUserId + ",LastModifiedDateTime = TIMESTAMP '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "' where RptID = '" + EscapeSqlText(RptId) + "' and UserID = " + userID + " and LayoutID="+layoutID;
                         break;
-                    case 9:
+                    case (int)clsMain.DataBase.MSSQL:
                         sQuery = "update UserLayoutRights set LayoutRights = '" + EscapeSqlText(layoutURights) + "',LastModifiedUserID = " + OwnerUserId + ",LastModifiedDateTime = '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "' where RptID = '" + EscapeSqlText(RptId) + "' and UserID = " + userID + " and LayoutID=" + layoutID;
                         break;
                 }
@@ -472,10 +472,10 @@ namespace VelleVo.Classes
             {
                 switch (Backend)
                 {
-                    case 3:
+                    case (int)clsMain.DataBase.Oracle:
                         sQuery = "insert into UserQueryRights(QueryID, UserID, QueryRights, OwnerUser,CreatedDateTime,LastModifiedUserID,LastModifiedDateTime) values (" + QueryId + "," + userID + ",'" + EscapeSqlText(userRights) + "'," + OwnerUserID + ", TIMESTAMP '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "'," + OwnerUserID + ", TIMESTAMP '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "')";
                         break;
-                    case 9:
+                    case (int)clsMain.DataBase.MSSQL:
                         sQuery = "insert into UserQueryRights(QueryID, UserID, QueryRights, OwnerUser,CreatedDateTime,LastModifiedUserID,LastModifiedDateTime) values (" + QueryId + "," + userID + ",'" + EscapeSqlText(userRights) + "'," + OwnerUserID + ",'" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "'," + OwnerUserID + ",'" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "')";
                         break;
                 }
@@ -496,10 +496,10 @@ namespace VelleVo.Classes
             {
                 switch (BackEnd)
                 {
-                    case 3:
+                    case (int)clsMain.DataBase.Oracle:
                         sQuery = "update UserQueryRights set QueryRights = '" + EscapeSqlText(userRights) + "',LastModifiedUserID = " + OwnerUserId + ",LastModifiedDateTime = TIMESTAMP '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "' where QueryID = " + QueryId + " and UserID = " + userID;
                         break;
-                    case 9:
+                    case (int)clsMain.DataBase.MSSQL:
                         sQuery = "update UserQueryRights set QueryRights = '" + EscapeSqlText(userRights) + "',LastModifiedUserID = " + OwnerUserId + ",LastModifiedDateTime = '" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "' where QueryID = " + QueryId + " and UserID = " + userID;
                         break;
                 }
