@@ -37,18 +37,18 @@ namespace VelleVo.Classes
             SqlConnection[] strSQLAPP = new SqlConnection[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
             string[] levelqueryWF = new string[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
             strid = new string[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
-            short _with1 = 0;
+            short levelIndex = 0;
             string QueryForMaster = "";
             string orgQry = "";
-            if (!(dsrpt.Tables["RptLevel"].Rows[_with1]["RptLevelId"] is DBNull))
+            if (!(dsrpt.Tables["RptLevel"].Rows[levelIndex]["RptLevelId"] is DBNull))
             {
-                strid[_with1] = Convert.ToString(clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows[_with1]["RptLevelId"]);
+                strid[levelIndex] = Convert.ToString(clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows[levelIndex]["RptLevelId"]);
             }
             if (!(clsConstants.AppIsImported))
             {
-                if (!(clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows[_with1]["QueryID"] is DBNull))
+                if (!(clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows[levelIndex]["QueryID"] is DBNull))
                 {
-                    CurrentLevelRows = clsCommonReportFun.dsRpt.Tables["QueryMaster"].Select("QueryID=" + clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows[_with1]["QueryID"]);
+                    CurrentLevelRows = clsCommonReportFun.dsRpt.Tables["QueryMaster"].Select("QueryID=" + clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows[levelIndex]["QueryID"]);
                     if (!(CurrentLevelRows.Length == 0))
                     {
                         CurrentServerRows = clsCommonReportFun.dsRpt.Tables["DataServer"].Select("ServerID = " + CurrentLevelRows[0]["ServerID"]);
@@ -58,11 +58,11 @@ namespace VelleVo.Classes
                             strConn = clsData.DecConnStr(strConn);
                             if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 0 | Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 18)
                             {
-                                strDBApp[_with1] = new OleDbConnection();
-                                strDBApp[_with1].ConnectionString = strConn;
+                                strDBApp[levelIndex] = new OleDbConnection();
+                                strDBApp[levelIndex].ConnectionString = strConn;
                                 try
                                 {
-                                    strDBApp[_with1].Open();
+                                    strDBApp[levelIndex].Open();
                                 }
                                 catch (Exception ex)
                                 {
@@ -79,12 +79,12 @@ namespace VelleVo.Classes
                             }
                             else if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 20)
                             {
-                                strSQLAPP[_with1] = new SqlConnection();
-                                strSQLAPP[_with1].ConnectionString = strConn;
+                                strSQLAPP[levelIndex] = new SqlConnection();
+                                strSQLAPP[levelIndex].ConnectionString = strConn;
                                 try
                                 {
-                                    strSQLAPP[_with1].Open();
-                                    clsConstants.Sqlcon = strSQLAPP[_with1];
+                                    strSQLAPP[levelIndex].Open();
+                                    clsConstants.Sqlcon = strSQLAPP[levelIndex];
                                 }
                                 catch (Exception ex)
                                 {
@@ -93,11 +93,11 @@ namespace VelleVo.Classes
                             }
                             else if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 1)
                             {
-                                strODBCApp[_with1] = new OdbcConnection();
-                                strODBCApp[_with1].ConnectionString = strConn;
+                                strODBCApp[levelIndex] = new OdbcConnection();
+                                strODBCApp[levelIndex].ConnectionString = strConn;
                                 try
                                 {
-                                    strODBCApp[_with1].Open();
+                                    strODBCApp[levelIndex].Open();
                                 }
                                 catch (Exception ex)
                                 {
@@ -118,7 +118,7 @@ namespace VelleVo.Classes
                                 QueryForMaster = Convert.ToString(CurrentLevelRows[0]["Query"]);
                                 orgQry = Convert.ToString(CurrentLevelRows[0]["SAPTblNm"]);
                                 QueryForMaster = FormatQuery(QueryForMaster, Convert.ToInt32(CurrentLevelRows[0]["QueryType"]), 0);
-                                levelqueryWF[_with1] = QueryForMaster;
+                                levelqueryWF[levelIndex] = QueryForMaster;
                             }
                             if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 0 | Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 18)
                             {
@@ -126,13 +126,13 @@ namespace VelleVo.Classes
                                 {
                                     if (Convert.ToBoolean(CurrentLevelRows[0]["IsOraClient"]) == true)
                                     {
-                                        OracleConnection ora = new OracleConnection(OraConStr(strDBApp[_with1].ConnectionString));
+                                        OracleConnection ora = new OracleConnection(OraConStr(strDBApp[levelIndex].ConnectionString));
                                         ora.Open();
-                                        ExecureOraCursor(ora, Convert.ToString(CurrentLevelRows[0]["Query"]), GetDataTable, strid[_with1], minRecord, maxRecord);
+                                        ExecureOraCursor(ora, Convert.ToString(CurrentLevelRows[0]["Query"]), GetDataTable, strid[levelIndex], minRecord, maxRecord);
                                     }
                                     else
                                     {
-                                        clsData.OpenRecordsetEditable(GetDataTable, QueryForMaster, strDBApp[_with1], strid[_with1], minRecord, maxRecord);
+                                        clsData.OpenRecordsetEditable(GetDataTable, QueryForMaster, strDBApp[levelIndex], strid[levelIndex], minRecord, maxRecord);
                                     }
                                 }
                                 catch (Exception ex)
@@ -146,36 +146,36 @@ namespace VelleVo.Classes
                                         dlg.Close();
                                     }
                                 }
-                                strDBApp[_with1].Close();
+                                strDBApp[levelIndex].Close();
                             }
                             else if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 20)
                             {
 
                                 try
                                 {
-                                    if (_with1 == 0)
+                                    if (levelIndex == 0)
                                     {
                                         if (minRecord != 0 | maxRecord != 0)
                                         {
                                             //MinRecord & MaxRecord -> Defined to fetch particular record from the set
-                                            clsData.GetDataSet("SQL", GetDataTable, QueryForMaster, strSQLAPP[_with1].ConnectionString.ToString(), Convert.ToString(strid[_with1]), minRecord, maxRecord);
+                                            clsData.GetDataSet("SQL", GetDataTable, QueryForMaster, strSQLAPP[levelIndex].ConnectionString.ToString(), Convert.ToString(strid[levelIndex]), minRecord, maxRecord);
                                         }
                                         else
                                         {
                                             //MinRecord and MaxRecord both are zero. Old code to be used for few forms and reports
-                                            clsData.GetDataSet("SQL", GetDataTable, QueryForMaster, strSQLAPP[_with1].ConnectionString.ToString(), Convert.ToString(strid[_with1]));
+                                            clsData.GetDataSet("SQL", GetDataTable, QueryForMaster, strSQLAPP[levelIndex].ConnectionString.ToString(), Convert.ToString(strid[levelIndex]));
                                         }
                                     }
                                     else
                                     {
-                                        clsData.GetDataSet("SQL", GetDataTable, QueryForMaster, strSQLAPP[_with1].ConnectionString.ToString(), Convert.ToString(strid[_with1]));
+                                        clsData.GetDataSet("SQL", GetDataTable, QueryForMaster, strSQLAPP[levelIndex].ConnectionString.ToString(), Convert.ToString(strid[levelIndex]));
                                     }
                                 }
                                 catch (Exception ex)
                                 {
                                     MessageBox.Show("Cannot Execute Query : " + ex.Message, "Server Error", MessageBoxButtons.OK, MessageBoxIcon.Hand);
                                 }
-                                strSQLAPP[_with1].Close();
+                                strSQLAPP[levelIndex].Close();
                             }
                             else if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 3)
                             {
@@ -218,26 +218,26 @@ namespace VelleVo.Classes
                             {
                                 MySqlConnection _MySqlConnection = new MySql.Data.MySqlClient.MySqlConnection(strConn);
                                 MySqlDataAdapter _MySqlDataAdapter = new MySqlDataAdapter(QueryForMaster, _MySqlConnection);
-                                if (_with1 == 0)
+                                if (levelIndex == 0)
                                 {
-                                    if ((string.IsNullOrEmpty(strid[_with1])))
+                                    if ((string.IsNullOrEmpty(strid[levelIndex])))
                                     {
                                         _MySqlDataAdapter.Fill(GetDataTable, minRecord, maxRecord, "000001");
                                     }
                                     else
                                     {
-                                        _MySqlDataAdapter.Fill(GetDataTable, minRecord, maxRecord, strid[_with1]);
+                                        _MySqlDataAdapter.Fill(GetDataTable, minRecord, maxRecord, strid[levelIndex]);
                                     }
                                 }
                                 else
                                 {
-                                    if ((string.IsNullOrEmpty(strid[_with1])))
+                                    if ((string.IsNullOrEmpty(strid[levelIndex])))
                                     {
                                         _MySqlDataAdapter.Fill(GetDataTable);
                                     }
                                     else
                                     {
-                                        _MySqlDataAdapter.Fill(GetDataTable, strid[_with1]);
+                                        _MySqlDataAdapter.Fill(GetDataTable, strid[levelIndex]);
                                     }
                                 }
                             }
@@ -245,8 +245,8 @@ namespace VelleVo.Classes
                             {
                                 try
                                 {
-                                    OdbcDataAdapter _OdbcDataAdapter = new OdbcDataAdapter(QueryForMaster, strODBCApp[_with1]);
-                                    _OdbcDataAdapter.Fill(GetDataTable, string.IsNullOrEmpty(strid[_with1]) ? "000001" : strid[_with1]);
+                                    OdbcDataAdapter _OdbcDataAdapter = new OdbcDataAdapter(QueryForMaster, strODBCApp[levelIndex]);
+                                    _OdbcDataAdapter.Fill(GetDataTable, string.IsNullOrEmpty(strid[levelIndex]) ? "000001" : strid[levelIndex]);
                                 }
                                 catch (Exception ex)
                                 {
@@ -259,7 +259,7 @@ namespace VelleVo.Classes
                                         dlg.Close();
                                     }
                                 }
-                                strODBCApp[_with1].Close();
+                                strODBCApp[levelIndex].Close();
                             }
                         }
                         else
@@ -289,7 +289,7 @@ namespace VelleVo.Classes
             }
             else
             {
-                if (_with1 == 0)
+                if (levelIndex == 0)
                 {
                     string strfilename = "";
                     string[] strtest = null;
@@ -323,7 +323,7 @@ namespace VelleVo.Classes
                 }
                 else
                 {
-                    if (_with1 == clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows.Count - 1)
+                    if (levelIndex == clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows.Count - 1)
                     {
                         LevelQueryArray = levelqueryWF;
                         return GetDataTable;
@@ -347,25 +347,25 @@ namespace VelleVo.Classes
             SqlConnection[] strSQLAPP = new SqlConnection[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
             string[] levelqueryWF = new string[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
             strid = new string[clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count];
-            short _with1 = 0;
+            short levelIndex = 0;
             string QueryForMaster = "";
             string orgQry = "";
-            for (_with1 = 0; _with1 <= clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count - 1; _with1++)
+            for (levelIndex = 0; levelIndex <= clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows.Count - 1; levelIndex++)
             {
-                if (!(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[_with1]["RptLevelId"] == null))
+                if (!(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[levelIndex]["RptLevelId"] == null))
                 {
-                    strid[_with1] = Convert.ToString(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[_with1]["RptLevelId"]);
+                    strid[levelIndex] = Convert.ToString(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[levelIndex]["RptLevelId"]);
                 }
                 if (isDefaultLayout)
                 {
-                    if (!(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[_with1]["QueryID"] is DBNull))
+                    if (!(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[levelIndex]["QueryID"] is DBNull))
                     {
-                        CurrentLevelRows = clsCommonReportFun.dsRpt.Tables["QueryMaster"].Select("QueryId=" + Convert.ToString(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[_with1]["QueryID"]));
+                        CurrentLevelRows = clsCommonReportFun.dsRpt.Tables["QueryMaster"].Select("QueryId=" + Convert.ToString(clsCommonReportFun.dsRpt.Tables["rptlevel"].Rows[levelIndex]["QueryID"]));
                         //assigning modified query
                         //if default query is not having any error while opening the report userdefined query passed as input
                         if (CurrentLevelRows.Length > 0)
                         {
-                            CurrentLevelRows[0]["query"] = UserLevelQry[_with1];
+                            CurrentLevelRows[0]["query"] = UserLevelQry[levelIndex];
                         }
                         if (!(CurrentLevelRows.Length == 0))
                         {
@@ -380,11 +380,11 @@ namespace VelleVo.Classes
                                 }
                                 if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 0 | Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 18)
                                 {
-                                    strDBApp[_with1] = new OleDbConnection();
-                                    strDBApp[_with1].ConnectionString = strConn;
+                                    strDBApp[levelIndex] = new OleDbConnection();
+                                    strDBApp[levelIndex].ConnectionString = strConn;
                                     try
                                     {
-                                        strDBApp[_with1].Open();
+                                        strDBApp[levelIndex].Open();
                                     }
                                     catch (Exception ex)
                                     {
@@ -392,12 +392,12 @@ namespace VelleVo.Classes
                                 }
                                 else if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 20)
                                 {
-                                    strSQLAPP[_with1] = new SqlConnection();
-                                    strSQLAPP[_with1].ConnectionString = strConn;
+                                    strSQLAPP[levelIndex] = new SqlConnection();
+                                    strSQLAPP[levelIndex].ConnectionString = strConn;
                                     try
                                     {
-                                        strSQLAPP[_with1].Open();
-                                        clsConstants.Sqlcon = strSQLAPP[_with1];
+                                        strSQLAPP[levelIndex].Open();
+                                        clsConstants.Sqlcon = strSQLAPP[levelIndex];
                                     }
                                     catch (Exception ex)
                                     {
@@ -406,11 +406,11 @@ namespace VelleVo.Classes
                                 }
                                 else if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 1)
                                 {
-                                    strODBCApp[_with1] = new OdbcConnection();
-                                    strODBCApp[_with1].ConnectionString = strConn;
+                                    strODBCApp[levelIndex] = new OdbcConnection();
+                                    strODBCApp[levelIndex].ConnectionString = strConn;
                                     try
                                     {
-                                        strODBCApp[_with1].Open();
+                                        strODBCApp[levelIndex].Open();
                                     }
                                     catch (Exception ex)
                                     {
@@ -419,9 +419,9 @@ namespace VelleVo.Classes
 
                                 if (!(CurrentLevelRows[0]["query"] == null))
                                 {
-                                    QueryForMaster = UserLevelQry[_with1];
+                                    QueryForMaster = UserLevelQry[levelIndex];
                                     orgQry = Convert.ToString(CurrentLevelRows[0]["SAPTblNm"]).Trim();
-                                    levelqueryWF[_with1] = QueryForMaster;
+                                    levelqueryWF[levelIndex] = QueryForMaster;
                                 }
                                 if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 0 | Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 18)
                                 {
@@ -429,62 +429,62 @@ namespace VelleVo.Classes
                                     {
                                         if (Convert.ToBoolean(CurrentLevelRows[0]["IsOraClient"]) == true)
                                         {
-                                            OracleConnection ora = new OracleConnection(OraConStr(strDBApp[_with1].ConnectionString));
+                                            OracleConnection ora = new OracleConnection(OraConStr(strDBApp[levelIndex].ConnectionString));
                                             ora.Open();
-                                            ExecureOraCursor(ora, Convert.ToString(CurrentLevelRows[0]["Query"]), GetDataTable, Convert.ToString(strid[_with1]), 0, 0);
+                                            ExecureOraCursor(ora, Convert.ToString(CurrentLevelRows[0]["Query"]), GetDataTable, Convert.ToString(strid[levelIndex]), 0, 0);
                                         }
                                         else
                                         {
-                                            if (_with1 == 0)
+                                            if (levelIndex == 0)
                                             {
                                                 if (((minRecord == 0 & maxRecord == 0)))
                                                 {
-                                                    clsData.GetDataSet("OLEDB", GetDataTable, UserLevelQry[_with1], strDBApp[_with1].ConnectionString.ToString(), Convert.ToString(strid[_with1]));
+                                                    clsData.GetDataSet("OLEDB", GetDataTable, UserLevelQry[levelIndex], strDBApp[levelIndex].ConnectionString.ToString(), Convert.ToString(strid[levelIndex]));
                                                 }
                                                 else
                                                 {
-                                                    clsData.GetDataSet("OLEDB", GetDataTable, UserLevelQry[_with1], strDBApp[_with1].ConnectionString.ToString(), Convert.ToString(strid[_with1]), minRecord, maxRecord);
+                                                    clsData.GetDataSet("OLEDB", GetDataTable, UserLevelQry[levelIndex], strDBApp[levelIndex].ConnectionString.ToString(), Convert.ToString(strid[levelIndex]), minRecord, maxRecord);
                                                 }
                                             }
                                             else
                                             {
-                                                clsData.GetDataSet("OLEDB", GetDataTable, UserLevelQry[_with1], strDBApp[_with1].ConnectionString.ToString(), Convert.ToString(strid[_with1]));
+                                                clsData.GetDataSet("OLEDB", GetDataTable, UserLevelQry[levelIndex], strDBApp[levelIndex].ConnectionString.ToString(), Convert.ToString(strid[levelIndex]));
                                             }
                                         }
                                     }
                                     catch (Exception ex)
                                     {
                                     }
-                                    strDBApp[_with1].Close();
+                                    strDBApp[levelIndex].Close();
                                 }
                                 else if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 20)
                                 {
                                     try
                                     {
-                                        if (_with1 == 0)
+                                        if (levelIndex == 0)
                                         {
                                             if (minRecord != 0 | maxRecord != 0)
                                             {
 
                                                 //MinRecord & MaxRecord -> Defined to fetch particular record from the set
-                                                clsData.GetDataSet("SQL", GetDataTable, UserLevelQry[_with1], strSQLAPP[_with1].ConnectionString.ToString(), Convert.ToString(strid[_with1]), minRecord, maxRecord);
+                                                clsData.GetDataSet("SQL", GetDataTable, UserLevelQry[levelIndex], strSQLAPP[levelIndex].ConnectionString.ToString(), Convert.ToString(strid[levelIndex]), minRecord, maxRecord);
                                             }
                                             else
                                             {
                                                 //MinRecord and MaxRecord both are zero. Old code to be used for few forms and reports
-                                                clsData.GetDataSet("SQL", GetDataTable, UserLevelQry[_with1], strSQLAPP[_with1].ConnectionString.ToString(), Convert.ToString(strid[_with1]));
+                                                clsData.GetDataSet("SQL", GetDataTable, UserLevelQry[levelIndex], strSQLAPP[levelIndex].ConnectionString.ToString(), Convert.ToString(strid[levelIndex]));
                                             }
                                         }
                                         else
                                         {
-                                            clsData.GetDataSet("SQL", GetDataTable, UserLevelQry[_with1], strSQLAPP[_with1].ConnectionString.ToString(), Convert.ToString(strid[_with1]));
+                                            clsData.GetDataSet("SQL", GetDataTable, UserLevelQry[levelIndex], strSQLAPP[levelIndex].ConnectionString.ToString(), Convert.ToString(strid[levelIndex]));
                                         }
                                     }
                                     catch (Exception ex)
                                     {
                                         MessageBox.Show("Cannot Execute Query : " + ex.Message, "Server Error", MessageBoxButtons.OK, MessageBoxIcon.Hand);
                                     }
-                                    strSQLAPP[_with1].Close();
+                                    strSQLAPP[levelIndex].Close();
                                 }
                                 else if (Convert.ToInt32(CurrentServerRows[0]["ConnectionType"]) == 3)
                                 {
@@ -528,16 +528,16 @@ namespace VelleVo.Classes
                                     try
                                     {
                                         MySqlConnection _MySqlConnection = new MySql.Data.MySqlClient.MySqlConnection(strConn);
-                                        MySqlCommand _MySqlCommand = new MySqlCommand(UserLevelQry[_with1], _MySqlConnection);
+                                        MySqlCommand _MySqlCommand = new MySqlCommand(UserLevelQry[levelIndex], _MySqlConnection);
                                         _MySqlCommand.CommandTimeout = 0;
                                         MySqlDataAdapter _MySqlDataAdapter = new MySqlDataAdapter(_MySqlCommand);
-                                        if ((string.IsNullOrEmpty(strid[_with1])))
+                                        if ((string.IsNullOrEmpty(strid[levelIndex])))
                                         {
                                             _MySqlDataAdapter.Fill(GetDataTable, "000001");
                                         }
                                         else
                                         {
-                                            _MySqlDataAdapter.Fill(GetDataTable, strid[_with1]);
+                                            _MySqlDataAdapter.Fill(GetDataTable, strid[levelIndex]);
                                         }
                                     }
                                     catch (Exception ex)
@@ -549,14 +549,14 @@ namespace VelleVo.Classes
                                 {
                                     try
                                     {
-                                        OdbcDataAdapter _OdbcDataAdapter = new OdbcDataAdapter(UserLevelQry[_with1], strODBCApp[_with1]);
-                                        _OdbcDataAdapter.Fill(GetDataTable, string.IsNullOrEmpty(strid[_with1]) ? "000001" : strid[_with1]);
+                                        OdbcDataAdapter _OdbcDataAdapter = new OdbcDataAdapter(UserLevelQry[levelIndex], strODBCApp[levelIndex]);
+                                        _OdbcDataAdapter.Fill(GetDataTable, string.IsNullOrEmpty(strid[levelIndex]) ? "000001" : strid[levelIndex]);
                                     }
                                     catch (Exception ex)
                                     {
                                         break;
                                     }
-                                    strODBCApp[_with1].Close();
+                                    strODBCApp[levelIndex].Close();
                                 }
                             }
                         }
@@ -577,7 +577,7 @@ namespace VelleVo.Classes
                 else
                 {
                     //Imported Data
-                    if (_with1 == 0)
+                    if (levelIndex == 0)
                     {
                         string strfilename = "";
                         string[] strtest = null;
@@ -620,7 +620,7 @@ namespace VelleVo.Classes
                     }
                     else
                     {
-                        if (_with1 == clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows.Count - 1)
+                        if (levelIndex == clsCommonReportFun.dsRpt.Tables["RptLevel"].Rows.Count - 1)
                         {
                             return GetDataTable;
                         }
