@@ -58,7 +58,6 @@ namespace VelleVo.Classes
 
                     dDataSet.ReadXml(XMLReader);
                 }
-                clsConstants.OLEDBcon.Close();
                 return dDataSet;
             }
             catch (Exception)
