@@ -512,7 +512,7 @@ Partial Public Class frmMain
                 ' characters, so "a.TXT" and "a.txt" both go to WordPad. The path is wrapped in
                 ' double quotes so a path with spaces stays one argument.
                 If StrReverse(Mid(StrReverse(fileName), 1, 3).ToLower) = "txt" Then
-                    fileName = String.Format("{0}" + fileName + "{0}", Chr(34))
+                    fileName = String.Format("{0}{1}{0}", Chr(34), fileName)
                     proc.StartInfo.Arguments = fileName
                     proc.StartInfo.FileName = "wordpad.exe"
                 Else
