@@ -21,6 +21,7 @@ Namespace My
                 Me.MainForm = Global.Cube.frmMain
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
+                Throw
             End Try
         End Sub
     End Class
