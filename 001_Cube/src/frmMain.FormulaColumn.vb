@@ -77,6 +77,7 @@ Partial Public Class frmMain
                 Me.txtbtnFormula.Text = ""
                 txtName.Text = ""
             End If
+            dlg.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -252,7 +253,7 @@ Partial Public Class frmMain
                     Me.cboDisplayFmtField.Properties.Items.Add(New ImageComboBoxItem(pgf.ToString, pgf))
                     Me.cboField.SelectedIndex = 0
                     Me.cboDateField.Properties.Items.Add(New ImageComboBoxItem(pgf.ToString, pgf))
-                    Me.cboStyleCondition.SelectedIndex = 0
+                    Me.cboDateField.SelectedIndex = 0
                 End If
             Else
                 Me.cboStyleCondition.Properties.Items.Add(New ImageComboBoxItem(pgf.ToString, pgf))
@@ -287,6 +288,10 @@ Partial Public Class frmMain
             If AppRptType = "" Then
                 If dsleveldata.Tables(0).Columns.Contains(Me.txtName.Text) Then
                     dsleveldata.Tables(0).Columns.Remove(Me.txtName.Text)
+                End If
+            Else
+                If dsRpt.Tables("TextViewer").Columns.Contains(Me.txtName.Text) Then
+                    dsRpt.Tables("TextViewer").Columns.Remove(Me.txtName.Text)
                 End If
             End If
         End Try
