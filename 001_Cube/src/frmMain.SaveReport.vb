@@ -85,11 +85,12 @@ Partial Public Class frmMain
                         ElseIf fld.Area = PivotArea.DataArea Then
                             FdrFlt(0)("pivotArea") = 4
                         End If
-                        ' A Sum summary is never written. An existing row keeps its earlier
-                        ' SummaryType, and a new row keeps the -1 set just above.
+                        ' A Sum summary is stored as -1 on an existing row, and a new row keeps
+                        ' the -1 set just above.
                         If Not fld.SummaryType = DevExpress.Data.PivotGrid.PivotSummaryType.Sum Then
                             FdrFlt(0)("SummaryType") = fld.SummaryType
                         Else
+                            FdrFlt(0)("SummaryType") = -1
                         End If
                         ' Only non-default rows have FieldName replaced, and only by the unbound
                         ' expression of a Custom-summary field.
@@ -166,6 +167,7 @@ Partial Public Class frmMain
                         Else
                         End If
                         strFilter = getFilterString(fld)
+                        namevalue.Item("FilterString") = strFilter
                         namevalue.Item("IsDefault") = "false"
                         ' The row is added inside the loop, so the next new field's Max sees it:
                         ' two new fields after max 17 get 18 and 19.
@@ -235,7 +237,9 @@ Partial Public Class frmMain
         Try
             ' The arguments are overwritten, and the maximum is taken over every row of RptColumn,
             ' whatever its level.
-            id = CInt(dsRpt.Tables("RptColumn").Compute("Max(RptColId)", "1=1") + 1)
+            Dim maxId As Object = dsRpt.Tables("RptColumn").Compute("Max(RptColId)", "1=1")
+            If IsDBNull(maxId) Then maxId = 0
+            id = CInt(maxId + 1)
             Return id
         Catch ex As Exception
             Throw ex
@@ -261,7 +265,7 @@ Partial Public Class frmMain
                 For i = 0 To FilterField.FilterValues.ValuesIncluded.Length - 1
                     strFilter += FilterField.FilterValues.ValuesIncluded(i).ToString + ","
                 Next
-                strFilter = strFilter.Substring(0, strFilter.Length - 1)
+                If strFilter.EndsWith(",") Then strFilter = strFilter.Substring(0, strFilter.Length - 1)
                 Return strFilter
             End If
         Else
@@ -430,6 +434,7 @@ Partial Public Class frmMain
             ElseIf ColumnEdit.DialogResult = DialogResult.No Then
                 cboFormulaList.SelectedIndex = 0
             End If
+            ColumnEdit.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
