@@ -46,10 +46,15 @@ Partial Public Class frmMain
     Private Sub btnFormulaUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFormulaUpdate.Click
 
         If cboFormulaList.EditValue Is Nothing Then Exit Sub
+        If Trim(txtBtnFormulaEdit.Text) = "" Then
+            DevExpress.XtraEditors.XtraMessageBox.Show("Enter Formula", "Cube", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
         Dim myRow As Integer = 0, CellId As String
         Dim PivotField As PivotGridField, index As Integer
         Dim Exp As String = ""
-        Dim ColumnName As String
+        Dim ColumnName As String = Nothing
+        Dim OldType As Type = Nothing
         Dim DataType As String = txtFormulaType.Text
 
         Try
@@ -70,10 +75,6 @@ Partial Public Class frmMain
                 MsgBox("Syntax Error in Expression")
             Else
                 MsgBox(ex.Message.ToLower().Replace("devexpress", "DRATANIX"))
-            End If
-            ' Clears the level-data column named in txtName after a rejected expression.
-            If AppRptType = "" Then
-                If dsleveldata.Tables(0).Columns.Contains(txtName.Text) Then dsleveldata.Tables(0).Columns.Remove(txtName.Text)
             End If
             cboFormulaList_SelectedIndexChanged(sender, e)
             Exit Sub
@@ -113,6 +114,7 @@ Partial Public Class frmMain
                     ucol = dsleveldata.Tables(0).Columns.Item(cboFormulaList.EditValue.ToString)
                     Exp = ucol.Expression.ToString()
                     ColumnName = ucol.ColumnName
+                    OldType = ucol.DataType
                     Dim c As DataColumn
                     ' Contains is a plain substring test on each expression, so any expression
                     ' whose text includes this name anywhere blocks the update. Removal below
@@ -156,11 +158,6 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        If Trim(txtBtnFormulaEdit.Text) = "" Then
-            DevExpress.XtraEditors.XtraMessageBox.Show("Enter Formula", "Cube", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Exit Sub
-        End If
-
         Try
 
             Dim newTable As DataView
@@ -186,8 +183,9 @@ Partial Public Class frmMain
 
                     ' Restore the previous formula column so a failed update leaves the table as
                     ' it was before the click.
-                    If Not (dsleveldata.Tables(0).Columns.Item(ColumnName) Is Nothing) Then dsleveldata.Tables(0).Columns.Remove(ColumnName)
-                    dsleveldata.Tables(0).Columns.Add(ColumnName, Type.GetType(txtFormulaType.Text), Exp)
+                    If dsleveldata.Tables(0).Columns.Contains(Me.cboFormulaList.EditValue.ToString()) Then dsleveldata.Tables(0).Columns.Remove(Me.cboFormulaList.EditValue.ToString())
+                    If Not ColumnName Is Nothing Then dsleveldata.Tables(0).Columns.Add(ColumnName, OldType, Exp)
+                    Exit Sub
                 End Try
 
                 newTable = New DataView(dsleveldata.Tables(0))
@@ -413,14 +411,14 @@ Partial Public Class frmMain
 
                 Dim chartSeriesLabel As PieSeriesLabel
 
+                DirectCast(ChartControl1.SeriesTemplate.PointOptions, PiePointOptions).PercentOptions.ValueAsPercent = True
+                DirectCast(ChartControl1.SeriesTemplate.PointOptions, PiePointOptions).ValueNumericOptions.Format = NumericFormat.Percent
+
                 ' Series(0) may not exist. If it does not, this inner catch swallows the error,
-                ' and the label position and percent formatting are skipped.
+                ' and the label position is skipped.
                 Try
                     chartSeriesLabel = DirectCast(ChartControl1.Series(0).Label, PieSeriesLabel)
                     chartSeriesLabel.Position = PieSeriesLabelPosition.TwoColumns
-
-                    DirectCast(ChartControl1.SeriesTemplate.PointOptions, PiePointOptions).PercentOptions.ValueAsPercent = True
-                    DirectCast(ChartControl1.SeriesTemplate.PointOptions, PiePointOptions).ValueNumericOptions.Format = NumericFormat.Percent
                 Catch ex As Exception
                 End Try
 
@@ -441,9 +439,9 @@ Partial Public Class frmMain
 
     Private Sub iprintprevi_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles iprintprevi.ItemClick
 
+        Dim curCursor As Cursor = Cursor.Current
         Try
 
-            Dim curCursor As Cursor = Cursor.Current
             Cursor.Current = Cursors.WaitCursor
 
             dlg = New DevExpress.Utils.WaitDialogForm("Wait Generating Preview...", "TELLEDOR Reporting")
@@ -477,10 +475,14 @@ Partial Public Class frmMain
 
                 Cursor.Current = curCursor
             Else
+                dlg.Close()
+                Cursor.Current = curCursor
                 MessageBox.Show(Me, "XtraPrinting Library is not found...", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
 
         Catch ex As Exception
+            If Not dlg Is Nothing Then dlg.Close()
+            Cursor.Current = curCursor
             MessageBox.Show(ex.Message)
         End Try
 
@@ -488,9 +490,9 @@ Partial Public Class frmMain
 
     Private Sub iPrint_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles iPrint.ItemClick
 
+        Dim curCursor As Cursor = Cursor.Current
         Try
 
-            Dim curCursor As Cursor = Cursor.Current
             Cursor.Current = Cursors.WaitCursor
 
             dlg = New DevExpress.Utils.WaitDialogForm("Wait Printing...", "TELLEDOR Reporting")
@@ -506,10 +508,14 @@ Partial Public Class frmMain
 
                 Cursor.Current = curCursor
             Else
+                dlg.Close()
+                Cursor.Current = curCursor
                 MessageBox.Show(Me, "XtraPrinting Library is not found...", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
 
         Catch ex As Exception
+            If Not dlg Is Nothing Then dlg.Close()
+            Cursor.Current = curCursor
             MessageBox.Show(ex.Message)
         End Try
 

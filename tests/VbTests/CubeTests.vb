@@ -392,6 +392,12 @@ Public Class CubeTests
             Dialogs.Find(Of ButtonEdit)(main, "txtBtnFormulaEdit").Text = "[Amount] * 3"
             Dialogs.Find(Of SimpleButton)(main, "btnFormulaUpdate").PerformClick()
             Assert.Contains("East|50|150.0", Shown(main))
+            Dialogs.Find(Of ButtonEdit)(main, "txtBtnFormulaEdit").Text = ""
+            Dialogs.Find(Of SimpleButton)(main, "btnFormulaUpdate").PerformClick()
+            Assert.Contains("East|50|150.0", Shown(main))
+            Assert.Equal("Enter Formula", person.Messages.Last())
+            person.Messages.Clear()
+            CubePerson.Pick(main, "cboFormulaList", "Twice")
             Dialogs.Find(Of SimpleButton)(main, "btnFormulaRemove").PerformClick()
             Assert.StartsWith("Region|Amount" & Environment.NewLine & "East|50" & Environment.NewLine, Shown(main))
             Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
