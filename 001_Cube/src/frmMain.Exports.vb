@@ -17,6 +17,8 @@ Imports DevExpress.XtraCharts.Designer
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
+    Private mExportWithParameter As Boolean = False
+
 #Region " Export to Files "
 
     ''' <summary>
@@ -44,6 +46,7 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
             End If
+            mExportWithParameter = ExpParameter
             Call ExportTo("HTML Document", "HTML Documents|*.html", "HTML", "", "Export", True)
         Catch ex As Exception
             ' Matches the framework's sharing-violation message text, seen when the chosen file is
@@ -114,6 +117,7 @@ Partial Public Class frmMain
                 Dim ps As New PrintingSystem()
                 Dim link As PrintableComponentLink = New PrintableComponentLink(ps)
                 link.Component = PivotGridControl1
+                AddHandler link.CreateReportHeaderArea, AddressOf PrintableComponentLink1_CreateReportHeaderArea
 
                 ' The document must be built before any ExportTo call. It takes the grid as it
                 ' stands, including the OptionsView toggles and the prefilter.
@@ -164,11 +168,11 @@ Partial Public Class frmMain
                     ' the chosen file's extension decides between the XLS and XLSX writers.
                     Case "XLS|XLSX"
                         Dim fi As New FileInfo(fileName)
-                        If fi.Extension = ".xls" Then
+                        If String.Equals(fi.Extension, ".xls", StringComparison.OrdinalIgnoreCase) Then
                             Dim optionsXls As New XlsExportOptions(TextExportMode.Value)
                             optionsXls.TextExportMode = TextExportMode.Text
                             link.PrintingSystem.ExportToXls(fileName, optionsXls)
-                        ElseIf fi.Extension = ".xlsx" Then
+                        ElseIf String.Equals(fi.Extension, ".xlsx", StringComparison.OrdinalIgnoreCase) Then
                             Dim options2007Xls As New XlsxExportOptions(CType(CInt(IsFormatted), TextExportMode))
                             options2007Xls.TextExportMode = TextExportMode.Text
                             link.PrintingSystem.ExportToXlsx(fileName, options2007Xls)
@@ -185,6 +189,8 @@ Partial Public Class frmMain
                         Exit Select
                 End Select
                 Cursor.Current = csr
+                link.Dispose()
+                ps.Dispose()
 
                 If callflag <> "Email" Then
                     OpenFile(fileName)
@@ -203,6 +209,8 @@ Partial Public Class frmMain
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            mExportWithParameter = False
         End Try
     End Sub
 
@@ -212,7 +220,7 @@ Partial Public Class frmMain
     ''' prefilter criteria, and one line for each lstFilter entry.
     ''' </summary>
     Private Sub PrintableComponentLink1_CreateReportHeaderArea(ByVal sender As Object, ByVal e As CreateAreaEventArgs)
-        Dim ExpParameter As Boolean
+        Dim ExpParameter As Boolean = mExportWithParameter
         Try
             Dim iCount As Integer = 0
             Dim strFilterInfo, strHeader As String
@@ -292,6 +300,8 @@ Partial Public Class frmMain
             ' Measured with the form's font on a screen Graphics, not with the Arial 10 brick
             ' font, so the height is an estimate.
             Dim strSize As SizeF = gr.MeasureString(strFilterInfo, Me.Font)
+            gr.Dispose()
+            sf.Dispose()
 
             h = strSize.Height
             ' Estimates how many page widths the text spans, with a 30-unit allowance. The Single
@@ -337,6 +347,7 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
             End If
+            mExportWithParameter = ExpParameter
             Call ExportTo("MHT Document", "MHT Documents|*.mht", "MHT", "", "Export", True)
         Catch ex As Exception
             If ex.Message.ToString.Contains("because it is being used by another process.") Then
@@ -368,6 +379,7 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
             End If
+            mExportWithParameter = ExpParameter
             Call ExportTo("PDF Document", "PDF Documents|*.pdf", "PDF", "", "Export", True)
         Catch ex As Exception
             If ex.Message.ToString.Contains("because it is being used by another process.") Then
@@ -402,6 +414,7 @@ Partial Public Class frmMain
             End If
             ' callflag is "", which is not "Email", so the exported workbook is opened after
             ' writing.
+            mExportWithParameter = ExpParameter
             Call ExportTo("Microsoft Excel Document", "Microsoft Excel|*.xls|Microsoft Excel 2007|*.xlsx", "XLS|XLSX", "", "")
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -429,6 +442,7 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
             End If
+            mExportWithParameter = ExpParameter
             Call ExportTo("RTF Document", "RTF Documents|*.rtf", "RTF", "", "Export", True)
         Catch ex As Exception
             If ex.Message.ToString.Contains("because it is being used by another process.") Then
@@ -460,6 +474,7 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
             End If
+            mExportWithParameter = ExpParameter
             Call ExportTo("Text Document", "Text Files|*.txt", "TXT", "", "Export", True)
         Catch ex As Exception
             If ex.Message.ToString.Contains("because it is being used by another process.") Then
