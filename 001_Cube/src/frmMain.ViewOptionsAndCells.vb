@@ -339,15 +339,15 @@ Partial Public Class frmMain
             ' summary.
             If PivotGridControl1.Fields.Item(i).UnboundFieldName = "" And _
                 CType(PivotGridControl1.Fields.Item(i), PivotGridField).SummaryType <> DevExpress.Data.PivotGrid.PivotSummaryType.Custom Then
+                ' The caption is cut at its first "(", so "Sales (Avg)" becomes "Sales " with
+                ' its trailing space. Captions containing "%" are left whole.
+                Dim IndexOfBracket As Integer = PivotGridControl1.Fields.Item(i).Caption.IndexOf("(")
+                If IndexOfBracket < 0 Then
+                    FieldCaption = PivotGridControl1.Fields.Item(i).Caption
+                Else
+                    FieldCaption = Strings.Left(PivotGridControl1.Fields.Item(i).Caption, IndexOfBracket)
+                End If
                 If PivotGridControl1.Fields.Item(i).SummaryVariation = PivotSummaryVariation.None Then
-                    ' The caption is cut at its first "(", so "Sales (Avg)" becomes "Sales " with
-                    ' its trailing space. Captions containing "%" are left whole.
-                    Dim IndexOfBracket As Integer = PivotGridControl1.Fields.Item(i).Caption.IndexOf("(")
-                    If IndexOfBracket < 0 Then
-                        FieldCaption = PivotGridControl1.Fields.Item(i).Caption
-                    Else
-                        FieldCaption = Strings.Left(PivotGridControl1.Fields.Item(i).Caption, IndexOfBracket)
-                    End If
                     If PivotGridControl1.Fields.Item(i).Caption.Contains("%") = False Then
                         PivotGridControl1.Fields.Item(i).Caption = FieldCaption
                     End If
@@ -398,7 +398,7 @@ Partial Public Class frmMain
                                     cboStyleCondition.Properties.Items.Add(tmpImgItemsCond)
                                 End If
                             Else
-                                RptColRows = dsRpt.Tables(tboRptCol).Select("colName = '" & Replace(PivotGridControl1.Fields.Item(i).FieldName, "'", "''") & "' and IsPivot <> 1 or PivotArea = 0")
+                                RptColRows = dsRpt.Tables(tboRptCol).Select("colName = '" & Replace(PivotGridControl1.Fields.Item(i).FieldName, "'", "''") & "' and (IsPivot <> 1 or PivotArea = 0)")
                                 If Not RptColRows.Length = 0 Then
                                     If Trim(CType(RptColRows(0).Item("ColumnType"), String)) = "N" Or Trim(CType(RptColRows(0).Item("ColumnType"), String)) = "C" Then
                                         Dim tmpImgItemsCond As New DevExpress.XtraEditors.Controls.ImageComboBoxItem(PivotGridControl1.Fields.Item(i).Caption.ToString(), PivotGridControl1.Fields.Item(i), -1)
