@@ -273,6 +273,15 @@ Partial Public Class frmMain
                     dsRpt.Tables("RptColumn").AcceptChanges()
                 End If
 
+            Else
+                Dim pc As Integer
+                For pc = 0 To dsRpt.Tables("RptColumn").Rows.Count - 1
+                    If dsRpt.Tables("RptColumn").Rows(pc)("ColCaption").ToString = fld.Caption.ToString Then
+                        dsRpt.Tables("RptColumn").Rows(pc)("FilterString") = DBNull.Value
+                        Exit For
+                    End If
+                Next
+                dsRpt.Tables("RptColumn").AcceptChanges()
             End If
         Next
     End Sub
