@@ -78,13 +78,13 @@ Partial Public Class frmMain
                 If iPosition > 0 Then
                     sCommand = Strings.Left(sCommand, iPosition - 1)
                 End If
-                ' An "App.Path" token is replaced by Application.ExecutablePath plus the text
+                ' An "App.Path" token is replaced by Application.StartupPath plus the text
                 ' after it; any text before the token is dropped, so "[Path=App.Path\r.xml]" gives
-                ' ExecutablePath & "\r.xml".
+                ' StartupPath & "\r.xml".
                 iPosition = InStr(UCase(sCommand), UCase("App.Path"))
                 If iPosition > 0 Then
                     iPosition = iPosition + Len("App.Path")
-                    sCommand = Application.ExecutablePath & Mid(sCommand, iPosition, Len(sCommand) - iPosition + 1)
+                    sCommand = Application.StartupPath & Mid(sCommand, iPosition, Len(sCommand) - iPosition + 1)
                 End If
                 sResult = Trim(sCommand)
             End If
