@@ -181,7 +181,7 @@ Partial Public Class frmMain
             End If
 
             str_CSET = str_CSET & "|" & "comboChartType SelectedItem"
-            comboChartType.SelectedItem = ViewType.Line
+            If comboChartType.SelectedItem Is Nothing Then comboChartType.SelectedItem = ViewType.Line
             ChartControl1.DataSource = PivotGridControl1
             str_CSET = str_CSET & "|" & "ChartControl DataSource Attached"
             ChartControl1.SeriesDataMember = "Series"
@@ -220,7 +220,7 @@ Partial Public Class frmMain
                     Try
                         If dsRpt.Tables("RptColumn").Select("DisplayFmt <> ''").Length > 0 Then
                             For iFmt As Integer = 0 To dsRpt.Tables("RptColumn").Select("DisplayFmt <> ''").Length - 1
-                                Field = dsRpt.Tables("RptColumn").Select("DisplayFmt <> ''")(iFmt)("ColCaption")
+                                Field = PivotGridControl1.Fields(Convert.ToString(dsRpt.Tables("RptColumn").Select("DisplayFmt <> ''")(iFmt)("ColCaption")))
                                 If Field.Tag = "D" Then
                                     ' A date format is applied only while the field is grouped by
                                     ' date or by default.
@@ -238,6 +238,7 @@ Partial Public Class frmMain
                             Next
                         End If
                     Catch ex As Exception
+                        MsgBox(ex.Message, MsgBoxStyle.OkOnly, "SetStylePercentage")
                     End Try
                 End If
             End If
@@ -429,8 +430,9 @@ Partial Public Class frmMain
                 End If
             End If
         Catch ex As Exception
-            ' Errors are only shown, so LoadForm goes on to bind whatever dsRpt holds.
+            ' Errors are shown and then passed back to the caller.
             MessageBox.Show(ex.Message, "Data Analyser", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         Finally
         End Try
     End Sub
