@@ -5,6 +5,8 @@ Imports DevExpress.XtraPivotGrid
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 
+    Private chartPreviewLink As PrintableComponentLink
+
     Private Sub ExportChart(ByVal sender As Object, ByVal e As EventArgs)
         Dim chartCntrl As DevExpress.XtraCharts.ChartControl
         Try
@@ -33,10 +35,16 @@ Partial Public Class frmMain
                     chartCntrl = ChartControl1
                     If Not chartCntrl Is Nothing Then
                         chartCntrl.OptionsPrint.SizeMode = DevExpress.XtraCharts.Printing.PrintSizeMode.Zoom
+                        If chartPreviewLink IsNot Nothing Then
+                            If chartPreviewLink.PrintingSystem IsNot Nothing Then chartPreviewLink.PrintingSystem.Dispose()
+                            chartPreviewLink.Dispose()
+                            chartPreviewLink = Nothing
+                        End If
                         Dim ps As PrintingSystem = New PrintingSystem()
                         ' A new printing system and link are built on every preview, replacing the
-                        ' previous link in the field.
+                        ' previous link in the field; the ones built by the previous preview are disposed.
                         PrintableComponentLink1 = New PrintableComponentLink(ps)
+                        chartPreviewLink = PrintableComponentLink1
                         PrintableComponentLink1.Component = ChartControl1
                         ' This is the size mode in effect when the preview is built, overriding
                         ' the Zoom set just before.
