@@ -30,6 +30,7 @@ Partial Public Class frmMain
             ' The selected combo item is itself the PivotGridField, so the new instance above is
             ' replaced.
             newField = cboAvailableFields.EditValue
+            If newField Is Nothing Then Exit Sub
             If AppRptType = "" Then
                 If dsleveldata.Tables(0).Columns.Contains(newField.FieldName) Then
                     ' Byte-array columns hold images and are refused, but only when AppRptType is
@@ -40,14 +41,6 @@ Partial Public Class frmMain
                     End If
                 End If
             End If
-            ' With a non-empty AppRptType the field leaves the available list here, before the
-            ' area checks run.
-            If Not AppRptType = ("") Then
-                If cboAvailableFields.Properties.Items.IndexOf(newField) >= 0 Then
-                    cboAvailableFields.Properties.Items.RemoveAt(cboAvailableFields.Properties.Items.IndexOf(newField))
-                End If
-            End If
-            If newField Is Nothing Then Exit Sub
             ' cboArea holds the PivotArea value: 0 row, 1 column, 2 filter, 3 data. The numeric
             ' checks further down use these values.
             newField.Area = CInt(cboArea.EditValue)
@@ -166,6 +159,13 @@ Partial Public Class frmMain
             End If
             ' The Contains check keeps a re-added field from appearing twice.
             If Not PivotGridControl1.Fields.Contains(newField) Then PivotGridControl1.Fields.Add(newField)
+            ' With a non-empty AppRptType the field leaves the available list here, once it is in
+            ' the grid.
+            If Not AppRptType = ("") Then
+                If cboAvailableFields.Properties.Items.IndexOf(newField) >= 0 Then
+                    cboAvailableFields.Properties.Items.RemoveAt(cboAvailableFields.Properties.Items.IndexOf(newField))
+                End If
+            End If
             If AppRptType = "" Then
                 ' The grid is rebound so that a newly added computed column becomes visible.
                 PivotGridControl1.DataSource = dsleveldata.Tables(0)
