@@ -140,6 +140,7 @@ Partial Public Class frmMain
             End If
 
             Dim BF As PivotGridField = CType(cboFieldSortBy.EditValue, PivotGridField)
+            If BF Is Nothing Then Exit Sub
             CF.SortBySummaryInfo.Field = BF
 
             For rowIdx As Integer = 0 To dsRpt.Tables("RptColumn").Rows.Count - 1
@@ -333,7 +334,7 @@ Partial Public Class frmMain
                 ' Dates are formatted through ValueFormat, which covers field values and headers.
                 ' Numbers use CellFormat, which covers data cells. Grouped dates show an empty box
                 ' because grouping cleared their format.
-                If Mypf.Tag = "D" Then
+                If Mypf IsNot Nothing AndAlso Mypf.Tag = "D" Then
                     If Mypf.GroupInterval = PivotGroupInterval.Default Or Mypf.GroupInterval = PivotGroupInterval.Date Then
                         If Not Mypf.ValueFormat.FormatString Is Nothing Then
                             txtDisplayFormat.Text = Mypf.ValueFormat.FormatString
@@ -344,7 +345,7 @@ Partial Public Class frmMain
                         txtDisplayFormat.Text = ""
                     End If
                 Else
-                    If Mypf.Tag = "N" Then
+                    If Mypf IsNot Nothing AndAlso Mypf.Tag = "N" Then
                         If Not Mypf.CellFormat.FormatString Is Nothing Then
                             txtDisplayFormat.Text = Mypf.CellFormat.FormatString
                         Else
@@ -410,9 +411,9 @@ Partial Public Class frmMain
                             If dsRpt.Tables.Contains("RptColumn") Then
 
                                 For rowIdx As Integer = 0 To dsRpt.Tables("RptColumn").Rows.Count - 1
-                                    ' Here ColCaption is compared with FieldName, and every
+                                    ' Here ColCaption is compared with the field's caption, and every
                                     ' matching row is updated, not just the first.
-                                    If dsRpt.Tables("RptColumn").Rows(rowIdx)("ColCaption") = Mypf.FieldName Then dsRpt.Tables("RptColumn").Rows(rowIdx)("DisplayFmt") = txtDisplayFormat.Text.Trim
+                                    If dsRpt.Tables("RptColumn").Rows(rowIdx)("ColCaption") = Mypf.Caption Then dsRpt.Tables("RptColumn").Rows(rowIdx)("DisplayFmt") = txtDisplayFormat.Text.Trim
                                 Next
                                 dsRpt.Tables("RptColumn").AcceptChanges()
 
@@ -426,7 +427,7 @@ Partial Public Class frmMain
                                 If dsRpt.Tables.Contains("RptColumn") Then
 
                                     For rowIdx As Integer = 0 To dsRpt.Tables("RptColumn").Rows.Count - 1
-                                        If dsRpt.Tables("RptColumn").Rows(rowIdx)("ColCaption") = Mypf.FieldName Then dsRpt.Tables("RptColumn").Rows(rowIdx)("DisplayFmt") = txtDisplayFormat.Text.Trim
+                                        If dsRpt.Tables("RptColumn").Rows(rowIdx)("ColCaption") = Mypf.Caption Then dsRpt.Tables("RptColumn").Rows(rowIdx)("DisplayFmt") = txtDisplayFormat.Text.Trim
                                     Next
 
                                     dsRpt.Tables("RptColumn").AcceptChanges()
