@@ -136,9 +136,9 @@ Public Class ExcelFileParser
                 c += 1
             Next
         Catch ex As Exception
-            ' On error Excel is released and the partly filled array is returned. Slots that were
-            ' never filled are Nothing.
+            ' On error Excel is released and the error is passed on to the caller.
             DisposeExcelObject()
+            Throw
         End Try
         Return sheetCollection
     End Function
@@ -151,6 +151,9 @@ Public Class ExcelFileParser
             ' All selected sheets and ranges are appended into one table. The column count grows
             ' to fit the widest range, and narrower ranges leave the extra columns empty.
             For Each s As SelectedSheets In mSelectedSheet.Items
+                If Not oWorkSheet Is Nothing Then
+                    ReleaseComObject(oWorkSheet)
+                End If
                 oWorkSheet = CType(oWorkBook.Sheets(s.SheetName), Microsoft.Office.Interop.Excel.Worksheet)
                 Dim rangeArray() As String = {""}
                 If Not s.Range Is Nothing Then
@@ -192,7 +195,14 @@ Public Class ExcelFileParser
                     End If
                     ' Value returns a 1-based array indexed by (row, column), read in a single
                     ' call instead of cell by cell.
-                    Dim cinfo(,) As Object = CType(cellRange.Value, Object(,))
+                    Dim cellValue As Object = cellRange.Value
+                    Dim cinfo(,) As Object = Nothing
+                    If TypeOf cellValue Is Object(,) Then
+                        cinfo = CType(cellValue, Object(,))
+                    ElseIf Not cellValue Is Nothing Then
+                        cinfo = CType(Array.CreateInstance(GetType(Object), New Integer() {1, 1}, New Integer() {1, 1}), Object(,))
+                        cinfo(1, 1) = cellValue
+                    End If
                     If Not cinfo Is Nothing Then
                         While (j <= cinfo.GetUpperBound(0))
                             row = mGeneratedTable.NewRow
