@@ -180,7 +180,7 @@ Public Class TextFileParser
                             ' A name that already exists stops the load. This includes another
                             ' column's default name: the header "Col2,Name" fails because Col2
                             ' already exists.
-                            If tbl.Columns.Contains(currentField) Then
+                            If tbl.Columns.Contains(currentField) AndAlso tbl.Columns.IndexOf(currentField) <> i Then
                                 Throw New Exception("Duplicate Column name exists")
                             Else
                                 ' Fewer names than columns leaves the remaining columns with their
@@ -304,7 +304,7 @@ Public Class TextFileParser
                     Next
                 End If
                 If mEndLine > -1 Then
-                    If LineNumber = mEndLine + 1 Then
+                    If LineNumber > mEndLine Then
                         Exit While
                     End If
                 End If
