@@ -100,9 +100,9 @@ Partial Public Class TextReader
                     If ds_details.Tables.Contains("FileDetails") = True Then
                         For ind As Integer = 0 To ds_details.Tables("fileDetails").Rows.Count - 1
 
-                            ' The source path is taken from the third column of the first table in
-                            ' the loaded settings.
-                            ClsConstant.FilePath = Convert.ToString(ds_details.Tables(0).Rows(ind).Item(2))
+                            ' The source path is taken from the third column of the file details
+                            ' table in the loaded settings.
+                            ClsConstant.FilePath = Convert.ToString(ds_details.Tables("FileDetails").Rows(ind).Item(2))
                             ' Existing files go into the list; missing ones are only reported and
                             ' are never added.
                             If My.Computer.FileSystem.FileExists(ClsConstant.FilePath) = True Then
