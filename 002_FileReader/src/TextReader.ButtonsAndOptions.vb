@@ -110,9 +110,6 @@ Partial Public Class TextReader
             dt = mReturnTable
             dt.TableName = "Viewer"
             ds_details.Tables.Add(dt)
-            mGeneratedTable = Nothing
-            mGeneratedTable = mReturnTable
-            mGeneratedTable.TableName = "Viewer"
             For Each file As String In lst_Files.Items
                 ' Keeps only the text after the last backslash, so "C:\logs\a.txt" gives "a.txt".
                 file = file.Substring(file.LastIndexOf("\") + 1, file.Length - (file.LastIndexOf("\") + 1))
@@ -121,6 +118,9 @@ Partial Public Class TextReader
             ' Removes the trailing ";". With no files listed, LastIndexOf returns -1, Remove
             ' throws, and the catch below shows the message, so the dialog stays open.
             fileNames = fileNames.Remove(fileNames.LastIndexOf(";"))
+            mGeneratedTable = Nothing
+            mGeneratedTable = mReturnTable
+            mGeneratedTable.TableName = "Viewer"
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Text Reader", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -209,7 +209,7 @@ Partial Public Class TextReader
             If lst_Files.SelectedIndices.Count Then
                 Dim al_RemoveItems As New ArrayList()
                 For Count As Integer = 0 To lst_Files.SelectedIndices.Count - 1
-                    al_RemoveItems.Add(lst_Files.SelectedItem)
+                    al_RemoveItems.Add(lst_Files.SelectedItems(Count))
                 Next
                 For Each item In al_RemoveItems
                     lst_Files.Items.Remove(item)
@@ -258,9 +258,8 @@ Partial Public Class TextReader
                 lbl_Count.Visible = True
                 lbl_SelectedFile.Visible = True
                 lbl_Count.Text = "No of Files Selected : " & int_count
-                ' If the list has no selected item, ToString fails here and the catch shows the
-                ' message. The files have already been added by then.
-                lbl_SelectedFile.Text = "Selected File : " & lst_Files.SelectedItem.ToString()
+                ' If the list has no selected item, the label shows no file name.
+                lbl_SelectedFile.Text = "Selected File : " & Convert.ToString(lst_Files.SelectedItem)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Text Reader", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -318,7 +317,7 @@ Partial Public Class TextReader
             ' and 3.
             str = str.Substring(1, str.Length - 2)
             Dim strArray() As String = str.Split(",")
-            ind = CInt(strArray(0))
+            If str <> "" Then ind = CInt(strArray(0))
             ' One width slot for each comma-separated entry.
             Dim str_Fixed(strArray.Length - 1) As Integer
             Dim j As Integer = 0
