@@ -81,17 +81,19 @@ Partial Public Class TextReader
             Return False
         End If
         Try
+            Dim FileIndex As Integer = 0
             For Each i In lst_Files.Items
                 Dim sr As New StreamReader(CType(i, String).Trim())
                 sb.Append(sr.ReadToEnd())
                 ' The Chr(28) separator goes only between files, each on its own line, so three
                 ' files give two separators and none after the last.
-                If lst_Files.Items.IndexOf(i) <> lst_Files.Items.Count - 1 Then
+                If FileIndex <> lst_Files.Items.Count - 1 Then
                     sb.AppendLine()
                     sb.Append(Chr(28))
                     sb.AppendLine()
                 End If
                 sr.Close()
+                FileIndex += 1
             Next
             Me.tePreview.Text = sb.ToString
 
@@ -146,6 +148,7 @@ Partial Public Class TextReader
 
             dgv_DataPreview.SelectionMode = DataGridViewSelectionMode.FullColumnSelect
             ' With no columns this throws and the error is shown by the catch below.
+            CurrentColumn = -1
             dgv_DataPreview.Columns(0).Selected = True
 
         Catch ex As Exception
@@ -322,10 +325,10 @@ Partial Public Class TextReader
             ' 0 means no end line, so only a positive end is checked against the start.
             If spe_udEnd.Value > 0 Then
                 If spe_udEnd.Value < spe_udStart.Value Then
-                    ep.SetError(spe_udEnd, "Selected range is not valid")
-                    ep.SetIconAlignment(spe_udEnd, ErrorIconAlignment.MiddleLeft)
                     ' An end before the start is flagged and reset to 0.
                     spe_udEnd.Value = 0
+                    ep.SetError(spe_udEnd, "Selected range is not valid")
+                    ep.SetIconAlignment(spe_udEnd, ErrorIconAlignment.MiddleLeft)
                 End If
             End If
 
