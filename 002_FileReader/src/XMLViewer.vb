@@ -194,6 +194,8 @@ Public Class XMLViewer
                 ds_data.ReadXml(bte_ExcelBrowse.Text, XmlReadMode.InferSchema)
 
                 lst_AvailableSheets.Items.Clear()
+                lst_SelectedSheets.Items.Clear()
+                str_TableName = ""
 
                 For i = 0 To ds_data.Tables.Count - 1
                     lst_AvailableSheets.Items.Add(ds_data.Tables(i).TableName.ToString())
@@ -367,6 +369,7 @@ Public Class XMLViewer
             ' skip box and type combo. Until then CurrentColumn is -1 and both editors' handlers
             ' fail on Columns(-1). A table with no columns throws here, and the dialog stays on
             ' the first panel.
+            CurrentColumn = -1
             DGC_Data.Columns(0).Selected = True
 
             ' Saved column settings can be applied only once binding has created the grid columns.
