@@ -67,9 +67,10 @@ Public Class XML_Reader
             opn.Filter = "XML Files(*.XML)|*.xml"
             opn.ShowDialog()
             opnFile_name = opn.FileName.ToString
-            ' Cancelling the dialog gives an empty name, so nothing is read. Next reads from
-            ' btnSelectFile.Text, not from this file.
+            ' Cancelling the dialog gives an empty name, so nothing is read. The chosen path is
+            ' also placed in btnSelectFile.Text, which Next reads.
             If opnFile_name <> "" Then
+                btnSelectFile.Text = opnFile_name
 
                 ds_data.ReadXml(opnFile_name)
                 str_FileName = opnFile_name.ToString
@@ -112,6 +113,7 @@ Public Class XML_Reader
             Next
 
             For Each r As DataGridViewRow In DGC_Data.Rows
+                If r.IsNewRow Then Continue For
                 Dim rowdata As DataRow = mReturnTable.NewRow
                 For i As Integer = 0 To DGC_Data.Columns.Count - 1
                     Try
@@ -260,6 +262,7 @@ Public Class XML_Reader
                 lbl_tbl.Text = lbl_TableName.Text
 
                 DGC_Data.Size = New Size(536, 204)
+                CurrentColumn = -1
                 ' All three grids share one DataTable and so have the same column order. Column
                 ' indexes raised by either grid can then be applied to DGC_Data.
                 DGC_Data.DataSource = gv.DataSource
@@ -336,6 +339,7 @@ Public Class XML_Reader
 
 #Region "Skip Column"
     Private Sub chk_SkipColumn_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_SkipColumn.CheckedChanged
+        If CurrentColumn < 0 Then Exit Sub
         Try
             'Set Skip false or True
             DGC_Data.Columns(CurrentColumn).Tag = chk_SkipColumn.Checked
@@ -347,6 +351,7 @@ Public Class XML_Reader
 
 #Region "Datatype"
     Private Sub cmb_DataType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmb_DataType.SelectedIndexChanged
+        If CurrentColumn < 0 Then Exit Sub
         Try
             If (cmb_DataType.SelectedIndex = 0) Then
                 ' The indexes follow the designer's item order Numeric, String, Date. They must
@@ -390,14 +395,14 @@ Public Class XML_Reader
             CurrentColumn = e.Column.Index
             ' An untouched column has Tag Nothing, which converts to False. Setting Checked raises
             ' CheckedChanged, which writes the same value back to the Tag.
-            chk_SkipColumn.Checked = CType(e.Column.Tag, Boolean)
+            chk_SkipColumn.Checked = CType(DGC_Data.Columns(CurrentColumn).Tag, Boolean)
             ' Only String, Double and DateTime are mapped. For any other type the combo keeps the
             ' previous column's selection.
-            If (e.Column.ValueType.Name = "String") Then
+            If (DGC_Data.Columns(CurrentColumn).ValueType.Name = "String") Then
                 cmb_DataType.SelectedIndex = 1
-            ElseIf (e.Column.ValueType.Name = "Double") Then
+            ElseIf (DGC_Data.Columns(CurrentColumn).ValueType.Name = "Double") Then
                 cmb_DataType.SelectedIndex = 0
-            ElseIf (e.Column.ValueType.Name = "DateTime") Then
+            ElseIf (DGC_Data.Columns(CurrentColumn).ValueType.Name = "DateTime") Then
                 cmb_DataType.SelectedIndex = 2
             End If
         End If
