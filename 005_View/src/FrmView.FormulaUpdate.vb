@@ -51,6 +51,7 @@ Partial Public Class FrmView
                 End If
                 ' Remove the old column first, or the Add below with the same name would throw.
                 If dsRpt.Tables("Viewer").Columns.Contains(ColumnName) Then
+                    dcOrg = dsRpt.Tables("Viewer").Columns(ColumnName)
                     dsRpt.Tables("Viewer").Columns.Remove(ColumnName)
                     strColName = DirectCast(objGrid, GridView).Columns(ColumnName).Name
                     r = DirectCast(objGrid, GridView).Columns(ColumnName).AbsoluteIndex
@@ -63,6 +64,11 @@ Partial Public Class FrmView
                 objGrid = GetLevelByName(cboLevelFormulaColumnEdit.EditValue.ToString)
 
                 If objGrid Is Nothing Then Exit Sub
+
+                If Trim(txtBtnFormulaEdit.Text) = "" Then
+                    MsgBox("Enter Formula")
+                    Exit Sub
+                End If
 
                 ' Stop if any column's expression refers to this one as [name], since removing it
                 ' would leave that expression without its source.
@@ -155,6 +161,9 @@ Partial Public Class FrmView
                     Else
                         MsgBox(ex.Message)
                     End If
+                    If Not dcOrg Is Nothing AndAlso Not dsRpt.Tables("Viewer").Columns.Contains(dcOrg.ColumnName) Then
+                        dsRpt.Tables("Viewer").Columns.Add(dcOrg)
+                    End If
                 End Try
                 ' Refresh the controls that depend on the selected formula now that the column has
                 ' changed.
@@ -193,11 +202,6 @@ Partial Public Class FrmView
                     Next
                 End If
                 ' Return here so the report path never reaches the level-based rebuild below.
-                Exit Sub
-            End If
-
-            If Trim(txtBtnFormulaEdit.Text) = "" Then
-                MsgBox("Enter Formula")
                 Exit Sub
             End If
 
