@@ -93,7 +93,7 @@ Partial Public Class FrmView
 			Dim levelView As Object
 			Dim Name As String = ""
 			If Convert.ToString(cln_Data.AppRptType) = "" Then
-				If cboLevel.EditValue Is Nothing Then
+				If cboLevelDisplayFormat.EditValue Is Nothing Then
 					Exit Sub
 				End If
 				If levelSelectflag = True Then
@@ -170,7 +170,9 @@ Partial Public Class FrmView
 						cboDisplayFormat.Properties.Items.Add("c")
 					End If
 				End If
-				If MyGrdColumn.Tag = "D" Then
+				If MyGrdColumn Is Nothing Then
+					txtDisplayFormat.Text = ""
+				ElseIf MyGrdColumn.Tag = "D" Then
 					' A date column shows its stored format only when grouped by Date or Default.
 					' Any other interval shows an empty box.
 					If MyGrdColumn.GroupInterval = ColumnGroupInterval.Date Or MyGrdColumn.GroupInterval = ColumnGroupInterval.Default Then
