@@ -129,6 +129,7 @@ Partial Public Class FrmView
             cln = Tempview.Columns(cboStringField.EditValue.FieldName)
         ElseIf cboGroupinterval.EditValue.ToString.ToLower = "custom interval" Then
             cln = Tempview.Columns(cboNumberField.EditValue.FieldName)
+            If IsNothing(cln) Then Exit Sub
             cln.SortMode = DevExpress.XtraGrid.ColumnSortMode.Custom
             cln.GroupIndex = 0
             ' This exit leaves GroupInterval, the caption and the InterValGrouping table
@@ -186,7 +187,7 @@ Partial Public Class FrmView
             ' Without an RptLevel table, the combos stay empty and the tool visibility is left as
             ' it was.
             If dsRpt.Tables.Contains("RptLevel") = True Then
-                For i As Int16 = 0 To frmMain.ds.Tables("RptLevel").Rows.Count - 1
+                For i As Int16 = 0 To dsRpt.Tables("RptLevel").Rows.Count - 1
                     ' Rows with a null LevelHead are not offered as levels.
                     If Not IsDBNull(dsRpt.Tables("RptLevel").Rows(i).Item("LevelHead")) Then
                         cboLevel.Properties.Items.Add(Trim(dsRpt.Tables("RptLevel").Rows(i).Item("RptLevelId")))
