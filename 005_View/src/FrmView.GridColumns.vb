@@ -184,11 +184,8 @@ Partial Public Class FrmView
             Else
                 tlbvertical.Hint = "Show Vertical Lines"
             End If
-            ' Checked is only ever set here and never cleared, so with multi-select on it keeps
-            ' its earlier state.
-            If CurrentView.OptionsSelection.MultiSelect = False Then
-                tlbmulticol.Checked = True
-            End If
+            ' Checked follows the view's multi-select setting.
+            tlbmulticol.Checked = CurrentView.OptionsSelection.MultiSelect
             If tlbmulticol.Checked = True Then
                 tlbmulticol.Hint = "Single Selection Lines"
             Else
