@@ -20,6 +20,8 @@ Imports DevExpress.XtraBars.Docking
 Partial Public Class FrmView
     Inherits DevExpress.XtraEditors.XtraForm
 
+    Private mReportSavedOnExport As Boolean
+
 #Region "REPORT PROPERTY SET"
     ''' <summary>
     ''' For Enabling or Disabling the Property
@@ -303,6 +305,7 @@ Partial Public Class FrmView
         End Try
     End Sub
     Private Sub ExportReport(ByVal filename As String)
+        mReportSavedOnExport = False
         Dim sfd As New SaveFileDialog
         Dim ds As DataSet
         Dim dsReal As DataSet
@@ -326,9 +329,8 @@ Partial Public Class FrmView
         ' An empty name means ask the user. Any other value is written without a dialog.
         If filename = String.Empty Then
             If sfd.ShowDialog() = DialogResult.OK Then
-                ' The check is case-sensitive. A name ending ".XML" is not written, and no message
-                ' is shown.
-                If sfd.FileName.EndsWith(".xml") Then
+                ' The check ignores case, so a name ending ".XML" is written too.
+                If sfd.FileName.EndsWith(".xml", StringComparison.OrdinalIgnoreCase) Then
                     dsReal.WriteXml(sfd.FileName, XmlWriteMode.WriteSchema)
                     Dim sName As String = sfd.FileName
                     dsRealNew.Relations.Clear()
@@ -336,6 +338,7 @@ Partial Public Class FrmView
                     ' dsRealNew: every table, including TestData, and no relations.
                     dsRealNew.WriteXml(sName, XmlWriteMode.WriteSchema)
                     MsgBox("Report Saved Successfully.", MsgBoxStyle.Information, "Save Successfully")
+                    mReportSavedOnExport = True
                 End If
             End If
         Else
@@ -371,10 +374,11 @@ Partial Public Class FrmView
                 dsRpt.Tables("RptLevel").Rows(l)("FilterString") = CType(CType(MyGrid.ViewCollection(l), DevExpress.XtraGrid.Views.Grid.GridView), DevExpress.XtraGrid.Views.Grid.GridView).ActiveFilterCriteria
             Next
             dsRpt.Tables("RptLevel").AcceptChanges()
-            ' Cancelling the save dialog does not stop the close below. Only an exception keeps
-            ' the form open.
+            ' The form closes only when the report was saved.
             ExportReport(String.Empty)
-            Me.Close()
+            If mReportSavedOnExport Then
+                Me.Close()
+            End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "View", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
