@@ -45,6 +45,7 @@ Partial Public Class FrmView
                 If frm.DialogResult = Windows.Forms.DialogResult.OK Then
                     txtbtnFormula.Text = frm.formulaString
                 End If
+                frm.Dispose()
                 ' This only enables the button; nothing in this method disables it again.
                 If System.Convert.ToString(txtbtnFormula.Text) <> "" Then
                     btnFormula.Enabled = True
@@ -69,6 +70,7 @@ Partial Public Class FrmView
                         If frmLevel.DialogResult = Windows.Forms.DialogResult.OK Then
                             txtbtnFormula.Text = frmLevel.formulaString
                         End If
+                        frmLevel.Dispose()
                         If System.Convert.ToString(txtbtnFormula.Text) <> "" Then
                             btnFormula.Enabled = True
                         End If
@@ -79,6 +81,7 @@ Partial Public Class FrmView
                         If obj.DialogResult = Windows.Forms.DialogResult.OK Then
                             txtbtnFormula.Text = obj.formulaString
                         End If
+                        obj.Dispose()
                         If System.Convert.ToString(txtbtnFormula.Text) <> "" Then
                             btnFormula.Enabled = True
                         End If
