@@ -52,7 +52,7 @@ Partial Public Class FrmView
             str_ExportedText &= CurrentView.Columns(columnhandle).Caption & Chr(9)
         Next
         str_ExportedText &= vbLf
-        For rowhandle = 0 To CurrentView.SelectedRowsCount - 1
+        For Each rowhandle In CurrentView.GetSelectedRows()
             For columnhandle = 0 To CurrentView.Columns.Count - 1
                 str_ExportedText &= CurrentView.GetRowCellValue(rowhandle, CurrentView.Columns(columnhandle)) & Chr(9)
             Next
@@ -135,12 +135,14 @@ Partial Public Class FrmView
                 Dim FilePath As FileInfo = New FileInfo(vFilePath)
 
 
-                ' The extension check is case-sensitive. Only an exact ".xls" or ".xlsx" writes a
-                ' file; any other extension exports nothing.
-                If (FilePath.Extension = ".xls") Then
+                ' The extension check ignores case. Only ".xls" or ".xlsx" writes a file; any
+                ' other extension exports nothing and no mail form opens.
+                If (FilePath.Extension.ToLowerInvariant() = ".xls") Then
                     PrintableComponentLink1.PrintingSystem.ExportToXls(vFilePath)
-                ElseIf (FilePath.Extension = ".xlsx") Then
+                ElseIf (FilePath.Extension.ToLowerInvariant() = ".xlsx") Then
                     PrintableComponentLink1.PrintingSystem.ExportToXlsx(vFilePath)
+                Else
+                    Exit Sub
                 End If
 
                 Dim frm As New frmSendEmail
@@ -237,13 +239,16 @@ Partial Public Class FrmView
             Dim iso As IsolatedStorageFile
             iso = IsolatedStorageFile.GetUserStoreForDomain()
 
-            Dim fsIsoStream As IsolatedStorageFileStream
+            Dim fsIsoStream As IsolatedStorageFileStream = Nothing
             ' FileMode.Create replaces any MailData.txt already in this user's per-domain isolated
             ' store, so each run starts from an empty file.
-            fsIsoStream = New IsolatedStorageFileStream("MailData.txt", FileMode.Create, iso)
-            ExportTo(New ExportTxtProvider(fsIsoStream), False)
-
-            fsIsoStream.Close()
+            Try
+                fsIsoStream = New IsolatedStorageFileStream("MailData.txt", FileMode.Create, iso)
+                ExportTo(New ExportTxtProvider(fsIsoStream), False)
+            Finally
+                If fsIsoStream IsNot Nothing Then fsIsoStream.Close()
+                iso.Dispose()
+            End Try
 
             str = "<html><body>" & "<table border=" & 1 & "><tr>"
 
@@ -251,8 +256,9 @@ Partial Public Class FrmView
 
 
             For iCtr = 0 To CType(MyGrid.MainView, GridView).Columns.Count - 1
-                str = str + "<td><b>" & CType(MyGrid.MainView, GridView).Columns(iCtr).Caption & "</b></td>"
+                str = str + "<td><b>" & System.Security.SecurityElement.Escape(CType(MyGrid.MainView, GridView).Columns(iCtr).Caption) & "</b></td>"
             Next
+            str = str + "</tr>"
 
             Dim dv As New System.Data.DataView
             ' Rows come from the underlying DataTable, not from the grid's displayed rows, so grid
@@ -265,12 +271,12 @@ Partial Public Class FrmView
                 For iCtr1 = 0 To CType(MyGrid.MainView, GridView).Columns.Count - 1
                     ' Cells are read by position: grid column N takes table column N. The table
                     ' must have at least as many columns as the grid, in the same order.
-                    str = str + "<td>" + dv.Table.Rows(iCtr).Item(iCtr1).ToString() + "</td>"
+                    str = str + "<td>" + System.Security.SecurityElement.Escape(dv.Table.Rows(iCtr).Item(iCtr1).ToString()) + "</td>"
                 Next
                 str = str + "</tr>"
             Next
 
-            str = str + "</tr>" + "</table>" & "</body>" & "</html>"
+            str = str + "</table>" & "</body>" & "</html>"
             Dim frm As frmSendEmail
             frm = New frmSendEmail()
             frm.str_FileName = ""
