@@ -52,7 +52,7 @@ Partial Public Class FrmView
                     MyGrid.MainView.PopulateColumns()
                     formulaCol = CType(MyGrid.MainView, GridView).Columns.ColumnByFieldName(txtName.Text)
                     If formulaCol.Caption = "" Then formulaCol.Caption = formulaCol.FieldName
-                    formulaCol.ToolTip = txtbtnFormulas.Text
+                    formulaCol.ToolTip = txtbtnFormula.Text
                     ' The new definition takes the current row count as its index; with 5 rows it
                     ' gets 5.
                     idx = dsRpt.Tables("ColumnDefination").Rows.Count
@@ -178,9 +178,10 @@ Partial Public Class FrmView
                 End If
 
                 dr("rptLevelId") = ExistingColNM
-                ' The id and ColOrder are the level's row count plus one: 4 rows at this level
-                ' give 5.
-                dr("rptcolid") = dsRpt.Tables("rptColumn").Select("RptLevelID = '" & ExistingColNM & "'").Length + 1
+                ' ColOrder is the level's row count plus one: 4 rows at this level give 5. The id
+                ' starts there too, and getIDExist moves it past the level's highest id when it is
+                ' taken.
+                dr("rptcolid") = getIDExist(dsRpt.Tables("rptColumn").Select("RptLevelID = '" & ExistingColNM & "'").Length + 1, ExistingColNM)
                 col.Name = dr("rptcolid") 'Because We are Adding This Column From Formula
                 dr("colcaption") = col.FieldName
                 dr("IsZeroToNull") = "Zero"
@@ -267,7 +268,7 @@ Partial Public Class FrmView
             Next
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "View", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub SaveFormula(ByVal levelname As String, ByVal col As GridColumn)
@@ -368,8 +369,11 @@ Partial Public Class FrmView
             ' The formula is replaced only when the dialog returns OK. Cancel keeps the earlier
             ' text.
             If (frm.DialogResult = DialogResult.OK) Then
+                RemoveHandler txtbtnFormulas.EditValueChanged, AddressOf txtbtnFormula_Click
                 txtbtnFormulas.Text = frm.formulaString
+                AddHandler txtbtnFormulas.EditValueChanged, AddressOf txtbtnFormula_Click
             End If
+            frm.Dispose()
             If Convert.ToString(txtbtnFormulas.Text) <> "" Then
 
                 btnFormula.Enabled = True
