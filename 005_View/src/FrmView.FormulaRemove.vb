@@ -39,7 +39,7 @@ Partial Public Class FrmView
                     ' other expression is left pointing at a missing column.
                     If dsRpt.Tables("Viewer").Columns.Contains(cboFormulaList.EditValue.FieldName.ToString) = True Then
                         For Each a In dsRpt.Tables("Viewer").Columns
-                            If a.Expression.Contains("[" & cboFormulaList.EditValue.ToString & "]") = True Then
+                            If a.Expression.Contains("[" & cboFormulaList.EditValue.FieldName.ToString & "]") = True Then
                                 MsgBox("Access Denied. This Formula Column is Realated to Other formula Column.")
                                 Exit Sub
                             End If
@@ -138,8 +138,8 @@ Partial Public Class FrmView
                                 If gridCol.FieldName.ToString.ToUpper = columnname.ToUpper Then
                                     ' The report column row is found by RptColID first, then by
                                     ' caption. Only the first match is deleted.
-                                    If dsRpt.Tables("rptColumn").Select("RptColID=" & gridCol.Name & "and RptLevelID='" & temp.name.ToString & "'").Length > 0 Then
-                                        dsRpt.Tables("rptColumn").Select("RptColID=" & gridCol.Name & "and RptLevelID='" & temp.name.ToString & "'")(0).Delete()
+                                    If dsRpt.Tables("rptColumn").Select("RptColID=" & gridCol.Name & " and RptLevelID='" & temp.name.ToString & "'").Length > 0 Then
+                                        dsRpt.Tables("rptColumn").Select("RptColID=" & gridCol.Name & " and RptLevelID='" & temp.name.ToString & "'")(0).Delete()
                                     Else
                                         If dsRpt.Tables("rptColumn").Select("colCaption='" & gridCol.Caption & "' and RptLevelID='" & temp.name.ToString & "'").Length > 0 Then
                                             dsRpt.Tables("rptColumn").Select("colCaption='" & gridCol.Caption & "' and RptLevelID='" & temp.name.ToString & "'")(0).Delete()
@@ -160,6 +160,7 @@ Partial Public Class FrmView
                             End If
                         Next
                     Catch ex As Exception
+                        Throw
 
 
                     End Try
