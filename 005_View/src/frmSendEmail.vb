@@ -31,14 +31,16 @@ Public Class frmSendEmail
             End If
             ' The draft is read from isolated storage scoped to the current user and domain. It
             ' must have been written under that same scope.
-            Dim objStoreFile As IsolatedStorageFile = IsolatedStorageFile.GetUserStoreForDomain()
+            Using objStoreFile As IsolatedStorageFile = IsolatedStorageFile.GetUserStoreForDomain()
 
-            If Me.withCont Then
-                Dim filesAndDirs As String() = objStoreFile.GetFileNames("MailData.txt")
-                ' Open file and read its content. 
-                Dim sr As StreamReader = New StreamReader(New IsolatedStorageFileStream("MailData.txt", FileMode.Open, objStoreFile))
-                Me.me_draft.Text = sr.ReadToEnd
-            End If
+                If Me.withCont Then
+                    Dim filesAndDirs As String() = objStoreFile.GetFileNames("MailData.txt")
+                    ' Open file and read its content. 
+                    Using sr As StreamReader = New StreamReader(New IsolatedStorageFileStream("MailData.txt", FileMode.Open, objStoreFile))
+                        Me.me_draft.Text = sr.ReadToEnd
+                    End Using
+                End If
+            End Using
         Catch ex As Exception
             ' When the form is shown modally, setting DialogResult here closes it and reports
             ' Cancel to the caller.
@@ -51,7 +53,11 @@ Public Class frmSendEmail
 
     Private Sub btn_Send_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Send.Click
         'send the mail
-        Call SendEmail_New()
+        Try
+            Call SendEmail_New()
+        Catch ex As Exception
+            XtraMessageBox.Show(ex.Message, "View", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
 
@@ -174,23 +180,25 @@ Public Class frmSendEmail
                 recipBCC.Type = Outlook.OlMailRecipientType.olBCC
             Next
             oMsg.Recipients.ResolveAll()
-            Dim atts As Outlook.Attachments = oMsg.Attachments
-            Dim strSource As String = Me.lbl_AttachmentFileName.Text
-            ' The display name is the text after the last backslash, so "C:\docs\a.pdf" gives
-            ' "a.pdf". With no backslash, LastIndexOf returns -1 and the whole string is used.
-            Dim strDisplayName As String = strSource.Substring(strSource.LastIndexOf("\") + 1)
-            Dim strBodyLen As String
-            ' Body can be Nothing when the draft is empty. It is treated as length 0, so the
-            ' attachment goes at position 1.
-            If oMsg.Body Is Nothing Then
-                strBodyLen = 0
-            Else
-                strBodyLen = oMsg.Body.Length
+            If Not (Convert.ToString(str_FileName) = "") Then
+                Dim atts As Outlook.Attachments = oMsg.Attachments
+                Dim strSource As String = Me.lbl_AttachmentFileName.Text
+                ' The display name is the text after the last backslash, so "C:\docs\a.pdf" gives
+                ' "a.pdf". With no backslash, LastIndexOf returns -1 and the whole string is used.
+                Dim strDisplayName As String = strSource.Substring(strSource.LastIndexOf("\") + 1)
+                Dim strBodyLen As String
+                ' Body can be Nothing when the draft is empty. It is treated as length 0, so the
+                ' attachment goes at position 1.
+                If oMsg.Body Is Nothing Then
+                    strBodyLen = 0
+                Else
+                    strBodyLen = oMsg.Body.Length
+                End If
+                ' The position argument places the attachment in the body just after the text.
+                ' strBodyLen is a string that VB converts back to a number here, so a 5-character body
+                ' gives position 6.
+                Dim oAttachment As Outlook.Attachment = atts.Add(strSource, , strBodyLen + 1, strDisplayName)
             End If
-            ' The position argument places the attachment in the body just after the text.
-            ' strBodyLen is a string that VB converts back to a number here, so a 5-character body
-            ' gives position 6.
-            Dim oAttachment As Outlook.Attachment = atts.Add(strSource, , strBodyLen + 1, strDisplayName)
             oMsg.Send()
             MessageBox.Show("Message Send successfully")
             ' OK is reported only after Send has returned without error.
@@ -199,7 +207,7 @@ Public Class frmSendEmail
         Catch ex As Exception
             ' Failures propagate to the click handler, so the form stays open and DialogResult is
             ' not set to OK.
-            Throw ex
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -220,6 +228,7 @@ Public Class frmSendEmail
         If txt_To.Text.Trim = "" Then
             ep.SetIconAlignment(txt_To, ErrorIconAlignment.MiddleLeft)
             ep.SetError(txt_To, "Please specify atleast one receipient")
+            hasError = True
         ElseIf ValidateEmail(txt_To) Then
             hasError = True
         End If
