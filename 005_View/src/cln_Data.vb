@@ -197,8 +197,8 @@ Public Class cln_Data
             If Not IsDBNull(drSingleCol(0).Item("ColName")) Then
                 ColName = Trim(drSingleCol(0).Item("ColName"))
             End If
-            view.tag = Trim(drSingleCol(0).Item("ColumnType"))
-            If Trim(drSingleCol(0).Item("ColumnType")) = "I" Then
+            view.tag = Trim(Convert.ToString(drSingleCol(0).Item("ColumnType")))
+            If Trim(Convert.ToString(drSingleCol(0).Item("ColumnType"))) = "I" Then
                 col.ImageAlignment = System.Drawing.StringAlignment.Near
                 col.Width = 117
                 col.MinWidth = 10
@@ -375,7 +375,7 @@ Public Class cln_Data
                     End If
                 Else
                     If tblName = "" Then
-                        RecordsAffected = .Fill(ds, minindex, maxindex)
+                        RecordsAffected = .Fill(ds, minindex, maxindex, "Table")
                     Else
                         RecordsAffected = .Fill(ds, minindex, maxindex, tblName)
                     End If
