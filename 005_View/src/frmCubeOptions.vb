@@ -58,17 +58,21 @@ Public Class frmCubeOptions
             Dim cnn As OleDb.OleDbConnection
             cnn = New OleDb.OleDbConnection(str_Connection)
             cnn.Open()
+            Try
 
-            For k = 0 To ds.Tables("RptLevel").Rows.Count - 1
-                If Not IsDBNull(ds.Tables("RptLevel").Rows(k)("RptLevelId")) Then
-                    ' A level with a null id leaves its strid slot Nothing. CreateRelation matches
-                    ' parents through strid, so such a level can never be found as a parent.
-                    strid(k) = Trim(ds.Tables("RptLevel").Rows(k)("RptLevelId"))
-                End If
-                Qry = Convert.ToString(ds.Tables("RptLevel").Rows(k)("Query"))
+                For k = 0 To ds.Tables("RptLevel").Rows.Count - 1
+                    If Not IsDBNull(ds.Tables("RptLevel").Rows(k)("RptLevelId")) Then
+                        ' A level with a null id leaves its strid slot Nothing. CreateRelation matches
+                        ' parents through strid, so such a level can never be found as a parent.
+                        strid(k) = Trim(ds.Tables("RptLevel").Rows(k)("RptLevelId"))
+                    End If
+                    Qry = Convert.ToString(ds.Tables("RptLevel").Rows(k)("Query"))
 
-                obj_data.OpenRecordsetEditable(dscount, Qry, cnn, Convert.ToString(ds.Tables("RptLevel").Rows(k)("RptLevelID")), 0, 0)
-            Next
+                    obj_data.OpenRecordsetEditable(dscount, Qry, cnn, Convert.ToString(ds.Tables("RptLevel").Rows(k)("RptLevelID")), 0, 0)
+                Next
+            Finally
+                cnn.Close()
+            End Try
         ElseIf cln_Data.Appmode = 2 Then ''Xml Read Mode
             If cnt = 0 Then
                 Dim filename As String = ""
@@ -147,7 +151,7 @@ Public Class frmCubeOptions
             End If
         End While
         ' The last name has no trailing comma, so it is taken after the loop.
-        Key(S) = Mid(ParentKey, pos + 1, Len(Trim(ParentKey)) - pos)
+        Key(S) = Trim(Mid(ParentKey, pos + 1, Len(Trim(ParentKey)) - pos))
         Keycnt = Keycnt + 1
         S = S + 1
         Return Key
@@ -178,7 +182,7 @@ Public Class frmCubeOptions
                 ReDim RelationNames(ds.Tables("Rptlevel").Rows.Count - 1, ds.Tables("Rptlevel").Rows.Count - 1)
                 For i = 0 To ds.Tables("Rptlevel").Rows.Count - 1
                     ' The root level has no parent to relate to, so it is skipped.
-                    If Trim(ds.Tables("Rptlevel").Rows(i)("RptLevelId")) = parId Then
+                    If IsDBNull(ds.Tables("Rptlevel").Rows(i)("RptLevelId")) OrElse Trim(ds.Tables("Rptlevel").Rows(i)("RptLevelId")) = parId Then
 
                     Else
                         If Not IsDBNull(ds.Tables("Rptlevel").Rows(i)("ParentLevelid")) Then
@@ -201,7 +205,7 @@ Public Class frmCubeOptions
                                 ' Parent and child key lists must name the same number of columns,
                                 ' and each level's table must already exist in dsdata.
                                 ' DataRelation throws otherwise, and the Catch below reports it.
-                                If Not IsDBNull(Trim(ds.Tables("Rptlevel").Rows(i)("ParentKeys"))) And Not IsDBNull(Trim(ds.Tables("Rptlevel").Rows(i)("ChildKeys"))) Then
+                                If Not IsDBNull(ds.Tables("Rptlevel").Rows(i)("ParentKeys")) And Not IsDBNull(ds.Tables("Rptlevel").Rows(i)("ChildKeys")) Then
                                     RelationNames(Rel - 1, 0) = Trim(ds.Tables("Rptlevel").Rows(i)("LevelHead"))
                                     Key = frmMain.KeyMaker(Trim(ds.Tables("Rptlevel").Rows(i)("ParentKeys")))
                                     ReDim parkey(frmMain.Keycnt - 1)
