@@ -119,16 +119,23 @@ Public Class frmMain
             End If
             Dim OleDbCon As New OleDbConnection(str_Connection)
             OleDbCon.Open()
-            ' Each level's rows go into a table named after its RptLevelID, which CreateRelation
-            ' later finds through strid.
-            For i As Integer = 0 To ds.Tables("RptLevel").Rows.Count - 1
-                If Not IsDBNull(ds.Tables("RptLevel").Rows(i).Item("RptLevelId")) Then strid(i) = Trim(ds.Tables("RptLevel").Rows(i).Item("RptLevelId"))
-                str_Qry = Convert.ToString(ds.Tables("RptLevel").Rows(i).Item("Query"))
-                obj_data.OpenRecordsetEditable(dsnew, str_Qry, OleDbCon, Convert.ToString(ds.Tables("RptLevel").Rows(i).Item("RptLevelID")), 0, 0)
-            Next
+            Try
+                ' Each level's rows go into a table named after its RptLevelID, which CreateRelation
+                ' later finds through strid.
+                For i As Integer = 0 To ds.Tables("RptLevel").Rows.Count - 1
+                    If Not IsDBNull(ds.Tables("RptLevel").Rows(i).Item("RptLevelId")) Then strid(i) = Trim(ds.Tables("RptLevel").Rows(i).Item("RptLevelId"))
+                    str_Qry = Convert.ToString(ds.Tables("RptLevel").Rows(i).Item("Query"))
+                    obj_data.OpenRecordsetEditable(dsnew, str_Qry, OleDbCon, Convert.ToString(ds.Tables("RptLevel").Rows(i).Item("RptLevelID")), 0, 0)
+                Next
+            Finally
+                OleDbCon.Close()
+            End Try
         ElseIf (cln_Data.Appmode = 2) Then
             ' j is set to 0 above and never changed, so this branch always runs in mode 2.
             If j = 0 Then
+                For i As Integer = 0 To ds.Tables("RptLevel").Rows.Count - 1
+                    If Not IsDBNull(ds.Tables("RptLevel").Rows(i).Item("RptLevelId")) Then strid(i) = Trim(ds.Tables("RptLevel").Rows(i).Item("RptLevelId"))
+                Next
                 Dim str_XmlFilePath As String = ""
                 Dim Pathtext() As String
                 str_XmlFilePath = cln_Data.str_open.ToString
@@ -220,7 +227,7 @@ Public Class frmMain
     Public Shared Function CreateRelation(ByVal dsdata As DataSet) As DataSet
         Dim dsactdata As DataSet
         Try
-            ' Any exception before the return leaves this empty DataSet as the result, while
+            ' An exception outside the relation loop leaves this empty DataSet as the result, while
             ' relations already added stay on dsdata.
             dsactdata = New DataSet
             Dim ParentFound As Boolean
@@ -264,7 +271,7 @@ Public Class frmMain
                         Next
                         If ParentFound = True Then
 
-                            If Not IsDBNull(Trim(ds.Tables("Rptlevel").Rows(i).Item("ParentKeys"))) And Not IsDBNull(Trim(ds.Tables("Rptlevel").Rows(i).Item("ChildKeys"))) Then
+                            If Not IsDBNull(ds.Tables("Rptlevel").Rows(i).Item("ParentKeys")) And Not IsDBNull(ds.Tables("Rptlevel").Rows(i).Item("ChildKeys")) Then
 
                                 ' LevelHead names the relation; two levels with the same LevelHead
                                 ' make Relations.Add throw, ending the loop.
@@ -302,6 +309,7 @@ Public Class frmMain
                 Return dsactdata
             Catch ex As Exception
                 MsgBox("Relation cannot be established:" & ex.Source, MsgBoxStyle.Critical)
+                dsactdata = dsdata
             End Try
         Catch ex As Exception
             MsgBox(ex.Message & ex.StackTrace, MsgBoxStyle.OkOnly, "CreateRelations")
