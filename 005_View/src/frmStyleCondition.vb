@@ -15,7 +15,7 @@ Public Class frmStyleCondition
         MyBase.New()
         ' gridView is Nothing unless the column belongs to a GridView, and Add and Remove then do
         ' nothing.
-        gridView = IIf(TypeOf column.View Is DevExpress.XtraGrid.Views.Grid.GridView, CType(column.View, DevExpress.XtraGrid.Views.Grid.GridView), Nothing)
+        gridView = TryCast(column.View, DevExpress.XtraGrid.Views.Grid.GridView)
         Me.column = column
         InitializeComponent()
         InitConditions()
@@ -258,7 +258,7 @@ Public Class frmStyleCondition
                 If FrmView.dsRpt.Tables.Contains("RptColumn") Then
                     ' A row is added only when no row has this Col_ID and condition number yet, so
                     ' each column and condition pair is written at most once.
-                    c = FrmView.dsRpt.Tables("StyleConditions").Select("Col_ID = " & col.Name & " and Condition='" & CInt(gfc.Condition) & "' ").Length
+                    c = FrmView.dsRpt.Tables("StyleConditions").Select("Col_ID = '" & col.Name & "' and Condition='" & CInt(gfc.Condition) & "' ").Length
                 Else
                     c = 0
                 End If
