@@ -96,12 +96,12 @@ Partial Public Class FrmView
                             End If
 
                             Try
-                                If Not ds_data.Tables(k).Columns.Contains(Trim(rowColumn(i).Item("ColCaption"))) Then
+                                If Not ds_data.Tables(k).Columns.Contains(Trim(rowColumn(i).Item("ColName"))) Then
                                     ' The third argument is the column expression, so values are
                                     ' computed from FieldName rather than stored.
                                     ds_data.Tables(k).Columns.Add(Trim(rowColumn(i).Item("ColName")), System.Type.GetType(ColumnType), Trim(rowColumn(i).Item("FieldName")))
                                 End If
-                                If Not dsRpt.Tables(str_Tablename).Columns.Contains(Trim(rowColumn(i).Item("ColCaption"))) Then
+                                If Not dsRpt.Tables(str_Tablename).Columns.Contains(Trim(rowColumn(i).Item("ColName"))) Then
                                     dsRpt.Tables(str_Tablename).Columns.Add(Trim(rowColumn(i).Item("ColName")), System.Type.GetType(ColumnType), Trim(rowColumn(i).Item("FieldName")))
                                 End If
 
@@ -109,11 +109,11 @@ Partial Public Class FrmView
                                 ' If adding fails, for example on a bad expression, the column is
                                 ' dropped from both tables and the loop moves on, so one bad
                                 ' formula does not stop the rest.
-                                If ds_data.Tables(k).Columns.Contains(Trim(rowColumn(i).Item("ColCaption"))) Then
-                                    ds_data.Tables(k).Columns.Remove(Trim(rowColumn(i).Item("ColCaption")))
+                                If ds_data.Tables(k).Columns.Contains(Trim(rowColumn(i).Item("ColName"))) Then
+                                    ds_data.Tables(k).Columns.Remove(Trim(rowColumn(i).Item("ColName")))
                                 End If
-                                If dsRpt.Tables(str_Tablename).Columns.Contains(Trim(rowColumn(i).Item("ColCaption"))) Then
-                                    dsRpt.Tables(str_Tablename).Columns.Remove(Trim(rowColumn(i).Item("ColCaption")))
+                                If dsRpt.Tables(str_Tablename).Columns.Contains(Trim(rowColumn(i).Item("ColName"))) Then
+                                    dsRpt.Tables(str_Tablename).Columns.Remove(Trim(rowColumn(i).Item("ColName")))
                                 End If
                             End Try
                         Next
