@@ -33,6 +33,7 @@ Partial Public Class FrmView
         cboStyleCondition.Properties.Items.Clear()
         cboDisplayFmtField.Properties.Items.Clear()
         cboNumberField.Properties.Items.Clear()
+        cboStringField.Properties.Items.Clear()
 
 
         Dim objcol As DevExpress.XtraGrid.Columns.GridColumn
@@ -193,15 +194,22 @@ Partial Public Class FrmView
                                     Dim ColType As String = ""
                                     Dim drFormula As DataRow = dsRpt.Tables("ColumnDefination").Select("IsFormula = True")(J)
                                     ColType = Trim(drFormula("ColType"))
+                                    Try
+                                        If Not dsRpt.Tables("Viewer").Columns.Contains(Trim(drFormula("ColName"))) Then
+                                            dsRpt.Tables("Viewer").Columns.Add(Trim(drFormula("ColName")), Type.GetType(ColType), Trim(drFormula("Expression")))
+                                        End If
+                                    Catch ex As Exception
+                                        MsgBox(ex.Message & ex.StackTrace, 0, "LoadForm")
+                                    End Try
                                     Dim SelectedColumn As GridColumn = CType(MyGrid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName(Trim(drFormula("ColName")))
-                                    ' When the Viewer table exists, formula columns are only
-                                    ' listed for picking, by their display text.
+                                    ' When the Viewer table exists, a missing formula column is
+                                    ' added to it and listed for picking, by its display text.
                                     cboFormulaList.Properties.Items.Add(New ImageComboBoxItem(SelectedColumn.ToString, SelectedColumn, -1))
                                 Else
                                     Dim ColType As String = ""
                                     Dim drFormula As DataRow = dsRpt.Tables("ColumnDefination").Select("IsFormula = True")(J)
                                     ColType = Trim(drFormula("ColType"))
-                                    ' A failure on one formula column is swallowed so the next one
+                                    ' A failure on one formula column is reported and the next one
                                     ' is still tried.
                                     Try
                                         If Not dsRpt.Tables("Viewer").Columns.Contains(Trim(drFormula("ColName"))) Then
@@ -212,7 +220,7 @@ Partial Public Class FrmView
                                         End If
 
                                     Catch ex As Exception
-
+                                        MsgBox(ex.Message & ex.StackTrace, 0, "LoadForm")
                                     End Try
                                 End If
                             Next
@@ -284,7 +292,7 @@ Partial Public Class FrmView
                             previewtText = previewtText & ColPreview(i, 0) & ": " & CurrentView.GetRowCellValue(e.RowHandle, CurrentView.Columns(a)).ToString
                         Else
 
-                            previewtText = previewtText & ColPreview(i, 0) & ": " & CurrentView.GetRowCellValue(e.RowHandle, CurrentView.Columns(a).ToString) & vbCrLf
+                            previewtText = previewtText & ColPreview(i, 0) & ": " & CurrentView.GetRowCellValue(e.RowHandle, CurrentView.Columns(a).FieldName) & vbCrLf
                         End If
 
 
