@@ -30,8 +30,9 @@ Public Class frm_outlook
             ' MailData.txt is missing, and the catch below shows the error.
             If withCont Then
                 Dim files As String() = IsolatedStorage_.GetFileNames("MailData.txt")
-                Dim sr As New IO.StreamReader(New IO.IsolatedStorage.IsolatedStorageFileStream("MailData.txt", IO.FileMode.Open, IsolatedStorage_))
-                me_draft.Text = sr.ReadToEnd
+                Using sr As New IO.StreamReader(New IO.IsolatedStorage.IsolatedStorageFileStream("MailData.txt", IO.FileMode.Open, IsolatedStorage_))
+                    me_draft.Text = sr.ReadToEnd
+                End Using
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "View-Send Mail", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -94,9 +95,9 @@ Public Class frm_outlook
     ''' The attachment file is deleted once the Mapi object has been created.
     ''' </summary>
     Friend Sub SendMail(ByVal files As String(), ByVal handle As IntPtr, ByVal finalSubject As String)
-        Dim mapi As New Mapi(handle, files, Convert.ToString(txt_subject), Convert.ToString(me_draft), Convert.ToString(txt_To), Convert.ToString(txt_To))
-        For index As Integer = 0 To files.Length
-            File.Delete(files(0))
+        Dim mapi As New Mapi(handle, files, Convert.ToString(txt_subject.Text), Convert.ToString(me_draft.Text), Convert.ToString(txt_To.Text), Convert.ToString(txt_To.Text))
+        For index As Integer = 0 To files.Length - 1
+            If files(index) <> "" Then File.Delete(files(index))
         Next
     End Sub
     Private Sub btn_Send_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Send.Click
