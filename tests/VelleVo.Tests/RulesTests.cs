@@ -41,6 +41,15 @@ namespace VelleVo.Tests
         }
 
         [Fact]
+        public void ReadCommandParameter_BothReadersTurnAppPathIntoTheProgramsFolder()
+        {
+            string line = @"[Path=App.Path\r.xml]";
+            string expected = System.Windows.Forms.Application.StartupPath + @"\r.xml";
+            Assert.Equal(expected, clsCommon.ReadCommandParameter(line, "Path"));
+            Assert.Equal(expected, clsCommon.ReadCommandParameter_Static(line, "Path"));
+        }
+
+        [Fact]
         public void ReadCommandParameter_TakesAParameterAtTheVeryStartAsTheStaticReaderDoes()
         {
             string line = "[RptType=Text] [AppMode=1]";

@@ -165,7 +165,7 @@ namespace VelleVo.Classes
                     if (sLen > 0)
                     {
                         sLen = sLen + "App.Path".Length;
-                        sStr = Application.ExecutablePath + sStr.Substring(sLen - 1, sStr.Length - sLen + 1);
+                        sStr = Application.StartupPath + sStr.Substring(sLen - 1, sStr.Length - sLen + 1);
                     }
 
                 }
