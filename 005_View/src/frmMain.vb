@@ -252,8 +252,9 @@ Public Class frmMain
                 For i = 0 To ds.Tables("Rptlevel").Rows.Count - 1
                     Dim ParentKeyNames() As DataColumn
                     Dim ChildKeyNames() As DataColumn
-                    ' The root level has no parent, so no relation is built for it.
-                    If Trim(ds.Tables("Rptlevel").Rows(i).Item("RptLevelId")) = ParentId Then
+                    ' The root level has no parent, and a level without an id cannot be a child, so
+                    ' no relation is built for either.
+                    If IsDBNull(ds.Tables("Rptlevel").Rows(i).Item("RptLevelId")) OrElse Trim(ds.Tables("Rptlevel").Rows(i).Item("RptLevelId")) = ParentId Then
 
                     ElseIf Not IsDBNull(ds.Tables("Rptlevel").Rows(i).Item("ParentLevelid")) Then
                         For j = 0 To ds.Tables("Rptlevel").Rows.Count - 1
