@@ -95,7 +95,7 @@ Public Class frm_outlook
     ''' The attachment file is deleted once the Mapi object has been created.
     ''' </summary>
     Friend Sub SendMail(ByVal files As String(), ByVal handle As IntPtr, ByVal finalSubject As String)
-        Dim mapi As New Mapi(handle, files, Convert.ToString(txt_subject.Text), Convert.ToString(me_draft.Text), Convert.ToString(txt_To.Text), Convert.ToString(txt_To.Text))
+        Dim mapi As New Mapi(handle, files, txt_subject.Text, me_draft.Text, txt_To.Text, txt_To.Text)
         For index As Integer = 0 To files.Length - 1
             If files(index) <> "" Then File.Delete(files(index))
         Next
