@@ -111,6 +111,10 @@ Public Class frmMain
         ReDim strid(ds.Tables("Rptlevel").Rows.Count - 1)
         ' ConCnt holds the last valid index, not the count: 3 levels give 2.
         ConCnt = CShort(ds.Tables("Rptlevel").Rows.Count - 1)
+        ' CreateRelation finds each level's table through strid, whichever mode loads the data.
+        For i As Integer = 0 To ds.Tables("RptLevel").Rows.Count - 1
+            If Not IsDBNull(ds.Tables("RptLevel").Rows(i).Item("RptLevelId")) Then strid(i) = Trim(ds.Tables("RptLevel").Rows(i).Item("RptLevelId"))
+        Next
         If (cln_Data.Appmode = 0) Or (cln_Data.Appmode = 1) Then
             ' A connection string set by the database dialog wins; only when it is empty is the
             ' first column of the first DataServer row used.
@@ -123,7 +127,6 @@ Public Class frmMain
                 ' Each level's rows go into a table named after its RptLevelID, which CreateRelation
                 ' later finds through strid.
                 For i As Integer = 0 To ds.Tables("RptLevel").Rows.Count - 1
-                    If Not IsDBNull(ds.Tables("RptLevel").Rows(i).Item("RptLevelId")) Then strid(i) = Trim(ds.Tables("RptLevel").Rows(i).Item("RptLevelId"))
                     str_Qry = Convert.ToString(ds.Tables("RptLevel").Rows(i).Item("Query"))
                     obj_data.OpenRecordsetEditable(dsnew, str_Qry, OleDbCon, Convert.ToString(ds.Tables("RptLevel").Rows(i).Item("RptLevelID")), 0, 0)
                 Next
@@ -133,9 +136,6 @@ Public Class frmMain
         ElseIf (cln_Data.Appmode = 2) Then
             ' j is set to 0 above and never changed, so this branch always runs in mode 2.
             If j = 0 Then
-                For i As Integer = 0 To ds.Tables("RptLevel").Rows.Count - 1
-                    If Not IsDBNull(ds.Tables("RptLevel").Rows(i).Item("RptLevelId")) Then strid(i) = Trim(ds.Tables("RptLevel").Rows(i).Item("RptLevelId"))
-                Next
                 Dim str_XmlFilePath As String = ""
                 Dim Pathtext() As String
                 str_XmlFilePath = cln_Data.str_open.ToString
