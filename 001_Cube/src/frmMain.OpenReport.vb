@@ -71,7 +71,7 @@ Partial Public Class frmMain
             Dim PivotCubeArea As Integer
             Dim realFielsName As String = CStr(dr_dt_RptColumn_temp("fieldName"))
 
-            Dim dr() As DataRow
+            Dim dr() As DataRow = {dr_dt_RptColumn_temp}
 
             Dim fld_temp As New PivotGridField
             ' ColumnType "I" rows leave at once, so they never become a pivot field or enter any
