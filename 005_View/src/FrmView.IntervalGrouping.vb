@@ -84,9 +84,9 @@ Partial Public Class FrmView
                 ' changed then.
                 If IsNothing(Column) Then Exit Sub
                 If Column.GroupIndex < 0 Then Column.GroupIndex = 0
-                ' The selected item must convert to an integer that is a ColumnGroupInterval
-                ' value.
-                Column.GroupInterval = CInt(cboGroupinterval.EditValue)
+                ' The selected item must name a ColumnGroupInterval value, as the list's items and
+                ' the text that reopening a report puts back do.
+                Column.GroupInterval = [Enum].Parse(GetType(DevExpress.XtraGrid.ColumnGroupInterval), cboGroupinterval.EditValue.ToString, True)
                 ' An empty caption falls back to FieldName so the interval suffix has base text.
                 If Column.Caption = "" Then
                     Column.Caption = Column.FieldName

@@ -207,7 +207,7 @@ Partial Public Class FrmView
                 If col.GroupIndex < 0 Then
                     col.GroupIndex = 0
                 End If
-                col.GroupInterval = CInt(strIntervalgrouping)
+                col.GroupInterval = [Enum].Parse(GetType(ColumnGroupInterval), strIntervalgrouping, True)
                 ' An empty caption falls back to the field name, so the interval suffix has a
                 ' base.
                 If col.Caption = "" Then
