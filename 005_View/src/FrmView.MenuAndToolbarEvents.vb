@@ -355,9 +355,8 @@ Partial Public Class FrmView
     End Function
 
     Private Function getCaptionWithoutIntervalGrouping(ByVal caption As String) As String
-        Dim caption1 As String = ""
-        ' A caption without "(" is returned unchanged. A caption with "(" but no interval tag
-        ' returns "".
+        Dim caption1 As String = caption
+        ' A caption without "(", or with "(" but no interval tag, is returned unchanged.
         If caption.Contains("(") Then
             Dim values As Array = [Enum].GetValues(GetType(ColumnGroupInterval))
             For Each group As ColumnGroupInterval In values

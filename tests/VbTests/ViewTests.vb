@@ -130,6 +130,20 @@ Public Class ViewTests
             Click(form, "btnIntervalGrouping")
             Assert.Equal(4, SeenRows(form).Count(Function(r) r.StartsWith("> Amount: ")))
             Assert.Equal("Amount", FrmView.dsRpt.Tables("InterValGrouping").Rows(0)("ColName"))
+            ' Default grouping keeps a caption whose brackets are no interval, and comes back with the report.
+            view.Columns("Amount").GroupIndex = -1
+            view.Columns("Product").Caption = "Product (kind)"
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboGroupinterval").EditValue = DevExpress.XtraGrid.ColumnGroupInterval.Default
+            Dialogs.Part(Of ComboBoxEdit)(form, "cboAllFields").EditValue = "Product"
+            Click(form, "btnIntervalGrouping")
+            Assert.Equal("Product (kind)", view.Columns("Product").Caption)
+            person.Answers.Enqueue("Yes")
+            person.Files.Enqueue(Path.ChangeExtension(saved, ".grouped.xml"))
+            Click(form, "mnu_XMLSave")
+        End Using
+        Using person As New ViewPerson(), form = Open(Path.ChangeExtension(saved, ".grouped.xml"), person)
+            Assert.Equal("", String.Join(" | ", person.Messages))
+            Assert.Equal(0, DirectCast(form.MyGrid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).Columns("Product").GroupIndex)
         End Using
     End Sub
 
