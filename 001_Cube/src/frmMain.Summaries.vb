@@ -87,10 +87,6 @@ Partial Public Class frmMain
                 MsgBox("This feature is already applied")
             End If
 
-            ' The non-numeric checks below read field.SummaryType, so the new type has to be
-            ' assigned before them.
-            field.SummaryType = CInt(cboSummaryType.EditValue)
-
             If field.CellFormat.FormatType = FormatType.None Then
 
                 field.CellFormat.FormatType = FormatType.Numeric
@@ -99,26 +95,29 @@ Partial Public Class frmMain
 
             If field.DataType.FullName = "System.DateTime" Or field.DataType.FullName = "System.DateTime" Then
 
-                If field.SummaryType = PivotSummaryType.Sum Then
+                If _PivotSummaryType = PivotSummaryType.Sum Then
                     MsgBox("Sum is not applicable for non-numeric fields")
                     Exit Sub
-                ElseIf field.SummaryType = PivotSummaryType.Average Then
+                ElseIf _PivotSummaryType = PivotSummaryType.Average Then
                     MsgBox("Average is not applicable for non-numeric fields")
                     Exit Sub
-                ElseIf field.SummaryType = PivotSummaryType.StdDev Then
+                ElseIf _PivotSummaryType = PivotSummaryType.StdDev Then
                     MsgBox("StdDev is not applicable for non-numeric fields")
                     Exit Sub
-                ElseIf field.SummaryType = PivotSummaryType.StdDevp Then
+                ElseIf _PivotSummaryType = PivotSummaryType.StdDevp Then
                     MsgBox("StdDevp is not applicable for non-numeric fields")
                     Exit Sub
-                ElseIf field.SummaryType = PivotSummaryType.Var Then
+                ElseIf _PivotSummaryType = PivotSummaryType.Var Then
                     MsgBox("Var is not applicable for non-numeric fields")
                     Exit Sub
-                ElseIf field.SummaryType = PivotSummaryType.Varp Then
+                ElseIf _PivotSummaryType = PivotSummaryType.Varp Then
                     MsgBox("Varp is not applicable for non-numeric fields")
                     Exit Sub
                 End If
             End If
+
+            ' The non-numeric checks above read the chosen type, so a refused type is never set.
+            field.SummaryType = CInt(cboSummaryType.EditValue)
 
             ' For Count on a DateTime field the cell format becomes "##", so counts show as plain
             ' digits rather than in the date's value format.

@@ -54,6 +54,16 @@ Public Class CubeTests
             Dialogs.Settle()
             second = Shown(main)
             Assert.Equal("", String.Join(" | ", CubePerson.Unexpected(person.Messages)))
+            ' An average of dates is refused, and the date field keeps its summary.
+            CubePerson.AddToCube(main, "Date", "DataArea")
+            Dim dates = Dialogs.Find(Of DevExpress.XtraPivotGrid.PivotGridControl)(main, "PivotGridControl1").Fields.Cast(Of DevExpress.XtraPivotGrid.PivotGridField).Single(Function(f) f.FieldName = "Date")
+            Dim kept = dates.SummaryType
+            Dialogs.Expand(main, "SingleTotal")
+            CubePerson.Pick(main, "cboField", "Date")
+            CubePerson.Pick(main, "cboSummaryType", "Average")
+            Dialogs.Find(Of SimpleButton)(main, "btnSubmit").PerformClick()
+            Assert.Equal("Average is not applicable for non-numeric fields", person.Messages.Last())
+            Assert.Equal(kept, dates.SummaryType)
         End Using
         Assert.Contains("East|25.5|12||25.5", first)
         Assert.Contains("Grand Total|25.5|12|20|25.5", first)
