@@ -128,7 +128,7 @@ Partial Public Class FrmView
 
             ' The start row is included, so passing the focused row can return that same row.
             For iRow = StartRowHandle To ViewRowCount - 1
-                StrValue = View.GetRowCellValue(iRow, View.Columns(ColHandle))
+                StrValue = Convert.ToString(View.GetRowCellValue(iRow, View.Columns(ColHandle)))
                 ' CompareMethod.Text already ignores case. A match anywhere within the cell text
                 ' counts.
                 If InStr(StrValue, Value, CompareMethod.Text) > 0 Or InStr(StrValue, UCase(Value), CompareMethod.Text) > 0 Or InStr(StrValue, LCase(Value), CompareMethod.Text) > 0 Then
@@ -174,7 +174,7 @@ Partial Public Class FrmView
 
             ' The start row is included here too, and the scan runs down to row 0.
             For iRow = StartRowHandle To 0 Step -1
-                StrValue = View.GetRowCellValue(iRow, View.Columns(ColHandle))
+                StrValue = Convert.ToString(View.GetRowCellValue(iRow, View.Columns(ColHandle)))
                 If InStr(StrValue, Value, CompareMethod.Text) > 0 Or InStr(StrValue, UCase(Value), CompareMethod.Text) > 0 Or InStr(StrValue, LCase(Value), CompareMethod.Text) > 0 Then
                     bFound = True
                     Return iRow
