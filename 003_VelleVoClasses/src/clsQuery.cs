@@ -339,6 +339,7 @@ namespace VelleVo.Classes
             {
                 if (trans != null)
                     trans.Rollback();
+                throw;
             }
             finally
             {
