@@ -697,6 +697,7 @@ namespace VelleVo.Classes
             }
             catch (Exception)
             {
+                throw;
             }
             return 0;
         }
