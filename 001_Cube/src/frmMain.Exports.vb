@@ -304,15 +304,14 @@ Partial Public Class frmMain
             sf.Dispose()
 
             h = strSize.Height
-            ' Estimates how many page widths the text spans, with a 30-unit allowance. The Single
-            ' result is rounded when stored in an Integer. Example: width 1000 with client width
-            ' 700 gives 1000/730 = 1.37, so flt = 1 and h equals one measured height. Width 300
-            ' gives 0.41, so flt = 0.
-            flt = strSize.Width / (e.Graph.ClientPageSize.Width + 30)
+            ' Estimates how many page widths the text spans, with a 30-unit allowance, and at
+            ' least one. The Single result is rounded when stored in an Integer. Example: width
+            ' 1000 with client width 700 gives 1000/730 = 1.37, so flt = 1 and h equals one
+            ' measured height. Width 300 gives 0.41, which is raised to 1 as well.
+            flt = Math.Max(1, strSize.Width / (e.Graph.ClientPageSize.Width + 30))
             h = flt * strSize.Height
 
-            ' When the text is under about half the usable width, flt rounds to 0 and a fixed
-            ' 60-unit-high box is used instead.
+            ' Only text that measures no height gets the fixed 60-unit-high box.
             If h = 0 Then
                 e.Graph.DrawString(strFilterInfo, Color.Black, New RectangleF(0.0F, 0.0F, e.Graph.ClientPageSize.Width + 60, 60), DevExpress.XtraPrinting.BorderSide.None)
             Else
