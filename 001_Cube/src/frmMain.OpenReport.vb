@@ -71,8 +71,6 @@ Partial Public Class frmMain
             Dim PivotCubeArea As Integer
             Dim realFielsName As String = CStr(dr_dt_RptColumn_temp("fieldName"))
 
-            Dim dr() As DataRow = {dr_dt_RptColumn_temp}
-
             Dim fld_temp As New PivotGridField
             ' ColumnType "I" rows leave at once, so they never become a pivot field or enter any
             ' picker.
@@ -216,7 +214,7 @@ Partial Public Class frmMain
                             cboStyleCondition.SelectedIndex = 0
                         End If
                     Else
-                        If dr(0)("ColumnType") = "N" Or dr(0)("ColumnType") = "C" Then
+                        If dr_dt_RptColumn_temp("ColumnType") = "N" Or dr_dt_RptColumn_temp("ColumnType") = "C" Then
                             cboStyleCondition.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))
                             cboStyleCondition.SelectedIndex = 0
                         End If
@@ -305,7 +303,7 @@ Partial Public Class frmMain
                         cboStyleCondition.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))
                         cboStyleCondition.SelectedIndex = 0
                     End If
-                ElseIf dr(0)("ColumnType") = "N" Or dr(0)("ColumnType") = "C" Then
+                ElseIf dr_dt_RptColumn_temp("ColumnType") = "N" Or dr_dt_RptColumn_temp("ColumnType") = "C" Then
                     cboStyleCondition.Properties.Items.Add(New DevExpress.XtraEditors.Controls.ImageComboBoxItem(fld_temp.ToString, fld_temp, -1))
                     cboStyleCondition.SelectedIndex = 0
                 End If
