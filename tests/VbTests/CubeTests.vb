@@ -158,6 +158,12 @@ Public Class CubeTests
             CubePerson.AddToCube(main, "Region", "RowArea")
             CubePerson.AddToCube(main, "Date", "ColumnArea")
             CubePerson.AddToCube(main, "Amount", "DataArea")
+            ' The time format with the AM/PM marker shows the marker.
+            Dialogs.Expand(main, "NavBarGroup1")
+            CubePerson.Pick(main, "cboDisplayFmtField", "Date")
+            Dialogs.Find(Of ComboBoxEdit)(main, "cboDisplayFormat").SelectedIndex = 6
+            Dialogs.Find(Of SimpleButton)(main, "btnDisplayFormat").PerformClick()
+            Assert.StartsWith("Region|12:00 AM|", Shown(main))
             Dialogs.Expand(main, "IntervalGrouping")
             CubePerson.Pick(main, "cboGroupinterval", "DateQuarter")
             Dialogs.Find(Of SimpleButton)(main, "btnIntervalGrouping").PerformClick()
