@@ -334,7 +334,7 @@ Partial Public Class FrmView
         fc1.Appearance.Options.UseBackColor = True
         fc1.Appearance.Options.UseForeColor = True
         fc1.Value1 = fc.Value1
-        fc1.Value1 = fc.Value1
+        fc1.Value2 = fc.Value2
         fc1.Condition = fc.Condition
         fc1.Column = col1
         vw.FormatConditions.Add(fc1)

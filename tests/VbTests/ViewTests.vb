@@ -106,7 +106,7 @@ Public Class ViewTests
     <Fact>
     Public Sub StyleConditionColoursTheCellsThatMeetIt()
         Using person As New ViewPerson(), form = Open(saved, person)
-            AddGreaterThan100(person, form)
+            AddAmountCondition(person, form, DevExpress.XtraGrid.FormatConditionEnum.Greater, 100)
             Dim grid = Seen(form)
             Dim yellow = grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Cells(2).Style.BackColor = Color.Yellow).Select(Function(r) r.Cells(2).Value).ToArray()
             Assert.Equal({"120.5", "300", "210"}, yellow)
@@ -200,7 +200,7 @@ Public Class ViewTests
             Dialogs.Part(Of ComboBoxEdit)(form, "cboNumberField").EditValue = "Amount"
             Dialogs.Part(Of SpinEdit)(form, "txtInterval").EditValue = 100
             Click(form, "btnIntervalGrouping")
-            AddGreaterThan100(person, form)
+            AddAmountCondition(person, form, DevExpress.XtraGrid.FormatConditionEnum.NotBetween, 50, 150)
             person.Messages.Clear()
             person.Answers.Enqueue("Yes")
             person.Files.Enqueue(again)
@@ -214,16 +214,21 @@ Public Class ViewTests
             Dim view = DirectCast(form.MyGrid.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
             Assert.Equal("#,##0.00", view.Columns("Amount").DisplayFormat.FormatString)
             Assert.Equal(2, view.FormatConditions.Count)
+            ' Both copies of the restored condition keep its upper bound: 80 and 120.5 stay plain.
+            view.Columns("Amount").GroupIndex = -1
+            Dim yellow = Seen(form).Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Cells(2).Style.BackColor.ToArgb() = Color.Yellow.ToArgb()).Select(Function(r) r.Cells(2).Value).ToArray()
+            Assert.Equal({"45.25", "300.00", "15.00", "210.00"}, yellow)
             Assert.Equal("", String.Join(" | ", person.Messages))
         End Using
     End Sub
 
-    ''' <summary>In the style-condition dialog for Amount: a condition "greater than 100" with a yellow back colour.</summary>
-    Private Shared Sub AddGreaterThan100(person As ViewPerson, form As FrmView)
+    ''' <summary>In the style-condition dialog for Amount: a condition such as "greater than 100" with a yellow back colour.</summary>
+    Private Shared Sub AddAmountCondition(person As ViewPerson, form As FrmView, condition As DevExpress.XtraGrid.FormatConditionEnum, value1 As Integer, Optional value2 As Integer = 0)
             person.OnForm("frmStyleCondition") = Sub(f)
                                                     Click(f, "sbAdd")
-                                                    Dialogs.Part(Of Object)(f, "icbCondition").EditValue = DevExpress.XtraGrid.FormatConditionEnum.Greater
-                                                    Dialogs.Part(Of SpinEdit)(f, "seValue1").EditValue = 100
+                                                    Dialogs.Part(Of Object)(f, "icbCondition").EditValue = condition
+                                                    Dialogs.Part(Of SpinEdit)(f, "seValue1").EditValue = value1
+                                                    Dialogs.Part(Of SpinEdit)(f, "seValue2").EditValue = value2
                                                     Dialogs.Part(Of Object)(f, "ColorBack").EditValue = Color.Yellow
                                                     Click(f, "btnApply")
                                                     Click(f, "btnexit")
