@@ -250,14 +250,13 @@ Partial Public Class FrmView
     End Sub
 
     Private Sub CurrentView_CustomColumnGroup(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.CustomColumnSortEventArgs)
-        ' A null on either side compares equal to the other value, so nulls are never ordered
-        ' against numbers.
+        ' Nulls form one group of their own, ordered before every number.
         If IsDBNull(e.Value1) Then
-            e.Result = 0
+            e.Result = If(IsDBNull(e.Value2), 0, -1)
             e.Handled = True
         Else
             If IsDBNull(e.Value2) Then
-                e.Result = 0
+                e.Result = 1
                 e.Handled = True
             Else
                 ' Each value becomes a bucket index. With an interval of 10, 37 gives 3 and 42

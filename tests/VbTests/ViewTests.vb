@@ -124,11 +124,13 @@ Public Class ViewTests
             Assert.Equal({"> Region(Alphabetical): E", "Pear|15", "> Region(Alphabetical): N", "Apple|120.5", "Pear|80", "> Region(Alphabetical): S", "Apple|45.25", "Plum|300", "> Region(Alphabetical): W", "Apple|210"}, SeenRows(form))
             Dim view = DirectCast(form.MyGrid.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
             view.Columns("Region").GroupIndex = -1
+            ' A row without an amount groups on its own, apart from the four intervals.
+            FrmView.dsRpt.Tables("Viewer").Rows.Add("East", "Fig", DBNull.Value)
             Dialogs.Part(Of ComboBoxEdit)(form, "cboGroupinterval").EditValue = "Custom Interval"
             Dialogs.Part(Of ComboBoxEdit)(form, "cboNumberField").EditValue = "Amount"
             Dialogs.Part(Of SpinEdit)(form, "txtInterval").EditValue = 100
             Click(form, "btnIntervalGrouping")
-            Assert.Equal(4, SeenRows(form).Count(Function(r) r.StartsWith("> Amount: ")))
+            Assert.Equal(5, SeenRows(form).Count(Function(r) r.StartsWith("> Amount: ")))
             Assert.Equal("Amount", FrmView.dsRpt.Tables("InterValGrouping").Rows(0)("ColName"))
             ' Default grouping keeps a caption whose brackets are no interval, and comes back with the report.
             view.Columns("Amount").GroupIndex = -1
