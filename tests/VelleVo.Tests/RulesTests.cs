@@ -77,6 +77,25 @@ namespace VelleVo.Tests
         }
 
         [Fact]
+        public void BuildArgs_TakesEachQueryParameterFromTheCommandLine_SkipsOthers_AndFailsOnABadValue()
+        {
+            DataSet ds = new DataSet();
+            DataTable para = ds.Tables.Add("ParaQueryMaster");
+            para.Columns.Add("ParameterID", typeof(int));
+            para.Columns.Add("ParamType", typeof(int));
+            para.Columns.Add("paramname");
+            para.Rows.Add(1, 1, "Year");
+            para.Rows.Add(2, 0, "Region");
+            clsCommon.ReadEXECommand("Cube.exe [NC_CountN=2] [NC_ParaN=Month,Year] [Month=5] [Year=2024] [NC_CountS=1] [NC_ParaS=Region] [Region=North]");
+            object[] args = null;
+            clsCommon.Build_Args(ref args, ds);
+            Assert.Equal(new object[] { 2024d, "North" }, args);
+
+            clsCommon.ReadEXECommand("Cube.exe [NC_CountN=2] [NC_ParaN=Month,Year] [Month=5] [Year=last]");
+            Assert.Throws<FormatException>(() => clsCommon.Build_Args(ref args, ds));
+        }
+
+        [Fact]
         public void KeyMaker_SplitsTheKeyListAndCountsIt()
         {
             string[] keys = clsCommon.KeyMaker("CustID, Region,Year");

@@ -203,7 +203,7 @@ namespace VelleVo.Classes
                                     DataSet _paraConfigDSet = new DataSet();
                                     clsData.GetDataSet("OLEDB", _paraConfigDSet, "Select pqm.*, pm.paramname, pm.paramtype from  para_query_master pqm, para_master pm where pqm.queryid = " + Convert.ToString(CurrentLevelRows[0]["QueryId"]) + " AND pqm.parameterid = pm.parameterid", clsConstants.CON1KEY, "ParaQueryMaster");
                                     object[] _arg = null;
-                                    Build_Args((_arg), _paraConfigDSet);
+                                    Build_Args(ref _arg, _paraConfigDSet);
                                     DataTable _DataTable = new DataTable("TestData");
                                     _DataTable = ExecuteCode(_arg, "C#", QueryForMaster, strConn, 5, "");
                                     _DataTable.TableName = "TestData";
@@ -512,7 +512,7 @@ namespace VelleVo.Classes
                                         DataSet _paraConfigDSet = new DataSet();
                                         clsData.GetDataSet("OLEDB", _paraConfigDSet, "Select pqm.*, pm.paramname, pm.paramtype from  para_query_master pqm, para_master pm where pqm.queryid = " + Convert.ToString(CurrentLevelRows[0]["QueryId"]) + " AND pqm.parameterid = pm.parameterid", clsConstants.CON1KEY, "ParaQueryMaster");
                                         object[] _arg = null;
-                                        Build_Args((_arg), _paraConfigDSet);
+                                        Build_Args(ref _arg, _paraConfigDSet);
                                         DataTable _DataTable = new DataTable("TestData");
                                         _DataTable = ExecuteCode(_arg, "C#", QueryForMaster, strConn, 5, "");
                                         _DataTable.TableName = "TestData";

@@ -3,6 +3,7 @@ using System.Data;
 using System.Data.Odbc;
 using System.Data.OleDb;
 using System.Data.OracleClient;
+using System.Linq;
 using System.Windows.Forms;
 using DevExpress.XtraEditors;
 using DevExpress.XtraTreeList.Nodes;
@@ -247,7 +248,7 @@ namespace VelleVo.Classes
                                 {
                                     for (int para = 0; para <= clsConstants.AppNPCountN - 1; para++)
                                     {
-                                        SelectDr = ds.Tables["ParaQueryMaster"].Select("paramname='" + clsConstants.AppParaN[para] + "'")[0];
+                                        SelectDr = ds.Tables["ParaQueryMaster"].Select("paramname='" + clsConstants.AppParaN[para] + "'").FirstOrDefault();
                                         if (!(SelectDr == null) && Convert.ToString(SelectDr["ParameterID"]) == Convert.ToString(ToDr["ParameterID"]))
                                         {
                                             double value= Convert.ToDouble(clsConstants.AppParaValN[para]);
@@ -262,7 +263,7 @@ namespace VelleVo.Classes
                                 {
                                     for (int para = 0; para <= clsConstants.AppNPCountD - 1; para++)
                                     {
-                                        SelectDr = ds.Tables["ParaQueryMaster"].Select("paramname='" + (clsConstants.AppParaD[para] + "'"))[0];
+                                        SelectDr = ds.Tables["ParaQueryMaster"].Select("paramname='" + (clsConstants.AppParaD[para] + "'")).FirstOrDefault();
                                         if (!(SelectDr == null) && Convert.ToString(SelectDr["ParameterID"]) == Convert.ToString(ToDr["ParameterID"]))
                                         {
                                             DateTime value = Convert.ToDateTime(clsConstants.AppParaValD[para]);
@@ -277,7 +278,7 @@ namespace VelleVo.Classes
                                 {
                                     for (int para = 0; para <= clsConstants.AppNPCountS - 1; para++)
                                     {
-                                        SelectDr = ds.Tables["ParaQueryMaster"].Select("paramname='" + (clsConstants.AppParaS[para] + "'"))[0];
+                                        SelectDr = ds.Tables["ParaQueryMaster"].Select("paramname='" + (clsConstants.AppParaS[para] + "'")).FirstOrDefault();
                                         if (!(SelectDr == null) && Convert.ToString(SelectDr["ParameterID"]) == Convert.ToString(ToDr["ParameterID"]))
                                         {
                                             string value = clsConstants.AppParaValS[para];
@@ -293,8 +294,9 @@ namespace VelleVo.Classes
               
 
             }
-            catch (Exception ex)
+            catch (Exception)
             {
+                throw;
             }
 
         }

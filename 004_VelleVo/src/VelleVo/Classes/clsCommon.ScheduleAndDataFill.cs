@@ -463,7 +463,7 @@ namespace VelleVo.Classes
 
                                         object[] newArgs = null;
 
-                                        Build_Args(newArgs, dsPara);
+                                        Build_Args(ref newArgs, dsPara);
                                         DataTable DtTestData = new DataTable("TestData");
                                         DtTestData = ExecuteCode(newArgs, "C#", Commandquery, connectionString, 5, "");
                                         DtTestData.TableName = "TestData";

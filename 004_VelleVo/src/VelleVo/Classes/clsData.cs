@@ -1251,7 +1251,8 @@ namespace VelleVo.Classes
                                             GetDataSet("OLEDB", ds2, "select pqm.*, pm.paramname, pm.paramtype from  para_query_master pqm, ParameterMaster pm where pqm.queryid = " + ds.Tables["QueryMaster"].Rows[0]["QueryID"] + " AND pqm.parameterid = pm.parameterid", ConStr, "ParaQueryMaster");
 
                                             object[] Args = null;
-                                            clsCommon.Build_Args(Args, ds2);
+                                            clsCommon.Build_Args(ref Args, ds2);
+                                            TmpSql = ds.Tables["QueryMaster"].Rows[0]["qi_Query"].ToString();
 
                                             DataTable dt3 = new DataTable(dr["RptLevelId"].ToString());
                                             if (MyCnType == 5)
@@ -2074,7 +2075,7 @@ namespace VelleVo.Classes
                                 /* creating command object */
                                 object[] Args;
                                 Args = null;
-                                clsCommon.Build_Args(Args, ds);
+                                clsCommon.Build_Args(ref Args, ds);
 
                                 DataTable dt = new DataTable(TableName);
                                 dt = clsCommon.ExecuteCode(Args, "VB", ds.Tables["QueryMaster"].Rows[0]["Query"].ToString(), strTlyWPConStr, 5, Application.StartupPath);
@@ -2099,7 +2100,7 @@ namespace VelleVo.Classes
                                         /* creating command object */
                                         object[] Args;
                                         Args = null;
-                                        clsCommon.Build_Args(Args, ds);
+                                        clsCommon.Build_Args(ref Args, ds);
 
                                         DataTable dt = new DataTable(TableName);
                                         dt = clsCommon.ExecuteCode(Args, "VB", ds.Tables["QueryMaster"].Rows[0]["Query"].ToString(), strTlyWPConStr, 5, Application.StartupPath);

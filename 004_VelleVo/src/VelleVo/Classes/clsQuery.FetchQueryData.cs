@@ -536,7 +536,7 @@ namespace VelleVo.Classes
                 {
                     object[] objargs = null;
 
-                    clsCommon.Build_Args(objargs, ds);
+                    clsCommon.Build_Args(ref objargs, ds);
 
                     DataTable dt = new System.Data.DataTable(TableName);
 
@@ -566,7 +566,7 @@ namespace VelleVo.Classes
                     {
                         object[] objargs = null;
 
-                        clsCommon.Build_Args(objargs, ds);
+                        clsCommon.Build_Args(ref objargs, ds);
 
                         DataTable dt = new System.Data.DataTable(TableName);
 
