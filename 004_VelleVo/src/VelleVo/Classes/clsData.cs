@@ -2186,7 +2186,8 @@ namespace VelleVo.Classes
             }
             catch (Exception )
             {
-                // Errors are ignored so that an invalid query does not stop the program
+                // A failed query answers -1, which the caller reads as no data
+                return -1;
             }
             return 0;
         }
